@@ -1,0 +1,234 @@
+Imports System.IO
+
+Partial Public Class Print_Ordinanza
+    Inherits System.Windows.Forms.Form
+
+    Private Sub SaveDBbutton_Click(sender As Object, e As EventArgs) Handles SaveDBbutton.Click
+
+        Try
+            Application.DoEvents()
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+            ' Commits the pending grid edit into the bound row so GetChanges can see it.
+            Me.BindingSource1.EndEdit()
+            ' GetChanges returns Nothing when no row is added, changed or deleted, so the database
+            ' is not touched.
+            If Not IsNothing(BGA_dataset.GetChanges()) Then
+                ' Each row is marked unchanged once written, so a later save does not send it
+                ' again.
+                BGA_dataadapter.AcceptChangesDuringUpdate = True
+                BGA_dataadapter.Update(BGA_dataset, "PRINT_DATI_ORDINANZA") ' salva modifiche su base dati 
+                BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand()
+            End If
+            ' The button stays disabled after a save until the navigator delete item enables it
+            ' again.
+            SaveDBbutton.Enabled = False
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            ' A StackFrame built with no arguments describes the current method, so the message
+            ' names this handler.
+            Dim sf As New StackFrame()
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & sf.GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            ' The message is copied so the user can paste it. It is never empty because it always
+            ' holds the form and method names.
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+    End Sub
+    '
+    '   FILTERED DELETED DATA
+    '
+    Private Sub DeleteFilteredDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteFilteredDataToolStripMenuItem.Click
+
+        Try
+            Application.DoEvents()
+
+            '
+            '   ask for confirmation ..
+            '
+            Dim MsgBox_Result As DialogResult
+            ' Button2 (No) is the default, so pressing Enter does not delete.
+            MsgBox_Result = MessageBox.Show("Do you want to delete all filtered data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+
+            ' The wait cursor is set even when No is chosen; the line after the If resets it in
+            ' both cases.
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+
+
+            If MsgBox_Result = DialogResult.Yes Then
+                '
+                ' DELETE ALL FILTERED DATA
+                '
+                For ij = -1 To Me.C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                    ' Delete acts on the current row, so Row is set first. Each pass then saves at
+                    ' once through SaveDBbutton_Click, writing that deletion before the next row
+                    ' is selected.
+                    Me.C1TrueDBGrid1.Row = ij
+                    ' delete data..
+                    Me.C1TrueDBGrid1.Delete()
+                    ' save data ... 
+                    SaveDBbutton_Click(sender, e)
+                Next
+                '
+                'friend .. update grid rows ...
+                '
+                Aggiorna_Dati_Griglia()
+                ' Restored before the message box so the user sees the normal cursor while it is
+                ' open.
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                MsgBox("All data filtered deleted ... ", MsgBoxStyle.Information, "Zaldenix Info")
+            End If
+
+
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim sf As New StackFrame()
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & sf.GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+
+    End Sub
+    Private Sub BindingNavigatorDeleteItem_Click(sender As Object, e As EventArgs) Handles BindingNavigatorDeleteItem.Click
+        SaveDBbutton.Enabled = True ' abilita bottone salva DATABase
+    End Sub
+    Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
+        With Me.C1TrueDBGrid1.PrintInfo
+
+            ' A new Font is built because a Font cannot be changed in place. Name and size are
+            ' kept and only bold is added.
+            Dim newFont As New Font(.PageHeaderStyle.Font.Name, .PageHeaderStyle.Font.Size, FontStyle.Bold)
+            .PageHeaderStyle.Font = newFont
+
+            .PageHeader = "Zaldenix.Evo - Archivio Dati di progetto (PRINT_DATI_ORDINANZA)"
+            .RepeatColumnHeaders = True
+            ' \p is replaced by the page number on each printed page.
+            .PageFooter = "Page: \p"
+            .UseGridColors = False
+            .PrintPreview()
+        End With
+    End Sub
+    Private Sub ProDATI_Particelle_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Try
+            Verifica_Modifiche_DataBASE()
+
+            For Ij = 0 To Windows.Forms.Application.OpenForms.Count - 1
+                If Windows.Forms.Application.OpenForms.Item(Ij).Name.ToString = "MDIParent1" Then
+                End If
+            Next
+            If Me.Zoom100.Checked Then
+                ' Saved only at 100% zoom, so zoomed widths never reach the layout file that Load
+                ' reads at the next start.
+                Me.C1TrueDBGrid1.SaveLayout(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER + "\Print_Ordinanza.xml")
+            End If
+            ' nascondi form ... 
+            Me.Visible = False
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim sf As New StackFrame()
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & sf.GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+
+    End Sub
+
+    Private Sub ProDATI_Particelle_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Try
+
+            Dim BGA_SQL As String ' stringa di definizione SQL
+            Application.DoEvents()
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+
+            Me.C1TrueDBGrid1.DataSource = Me.BindingSource1
+
+            ' Same file that FormClosed writes.
+            Me.C1TrueDBGrid1.LoadLayout(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER + "\Print_Ordinanza.xml")
+
+            ' Sets the zoom percentage at which the print preview is displyed
+            Me.C1TrueDBGrid1.PreviewInfo.ZoomFactor = 100
+            ' Sets the size and location of the print preview
+            Me.C1TrueDBGrid1.PreviewInfo.Size = New System.Drawing.Size( _
+                CInt(My.Computer.Screen.Bounds.Width / 1.25), _
+                CInt(My.Computer.Screen.Bounds.Height / 1.25))
+
+            BGA_SQL = "SELECT * FROM PRINT_DATI_ORDINANZA "
+            Load_DataBASE(BGA_SQL)
+            Aggiorna_Dati_Griglia()
+
+            ' Keeps the current size after undocking and places the form at the top-left corner.
+            Dim MyClientSize = Me.Size
+            Me.Dock = DockStyle.None
+            Me.Size = New Size(MyClientSize.Width, MyClientSize.Height)
+            Me.Location = New Point(0, 0)
+
+            DimW.Visible = False
+            DimH.Visible = False
+
+            ' GridStyle
+            C1TrueDBGrid1.VisualStyle = C1.Win.C1TrueDBGrid.VisualStyle.Custom
+            '
+            ' get the Col widths ... 
+            '
+            For Each column As C1.Win.C1TrueDBGrid.C1DisplayColumn In Me.C1TrueDBGrid1.Splits(0).DisplayColumns
+                ' The baseline sizes are taken after the layout and data are loaded, so they
+                ' reflect the restored layout. Widths follow the order of
+                ' Splits(0).DisplayColumns.
+                Me.BGA_Zoom_colWidths.Add(CSng(column.Width))
+            Next
+
+            ' get the row height ... 
+            '
+            BGA_Zoom_rowHeight = Me.C1TrueDBGrid1.RowHeight
+            '
+            ' get the record selector width
+            '
+            BGA_Zoom_recSelWidth = Me.C1TrueDBGrid1.RecordSelectorWidth
+            '
+            ' get the font size ... 
+            '
+            Me.BGA_Zoom_fontSize = Me.C1TrueDBGrid1.Styles("Normal").Font.Size
+            '
+            '   dim titoli schede ... tmp
+            '
+            Dim fileConfig As New FileInfo(My.Settings.User_MYDOCUMENT_APPDATA_FOLDER + "\TitoliSchede.tmp")
+            If fileConfig.Exists Then
+                ' The file holds one value per line in a fixed order: titles 1 to 6, then the
+                ' note.
+                FileOpen(1, My.Settings.User_MYDOCUMENT_APPDATA_FOLDER + "\TitoliSchede.tmp", OpenMode.Input)
+                My.Settings.Print_Schede_Titolo1 = LineInput(1)
+                My.Settings.Print_Schede_Titolo2 = LineInput(1)
+                My.Settings.Print_Schede_Titolo3 = LineInput(1)
+                My.Settings.Print_Schede_Titolo4 = LineInput(1)
+                My.Settings.Print_Schede_Titolo5 = LineInput(1)
+                My.Settings.Print_Schede_Titolo6 = LineInput(1)
+                My.Settings.Print_Schede_Note = LineInput(1)
+                ' FileClose with no argument closes every file opened with FileOpen.
+                FileClose()
+            Else
+                If Not (fileConfig.Exists) Then
+                    ' Defaults used when no titles file exists.
+                    My.Settings.Print_Schede_Titolo1 = "Superficie da occupare"
+                    My.Settings.Print_Schede_Titolo2 = "Superficie da asservire"
+                    My.Settings.Print_Schede_Titolo3 = "Superficie da espropriare"
+                    My.Settings.Print_Schede_Titolo4 = "Superficie ind. extra 1"
+                    My.Settings.Print_Schede_Titolo5 = "Superficie ind. extra 2"
+                    My.Settings.Print_Schede_Titolo6 = "Superficie ind. extra 3"
+                    My.Settings.Print_Schede_Note = "(*) Maggiorazioni a norma di legge se dovute"
+                End If
+            End If
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim sf As New StackFrame()
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & sf.GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,55 @@
+Partial Class ProDATI_Indennita
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BindingNavigator1 As BindingNavigator
+    Friend WithEvents BindingNavigatorAddNewItem As ToolStripButton
+    Friend WithEvents BindingNavigatorCountItem As ToolStripLabel
+    Friend WithEvents BindingNavigatorDeleteItem As ToolStripButton
+    Friend WithEvents BindingNavigatorMoveFirstItem As ToolStripButton
+    Friend WithEvents BindingNavigatorMovePreviousItem As ToolStripButton
+    Friend WithEvents BindingNavigatorSeparator As ToolStripSeparator
+    Friend WithEvents BindingNavigatorPositionItem As ToolStripTextBox
+    Friend WithEvents BindingNavigatorSeparator1 As ToolStripSeparator
+    Friend WithEvents BindingNavigatorMoveNextItem As ToolStripButton
+    Friend WithEvents BindingNavigatorMoveLastItem As ToolStripButton
+    Friend WithEvents BindingNavigatorSeparator2 As ToolStripSeparator
+    Friend WithEvents DimH As ToolStripLabel
+    Friend WithEvents DimW As ToolStripLabel
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripButton1 As ToolStripButton
+    Friend WithEvents BindingSource1 As BindingSource
+    Friend WithEvents C1StatusBar1 As C1.Win.C1Ribbon.C1StatusBar
+    Friend WithEvents C1TrueDBGrid1 As C1.Win.C1TrueDBGrid.C1TrueDBGrid
+    Friend WithEvents RibbonButton1 As C1.Win.C1Ribbon.RibbonButton
+    Friend WithEvents RibbonLabel1 As C1.Win.C1Ribbon.RibbonLabel
+    Friend WithEvents RibbonLabel2 As C1.Win.C1Ribbon.RibbonLabel
+    Friend WithEvents ToolStripButton2 As ToolStripDropDownButton
+    Friend WithEvents Zoom50 As ToolStripMenuItem
+    Friend WithEvents Zoom60 As ToolStripMenuItem
+    Friend WithEvents Zoom70 As ToolStripMenuItem
+    Friend WithEvents Zoom80 As ToolStripMenuItem
+    Friend WithEvents Zoom90 As ToolStripMenuItem
+    Friend WithEvents Zoom100 As ToolStripMenuItem
+    Friend WithEvents Zoom120 As ToolStripMenuItem
+    Friend WithEvents Zoom150 As ToolStripMenuItem
+    Friend WithEvents Zoom200 As ToolStripMenuItem
+    Friend WithEvents ToolStripDropDownButton1 As ToolStripDropDownButton
+    Friend WithEvents ViewAllToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ColumnFilterToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents SaveDBbutton As ToolStripButton
+    Friend WithEvents DeleteFilteredDataToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripButton3 As ToolStripButton
+    Friend WithEvents C1SplitContainer1 As C1.Win.C1SplitContainer.C1SplitContainer
+    Friend WithEvents C1SplitterPanel1 As C1.Win.C1SplitContainer.C1SplitterPanel
+    Friend WithEvents C1SplitContainer2 As C1.Win.C1SplitContainer.C1SplitContainer
+    Friend WithEvents C1SplitterPanel2 As C1.Win.C1SplitContainer.C1SplitterPanel
+    Friend WithEvents BindingSource2 As BindingSource
+    Friend WithEvents BindingSource3 As BindingSource
+    Friend WithEvents BindingSource4 As BindingSource
+    Friend WithEvents C1TrueDBGrid2 As C1.Win.C1TrueDBGrid.C1TrueDBGrid
+    Friend WithEvents TextBox1 As TextBox
+    Friend WithEvents C1SplitterPanel6 As C1.Win.C1SplitContainer.C1SplitterPanel
+    Friend WithEvents TextBox4 As TextBox
+End Class
