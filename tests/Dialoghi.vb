@@ -1,0 +1,33 @@
+''' <summary>
+''' Test helper: answers the modal message boxes and input boxes that the program shows while a
+''' test runs, records their text, and closes them as a user would.
+''' </summary>
+Public Module Dialoghi
+    Public Testi As New List(Of String)
+    Public Risposta As DialogResult = DialogResult.OK
+    Public Input As New Queue(Of String)
+    Private WithEvents Timer1 As New Timer With {.Interval = 50}
+
+    Public Sub Avvia(RispostaMsg As DialogResult, ParamArray Valori() As String)
+        Testi.Clear()
+        Input.Clear()
+        For Each v In Valori : Input.Enqueue(v) : Next
+        Risposta = RispostaMsg
+        Timer1.Start()
+    End Sub
+
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal Then Continue For
+            Dim Caselle = f.Controls.OfType(Of TextBox)().ToList()
+            If Caselle.Count > 0 AndAlso Input.Count > 0 Then
+                Caselle(0).Text = Input.Dequeue()
+                f.DialogResult = DialogResult.OK
+            Else
+                Dim Campo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Testi.Add(If(Campo IsNot Nothing, CStr(Campo.GetValue(f)), f.Text))
+                f.DialogResult = Risposta
+            End If
+        Next
+    End Sub
+End Module

@@ -1,0 +1,36 @@
+Imports System.IO
+
+Public Class LoginTests
+
+    Private ReadOnly Accettazione As String = Application.UserAppDataPath & "\Acceptance_license_Rev" & Reflection.Assembly.GetAssembly(GetType(RalreNo.Login)).GetName().Version.ToString() & ".dat"
+
+    <Fact>
+    Public Sub Login_behind_EULA_opens_the_main_window()
+        RalreNo.My.Settings.User_MYDOCUMENT_APPDATA_FOLDER = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData")
+        File.Delete(Accettazione.Replace("\", "/"))
+        Dim f As New RalreNo.Login
+        f.Show()
+        Assert.Contains("EULA", f.RichTextBox1.Text)
+        Assert.False(f.User.Enabled)
+        f.Button2.PerformClick()
+        Assert.True(File.Exists(Accettazione.Replace("\", "/")))
+        Assert.True(f.User.Enabled)
+        f.Close()
+
+        f = New RalreNo.Login
+        f.Show()
+        Assert.True(f.Pass.Enabled)
+        Dialoghi.Avvia(DialogResult.OK)
+        f.User.Text = "info@vendor.example"
+        f.Pass.Text = "sbagliata"
+        f.OK.PerformClick()
+        Application.DoEvents()
+        Assert.Contains("User name o password errati ...", Dialoghi.Testi)
+        f.Pass.Text = "<ADMIN_PASSWORD>"
+        f.OK.PerformClick()
+        Assert.True(f.IsDisposed)
+        Assert.Equal("info@vendor.example", RalreNo.My.Forms.MDIParent1.ToolStripStatusLabel3.Text)
+        RalreNo.My.Forms.MDIParent1.Close()
+    End Sub
+
+End Class
