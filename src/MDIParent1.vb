@@ -56,11 +56,16 @@ Public Class MDIParent1
         Me.Close()
     End Sub
 
-    'Apre una finestra come figlia della finestra principale
-    Private Sub Apri_Form(Finestra As Form)
-        Finestra.MdiParent = Me
-        Finestra.Show()
-        Finestra.Activate()
+    'Ogni voce di menu apre come figlia la finestra che porta il suo nome (senza "ToolStripMenuItem")
+    Private Sub Finestra_Click(sender As Object, e As EventArgs) Handles BasiCOD_CategorieColtivatoriToolStripMenuItem.Click, BasiCOD_ComuniToolStripMenuItem.Click, BasiCOD_DirittiToolStripMenuItem.Click, BasiCOD_NoteTerreniToolStripMenuItem.Click, BasiCOD_NoteUrbanoToolStripMenuItem.Click, BasiCOD_ProvinciaToolStripMenuItem.Click, BasiCOD_QualitaToolStripMenuItem.Click, BasiCOD_RiserveToolStripMenuItem.Click, BasiCOD_ToponimiToolStripMenuItem.Click, ProDATI_ListaPPCCToolStripMenuItem.Click, ProDATI_ParticelleToolStripMenuItem.Click, ProDATI_ProprietariToolStripMenuItem.Click, ProDATI_ProprietariRAToolStripMenuItem.Click, ProDATI_IndirizziToolStripMenuItem.Click, ProDATI_PorzioniToolStripMenuItem.Click, ProDATI_DeduzioniToolStripMenuItem.Click, ProDATI_RiserveToolStripMenuItem.Click, ProDATI_TecniciToolStripMenuItem.Click, ProDATI_IndennitaToolStripMenuItem.Click, ProDATI_SisterToolStripMenuItem.Click, ProDATI_CADToolStripMenuItem.Click, ProDATI_CADSuperficiToolStripMenuItem.Click, ProDATI_ImportZALDENIX4ToolStripMenuItem.Click, Print_AvvioProcedimentoToolStripMenuItem.Click, Print_ParticelleProprietariToolStripMenuItem.Click, Print_OrdinanzaToolStripMenuItem.Click, Print_IndennitaToolStripMenuItem.Click, Print_IndennitaIndirizziToolStripMenuItem.Click
+        Try
+            Dim Finestra As Form = CallByName(My.Forms, sender.Name.Replace("ToolStripMenuItem", ""), CallType.Get)
+            Finestra.MdiParent = Me
+            Finestra.Show()
+            Finestra.Activate()
+        Catch ex As Exception
+            Errore(ex)
+        End Try
     End Sub
 
     Private Sub Errore(ex As Exception)
