@@ -32,9 +32,17 @@ Public Class MDIParent1
         End Try
     End Sub
 
-    'Il file di progetto: intestazione, codice commessa, intestazione, titolo del progetto
+    'Il file di progetto: intestazione, codice commessa, intestazione, titolo del progetto;
+    'accanto, il database del progetto (<nome>.accdb) con le tabelle dello schema
     Public Sub Crea_Progetto(FileProgetto As String, Codice As String, Titolo As String)
         File.WriteAllLines(FileProgetto, {"CODICE COMMESSA", Codice, "TITOLO PROGETTO", Titolo})
+        Dim FileDatabase As String = Path.ChangeExtension(FileProgetto, ".accdb")
+        File.WriteAllBytes(FileDatabase, {})
+        Dim Connessione As New OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & FileDatabase)
+        Connessione.Open()
+        Dim Comando As New OleDb.OleDbCommand(File.ReadAllText(Path.Combine(My.Settings.User_MYDOCUMENT_APPDATA_FOLDER, "Schema.sql")), Connessione)
+        Comando.ExecuteNonQuery()
+        Connessione.Close()
     End Sub
 
     Public Sub Apri_Progetto(FileProgetto As String)
