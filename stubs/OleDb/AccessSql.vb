@@ -87,7 +87,7 @@ Namespace Global.System.Data.OleDb
                     If(Join.Groups(6).Success, " AND (" & Join.Groups(6).Value & ")", "")
             End If
             ' SET T.col = ...: SQLite takes the column of the updated table without its table.
-            s = Regex.Replace(s, "(\bSET\s+|,\s*)" & Nome & "\.(" & Nome & "\s*=)", "$1$2", Opzioni)
+            If Regex.IsMatch(s, "^\s*UPDATE\b", Opzioni) Then s = Regex.Replace(s, "(\bSET\s+|,\s*)" & Nome & "\.(" & Nome & "\s*=)", "$1$2", Opzioni)
 
             ' DELETE * FROM, DELETE T.* FROM, DELETE T.col FROM: Access deletes whole rows.
             s = Regex.Replace(s, "\bDELETE\s+(?:" & Nome & "\.)?(?:\*|" & Nome & ")\s+FROM\b", "DELETE FROM", Opzioni)
