@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Test helper: answers the modal message boxes and input boxes that the program shows while a
 ''' test runs, records their text, and closes them as a user would.
@@ -6,13 +8,16 @@ Public Module Dialoghi
     Public Testi As New List(Of String)
     Public Risposta As DialogResult = DialogResult.OK
     Public Input As New Queue(Of String)
-    Private WithEvents Timer1 As New Timer With {.Interval = 50}
+    Private WithEvents Timer1 As Timer
 
     Public Sub Avvia(RispostaMsg As DialogResult, ParamArray Valori() As String)
         Testi.Clear()
         Input.Clear()
         For Each v In Valori : Input.Enqueue(v) : Next
         Risposta = RispostaMsg
+        ' A new timer on the test's own thread, whose message loop the dialogs run.
+        Timer1?.Dispose()
+        Timer1 = New Timer With {.Interval = 50}
         Timer1.Start()
     End Sub
 
