@@ -31,7 +31,7 @@ Namespace Global.System.Data.OleDb
             If Chiudi Then cmd.Connection.Open()
             Try
                 Dim Allegato As String = Nothing
-                Dim Testo = Riscrivi(cmd.CommandText, Allegato)
+                Dim Testo = Riscrivi(cmd.CommandText, If(cmd.Connection Is Nothing, "", cmd.Connection.DataSource), Allegato)
                 Using c = cmd.ComandoSqlite(Testo)
                     If Allegato Is Nothing Then Return azione(c)
                     If Not IO.File.Exists(Allegato) Then Throw New IO.FileNotFoundException("Could not find file '" & Allegato & "'.", Allegato)
@@ -52,9 +52,10 @@ Namespace Global.System.Data.OleDb
             End Try
         End Function
 
-        ' The SQLite text of an Access statement. allegato receives the file of a cross-database
-        ' target, if there is one. String literals are set aside first, so no rule touches them.
-        Function Riscrivi(sql As String, ByRef allegato As String) As String
+        ' The SQLite text of an Access statement sent to the file origine. allegato receives the file
+        ' of a cross-database target, if there is one. String literals are set aside first, so no
+        ' rule touches them.
+        Function Riscrivi(sql As String, origine As String, ByRef allegato As String) As String
             Dim Letterali As New List(Of String)
             Dim s = Regex.Replace(If(sql, ""), "'(?:[^']|'')*'", Function(m)
                                                                    Letterali.Add(m.Value)
@@ -62,11 +63,13 @@ Namespace Global.System.Data.OleDb
                                                                End Function)
             Const Lett As String = "\x01\d+\x02"
 
-            ' INSERT INTO [<path>;pwd=...].T: the target table in another database file (attached as ext).
+            ' INSERT INTO [<path>;pwd=...].T: the target table in another database file (attached as
+            ' ext), or in the same file.
             Dim File As String = Nothing
             s = Regex.Replace(s, "\[([^\];]+);pwd=[^\]]*\]\.", Function(m)
-                                                                   File = Percorso(m.Groups(1).Value.Trim())
-                                                                   Return "ext."
+                                                                   File = IO.Path.GetFullPath(Percorso(m.Groups(1).Value.Trim()))
+                                                                   If origine <> "" AndAlso File = IO.Path.GetFullPath(origine) Then File = Nothing
+                                                                   Return If(File Is Nothing, "", "ext.")
                                                                End Function, Opzioni)
             allegato = File
 
