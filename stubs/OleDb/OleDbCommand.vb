@@ -7,17 +7,12 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbCommand
-        Implements IDisposable
 
         Public Property CommandText As String
         Public Property Connection As OleDbConnection
         Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Sub New()
-        End Sub
-
-        Public Sub New(cmdText As String)
-            CommandText = cmdText
         End Sub
 
         Public Sub New(cmdText As String, connection As OleDbConnection)
@@ -38,9 +33,6 @@ Namespace Global.System.Data.OleDb
             Next
             Return c
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
 
     End Class
 

@@ -6,7 +6,6 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
-        Implements IDisposable
 
         Public Property ConnectionString As String
         Friend Sqlite As SqliteConnection
@@ -19,7 +18,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         ' The file named by Data Source=, with Windows "\" separators read as this system's.
-        Public ReadOnly Property DataSource As String
+        Friend ReadOnly Property DataSource As String
             Get
                 For Each Parte In If(ConnectionString, "").Split(";"c)
                     Dim Coppia = Parte.Split({"="c}, 2)
@@ -28,12 +27,6 @@ Namespace Global.System.Data.OleDb
                     End If
                 Next
                 Return ""
-            End Get
-        End Property
-
-        Public ReadOnly Property State As ConnectionState
-            Get
-                Return If(Sqlite Is Nothing, ConnectionState.Closed, Sqlite.State)
             End Get
         End Property
 
@@ -47,10 +40,6 @@ Namespace Global.System.Data.OleDb
         Public Sub Close()
             If Sqlite IsNot Nothing Then Sqlite.Dispose()
             Sqlite = Nothing
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
         End Sub
 
     End Class

@@ -52,7 +52,7 @@ Namespace Global.System.Data.OleDb
                 Function(c)
                     Using a As New SqliteDataAdapter(c), b As New SqliteCommandBuilder(a)
                         b.ConflictOption = ConflictOption.OverwriteChanges
-                        Return New OleDbCommand(b.GetUpdateCommand().CommandText)
+                        Return New OleDbCommand(b.GetUpdateCommand().CommandText, Adapter.SelectCommand.Connection)
                     End Using
                 End Function)
         End Function
