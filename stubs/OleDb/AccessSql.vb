@@ -54,7 +54,8 @@ Namespace Global.System.Data.OleDb
 
         ' The SQLite text of an Access statement sent to the file origine. allegato receives the file
         ' of a cross-database target, if there is one. String literals are set aside first, so no
-        ' rule touches them.
+        ' rule touches them. LIKE needs no rule: the code already sends % and _, and SQLite's LIKE
+        ' ignores case as Access does.
         Function Riscrivi(sql As String, origine As String, ByRef allegato As String) As String
             Dim Letterali As New List(Of String)
             Dim s = Regex.Replace(If(sql, ""), "'(?:[^']|'')*'", Function(m)
