@@ -88,9 +88,9 @@ Public Class DatabaseTests
             "WHERE(((ZALDENIX_DATI_PROPRIETARI.INVIO_DOC_1) <> -1" + ")) ORDER BY ZALDENIX_DATI_PROPRIETARI.COGNOME_RAGIONESOCIALE, ZALDENIX_DATI_PROPRIETARI.NOME; ", Connessione)
         Progetto.OleDb("OleDbCommandBuilder", Adattatore)
         Adattatore.Fill(Dati, "ZALDENIX_DATI_PROPRIETARI")
-        Dati.Tables("ZALDENIX_DATI_PROPRIETARI").Rows(0)("COD_RA") = "RA1"
+        Dati.Tables("ZALDENIX_DATI_PROPRIETARI").Rows(0)("COD_RA") = 100
         Adattatore.Update(Dati, "ZALDENIX_DATI_PROPRIETARI")
-        Assert.Equal("RA1", Progetto.Leggi("SELECT COD_RA FROM ZALDENIX_DATI_PROPRIETARI").Rows(0)(0))
+        Assert.Equal(100L, Progetto.Leggi("SELECT COD_RA FROM ZALDENIX_DATI_PROPRIETARI").Rows(0)(0))
     End Sub
 
     ' DELETE * FROM T, DELETE T.* FROM T and DELETE T.col FROM T ... WHERE T.col = #MM/dd/yyyy#
