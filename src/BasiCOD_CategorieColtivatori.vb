@@ -391,15 +391,16 @@ Public Class BasiCOD_CategorieColtivatori
 
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
+            Dim Filtro As Boolean = Not ColumnFilterToolStripMenuItem.Checked ' read once: every column gets the same setting
             For u As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1     'aggiorna lo stato del menu
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro Then
                     C1TrueDBGrid1.Columns(u).FilterDropdown = True
                     C1TrueDBGrid1.Columns(u).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(u).FilterDropdown = False
                     C1TrueDBGrid1.Columns(u).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
         Catch ex As Exception

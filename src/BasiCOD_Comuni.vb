@@ -626,7 +626,7 @@ Public Class BasiCOD_Comuni
         '---------------------------------------------------------------------------------------
         Try
             '---------------------------------------------------------------------------------------
-            Dim Filter_ON As Boolean = ColumnFilterToolStripMenuItem.Checked
+            Dim Filter_ON As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                 If Filter_ON Then
                     C1TrueDBGrid1.Columns(i).FilterDropdown = True
@@ -636,7 +636,7 @@ Public Class BasiCOD_Comuni
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
                 End If
             Next
-            ColumnFilterToolStripMenuItem.Checked = Not Filter_ON
+            ColumnFilterToolStripMenuItem.Checked = Filter_ON
             '---------------------------------------------------------------------------------------
         Catch ex As System.Exception
             '---------------------------------------------------------------------------------------

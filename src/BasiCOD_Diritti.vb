@@ -368,16 +368,16 @@ Public Class BasiCOD_Diritti
             Dim I As Integer
             ' The check state is read once before the loop, so every column gets the same filter
             ' setting.
-            Dim TORMEDOR_filter_on As Boolean = ColumnFilterToolStripMenuItem.Checked
+            Dim TORMEDOR_filter_on As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For I = 0 To Me.C1TrueDBGrid1.Columns.Count - 1 Step 1
                 If TORMEDOR_filter_on = True Then
                     Me.C1TrueDBGrid1.Columns(I).FilterDropdown = True
                     Me.C1TrueDBGrid1.Columns(I).FilterMultiSelect = True
-                    Me.ColumnFilterToolStripMenuItem.Checked = False
+                    Me.ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     Me.C1TrueDBGrid1.Columns(I).FilterDropdown = False
                     Me.C1TrueDBGrid1.Columns(I).FilterMultiSelect = False
-                    Me.ColumnFilterToolStripMenuItem.Checked = True
+                    Me.ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
         Catch ex As Exception

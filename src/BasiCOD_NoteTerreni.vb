@@ -415,15 +415,16 @@ Public Class BasiCOD_NoteTerreni
         Try
             Dim i As Integer
 
+            Dim Filtro As Boolean = Not ColumnFilterToolStripMenuItem.Checked ' read once: every column gets the same setting
             For i = 0 To Me.C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro Then
                     Me.C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     Me.C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     Me.C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     Me.C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next i
 

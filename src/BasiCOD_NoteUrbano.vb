@@ -378,15 +378,16 @@ Public Class BasiCOD_NoteUrbano
     Private Sub ColumnFilterToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Dim i As Integer
         Try
+            Dim Filtro As Boolean = Not ColumnFilterToolStripMenuItem.Checked ' read once: every column gets the same setting
             For i = 0 To C1TrueDBGrid1.Columns.Count - 1 Step 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro Then
                     C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
         Catch ex As Exception

@@ -450,15 +450,16 @@ Public Class BasiCOD_Provincia
 
         Try
 
+            Dim Filtro As Boolean = Not ColumnFilterToolStripMenuItem.Checked ' read once: every column gets the same setting
             For N = 0 To C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro Then
                     C1TrueDBGrid1.Columns(N).FilterDropdown = True
                     C1TrueDBGrid1.Columns(N).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(N).FilterDropdown = False
                     C1TrueDBGrid1.Columns(N).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
 

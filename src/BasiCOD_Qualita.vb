@@ -348,16 +348,17 @@ Public Class BasiCOD_Qualita
 
         Try
             Dim x As New Integer
+            Dim Filtro As Boolean = Not ColumnFilterToolStripMenuItem.Checked ' read once: every column gets the same setting
             For x = 0 To C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro Then
                     C1TrueDBGrid1.Columns(x).FilterDropdown = True
                     C1TrueDBGrid1.Columns(x).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
 
                     C1TrueDBGrid1.Columns(x).FilterDropdown = False
                     C1TrueDBGrid1.Columns(x).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next x
         Catch ex As Exception

@@ -375,15 +375,16 @@ Public Class BasiCOD_Toponimi
 
     Private Sub ColumnFilterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
+            Dim Filtro As Boolean = Not ColumnFilterToolStripMenuItem.Checked ' read once: every column gets the same setting
             For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro Then
                     C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
 

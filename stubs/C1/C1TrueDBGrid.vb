@@ -300,8 +300,10 @@ Namespace Global.C1.Win.C1TrueDBGrid
                     _columns.FromList(_bs)
                     BuildViewColumns()
                 End If
-            ElseIf e.ListChangedType = ListChangedType.Reset OrElse e.ListChangedType = ListChangedType.ItemAdded Then
-                If View.RowTemplate.Height <> _rowHeight Then View.RowTemplate.Height = _rowHeight
+            ElseIf e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _bs.Count - 1 AndAlso
+                   TypeOf _bs(e.NewIndex) Is DataRowView AndAlso CType(_bs(e.NewIndex), DataRowView).IsNew Then
+                ' A row added through the list (the navigator's Add) becomes the current row.
+                If _bs.Position <> e.NewIndex AndAlso e.NewIndex < View.Rows.Count Then View.CurrentCell = View(Math.Max(0, Col), e.NewIndex)
             End If
         End Sub
 
@@ -459,13 +461,23 @@ Namespace Global.C1.Win.C1TrueDBGrid
             _bs.RemoveAt(_bs.Position)
         End Sub
 
+        Private _lastRow As Integer = -1
+
         Private Sub View_CurrentCellChanged(sender As Object, e As EventArgs) Handles View.CurrentCellChanged
             If View.CurrentCell IsNot Nothing Then _col = View.CurrentCell.ColumnIndex
+            ' Leaving a row whose cells were changed: the row's update is done.
+            If Row <> _lastRow AndAlso _rowDirty Then
+                _rowDirty = False
+                RaiseEvent AfterUpdate(Me, EventArgs.Empty)
+            End If
+            _lastRow = Row
             RaiseEvent RowColChange(Me, EventArgs.Empty)
         End Sub
 
         Private Sub View_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles View.CellValidating
-            If Not View.IsCurrentCellDirty Then Exit Sub
+            ' A cell edit is being committed: its text differs from the value it shows.
+            If Not View.IsCurrentCellInEditMode OrElse e.RowIndex < 0 Then Exit Sub
+            If String.Equals(Convert.ToString(e.FormattedValue), Convert.ToString(View(e.ColumnIndex, e.RowIndex).FormattedValue)) Then Exit Sub
             Dim old As Object = Nothing
             If e.RowIndex < RowCount Then old = GetBoundValue(e.RowIndex, e.ColumnIndex)
             Dim a As New BeforeColUpdateEventArgs(e.ColumnIndex, old)
@@ -486,12 +498,6 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If e.RowIndex < 0 Then Exit Sub
             _rowDirty = True
             RaiseEvent AfterColUpdate(Me, New ColEventArgs(e.ColumnIndex))
-        End Sub
-
-        Private Sub View_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles View.RowValidated
-            If Not _rowDirty Then Exit Sub
-            _rowDirty = False
-            RaiseEvent AfterUpdate(Me, EventArgs.Empty)
         End Sub
 
         Private Sub View_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles View.DataError
