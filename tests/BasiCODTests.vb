@@ -113,12 +113,12 @@ Public Class BasiCODTests
         Assert.False(f.SaveDBbutton.Enabled)
 
         g.Row = 2
-        Scrivi(g, 2, 1, "Usufrutto generale")            ' the row added above, edited again
+        Scrivi(g, 2, 1, "Nuda proprietà")                ' the row added above, edited again
         Scrivi(g, 0, 1, "Proprietà piena")
         Dialoghi.Avvia(DialogResult.Yes)
         f.ToolStripButton1.PerformClick()                ' Exit: asks, Yes saves
         Assert.Contains("The database has been modified, do you want to save it ? ", Dialoghi.Testi)
-        Assert.Equal("NP=Nuda proprieta',PR=Proprietà piena,US=Usufrutto generale", Diritti())
+        Assert.Equal("NP=Nuda proprietà,PR=Proprietà piena,US=Usufrutto", Diritti())
 
         f = Apri(Of RalreNo.BasiCOD_Diritti)()
         Assert.Equal("Proprietà piena", f.C1TrueDBGrid1(0, 1).ToString())

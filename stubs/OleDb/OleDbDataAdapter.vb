@@ -31,6 +31,15 @@ Namespace Global.System.Data.OleDb
                     Using a As New SqliteDataAdapter(c), b As New SqliteCommandBuilder(a)
                         b.ConflictOption = ConflictOption.OverwriteChanges
                         a.AcceptChangesDuringUpdate = AcceptChangesDuringUpdate
+                        ' An added row gets the ID the database gave it, so later edits of it find it.
+                        AddHandler a.RowUpdated, Sub(s, e)
+                                                     If e.StatementType = StatementType.Insert AndAlso e.Status = UpdateStatus.Continue AndAlso
+                                                        e.Row.Table.Columns.Contains("ID") AndAlso IsDBNull(e.Row("ID")) Then
+                                                         Using q As New SqliteCommand("SELECT last_insert_rowid()", c.Connection)
+                                                             e.Row("ID") = q.ExecuteScalar()
+                                                         End Using
+                                                     End If
+                                                 End Sub
                         Return a.Update(dataSet, srcTable)
                     End Using
                 End Function)
