@@ -84,6 +84,7 @@ Public Class BasiCODTests
         Dim f = Apri(Of RalreNo.BasiCOD_Diritti)()
         Dim g = f.C1TrueDBGrid1
         Assert.Equal(3, g.Splits(0).Rows.Count)
+        Assert.Equal("Enfiteusi", g.View(1, 1).FormattedValue)
         Assert.Equal({"CODICE", "TITOLO"}, g.Columns.Cast(Of C1DataColumn).Select(Function(c) c.DataField).ToArray())
         Assert.Equal({"PR", "Row 1", "Col 1"}, {f.RibbonButton1.Text, f.RibbonLabel1.Text, f.RibbonLabel2.Text})
         Premi(g, Keys.Down)
@@ -170,6 +171,128 @@ Public Class BasiCODTests
         f.DeleteFilteredDataToolStripMenuItem.PerformClick()
         Assert.Contains("All data filtered deleted ... ", Dialoghi.Testi)
         Assert.Equal("PR=Proprieta',SU=Superficie", Diritti())
+    End Sub
+
+    Private WithEvents Risponditore As Timer
+    Private FileScelto As String
+
+    ''' <summary>Answers the next file dialog with Percorso, as a user typing the name and pressing Open/Save.</summary>
+    Private Sub ScegliFile(Percorso As String)
+        ' The message-box answerer would close the file dialog: it stops until the next Dialoghi.Avvia.
+        CType(GetType(Dialoghi).GetField("_Timer1", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Timer)?.Stop()
+        FileScelto = Percorso
+        Risponditore = New Timer With {.Interval = 50}
+        Risponditore.Start()
+    End Sub
+
+    Private Sub Risponditore_Tick(sender As Object, e As EventArgs) Handles Risponditore.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim Nome = Tutti(f).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+            Dim Bottone = Tutti(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
+            If Nome Is Nothing OrElse Bottone Is Nothing Then Continue For
+            Risponditore.Stop()
+            Nome.Text = FileScelto
+            Bottone.PerformClick()
+        Next
+    End Sub
+
+    Private Shared Function Tutti(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Tutti(x)))
+    End Function
+
+    <Fact>
+    Public Sub Importa_da_XREF_solo_in_tabella_vuota()
+        Dim Fonte = Path.Combine(Progetto.Nuovo("Fonte"), "Fonte.accdb")
+        Progetto.Esegui("INSERT INTO [2000_CODICI_DIRITTI] (CODICE, TITOLO) VALUES (?, ?)", "EN", "Enfiteusi")
+        Progetto.Esegui("INSERT INTO [2000_CODICI_DIRITTI] (CODICE, TITOLO) VALUES (?, ?)", "US", "Usufrutto")
+        Avvia()
+        Dim f = Apri(Of RalreNo.BasiCOD_Diritti)()
+        ScegliFile(Fonte)
+        f.ImportFromXREFToolStripMenuItem.PerformClick()
+        Assert.Equal("EN=Enfiteusi,US=Usufrutto", Diritti())
+        Assert.Equal(2, f.C1TrueDBGrid1.Splits(0).Rows.Count)
+
+        Dialoghi.Avvia(DialogResult.OK)
+        f.ImportFromXREFToolStripMenuItem.PerformClick()   ' the table has rows now: refused
+        Assert.Contains("Importazione possibile solo con base dati vuota ...", Dialoghi.Testi)
+        Assert.Equal("EN=Enfiteusi,US=Usufrutto", Diritti())
+    End Sub
+
+    <Fact>
+    Public Sub Esporta_e_stampa_in_anteprima()
+        Avvia("PR|Proprieta'", "EN|Enfiteusi")
+        Dim f = Apri(Of RalreNo.BasiCOD_Diritti)()
+        Dim Uscita = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        ScegliFile(Uscita)
+        f.ExportDataToolStripMenuItem.PerformClick()
+        Assert.Equal({"CODICE" & vbTab & "TITOLO", "PR" & vbTab & "Proprieta'", "EN" & vbTab & "Enfiteusi"}, File.ReadAllLines(Uscita))
+
+        ' The preview: 100 rows take two pages, each with the header and "Page: n" in the footer.
+        For i = 1 To 98
+            Progetto.Esegui("INSERT INTO [2000_CODICI_DIRITTI] (CODICE, TITOLO) VALUES (?, ?)", "C" & i, "Diritto " & i)
+        Next
+        f.ViewAllToolStripMenuItem.PerformClick()
+        Dim Pagine As Integer = 0
+        Dim Anteprima As New Timer With {.Interval = 50}
+        AddHandler Anteprima.Tick, Sub()
+                                       Dim d = Application.OpenForms.OfType(Of PreviewWindow).FirstOrDefault()
+                                       If d Is Nothing Then Exit Sub
+                                       Anteprima.Stop()
+                                       Pagine = d.Pages.Count
+                                       d.Close()
+                                   End Sub
+        Anteprima.Start()
+        f.ToolStripButton3.PerformClick()
+        Assert.Equal(2, Pagine)
+        Dim pi = f.C1TrueDBGrid1.PrintInfo
+        Assert.Equal("Zaldenix.Evo - Basi dati codificate (2000_CODICI_DIRITTI)", pi.PageHeader)
+        Assert.Equal("Page: 3", pi.PageText(pi.PageFooter, 3))
+        Assert.True(pi.PageHeaderStyle.Font.Bold)
+    End Sub
+
+    <Fact>
+    Public Sub Zoom_e_layout_salvato_alla_chiusura_al_100_per_cento()
+        Avvia("PR|Proprieta'")
+        Dim f = Apri(Of RalreNo.BasiCOD_Diritti)()
+        Dim g = f.C1TrueDBGrid1
+        Dim Carattere = g.Styles("Normal").Font.Size
+        f.Zoom150.PerformClick()
+        Assert.Equal({26, 210, 210}, {g.RowHeight, g.Splits(0).DisplayColumns(0).Width, g.Splits(0).DisplayColumns(1).Width})
+        Assert.Equal(Carattere * 1.5F, g.Styles("Normal").Font.Size, 2)
+        f.Zoom50.PerformClick()
+        Assert.Equal({8, 70}, {g.RowHeight, g.Splits(0).DisplayColumns(0).Width})
+        f.Zoom100.PerformClick()
+        Assert.Equal({17, 140}, {g.RowHeight, g.Splits(0).DisplayColumns(0).Width})
+
+        g.Splits(0).DisplayColumns(1).Width = 300            ' the user widens TITOLO
+        f.Close()
+        f = Apri(Of RalreNo.BasiCOD_Diritti)()
+        Assert.Equal(300, f.C1TrueDBGrid1.Splits(0).DisplayColumns(1).Width)
+        f.Zoom200.PerformClick()
+        f.Close()                                            ' at 200 % the layout is not saved
+        f = Apri(Of RalreNo.BasiCOD_Diritti)()
+        Assert.Equal(300, f.C1TrueDBGrid1.Splits(0).DisplayColumns(1).Width)
+    End Sub
+
+    <Fact>
+    Public Sub Qualita_azzera_le_tariffe_vuote_e_mostra_le_qualita_in_progetto()
+        Avvia()
+        Progetto.Esegui("INSERT INTO [2000_CODICI_QUALITA] (CODICE, QUALITA, OCCUPARE_INDENNITABASEEUROMQ) VALUES (?, ?, ?)", "1", "Seminativo", 2.5)
+        Progetto.Esegui("INSERT INTO [2000_CODICI_QUALITA] (CODICE, QUALITA) VALUES (?, ?)", "2", "Vigneto")
+        Progetto.Esegui("INSERT INTO [2000_CODICI_QUALITA] (CODICE, QUALITA) VALUES (?, ?)", "3", "Bosco")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (QUALITA) VALUES (?)", "1")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (QUALITA) VALUES (?)", "3")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (QUALITA) VALUES (?)", "3")
+        Dim f = Apri(Of RalreNo.BasiCOD_Qualita)()
+        f.ClearToolStripMenuItem.PerformClick()
+        Dim t = Progetto.Leggi("SELECT * FROM 2000_CODICI_QUALITA ORDER BY CODICE")
+        For Each Tariffa In {"OCCUPARE", "ASSERVIRE", "ESPROPRIARE", "IND_EXTRA1", "IND_EXTRA2", "IND_EXTRA3"}
+            Assert.Equal({If(Tariffa = "OCCUPARE", 2.5, 0), 0, 0}, t.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(Tariffa & "_INDENNITABASEEUROMQ"))).ToArray())
+        Next
+
+        f.ToolStripButton4.PerformClick()
+        Dim g = f.C1TrueDBGrid1
+        Assert.Equal({"1", "3"}, Enumerable.Range(0, g.Splits(0).Rows.Count).Select(Function(i) g(i, "CODICE").ToString()).OrderBy(Function(c) c).ToArray())
     End Sub
 
 End Class

@@ -80,7 +80,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 .Dock = DockStyle.Fill,
                 .AutoGenerateColumns = False,
                 .AllowUserToOrderColumns = False,
-                .AllowUserToAddRows = True,
+                .AllowUserToAddRows = False,
                 .AllowUserToDeleteRows = True,
                 .SelectionMode = DataGridViewSelectionMode.CellSelect,
                 .MultiSelect = False,
@@ -267,8 +267,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If bs IsNot Nothing AndAlso _bs IsNot bs Then AddHandler bs.ListChanged, AddressOf List_Changed
             _bs = bs
             If Not holdFields OrElse _columns.Count = 0 OrElse _columns.AutoMade Then _columns.FromList(bs)
-            BuildViewColumns()
             View.DataSource = bs
+            BuildViewColumns()
             ApplyFilter()
             RowHeight = _rowHeight
         End Sub
@@ -309,7 +309,9 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         ''' <summary>One view column per grid column, in the grid's order.</summary>
         Friend Sub BuildViewColumns()
-            Dim widths As New Dictionary(Of C1DataColumn, Integer)
+            ' The view binds its columns to the list when it is given the list, so it is given it again.
+            Dim src As Object = View.DataSource
+            View.DataSource = Nothing
             View.Columns.Clear()
             For Each c As C1DataColumn In _columns
                 Dim vc As New DataGridViewTextBoxColumn With {
@@ -322,6 +324,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 View.Columns.Add(vc)
                 c.ViewColumn = vc
             Next
+            View.DataSource = src
             BuildFilterBar()
         End Sub
 
@@ -985,7 +988,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
     End Class
 
     ''' <summary>Printing the rows shown: a page header, the column captions, the rows, and a page
-    ''' footer in which \p is the page number, previewed in a PrintPreviewDialog.</summary>
+    ''' footer in which \p is the page number, previewed in a window of page images.</summary>
     Public Class PrintInfo
         Public Enum MeasurementDeviceEnum
             Screen
@@ -1020,30 +1023,43 @@ Namespace Global.C1.Win.C1TrueDBGrid
         End Function
 
         ''' <summary>The document that prints the rows.</summary>
-        Public Function MakeDocument() As PrintDocument
-            Dim doc As New PrintDocument With {.DocumentName = If(PageHeader, "Grid")}
+        ''' <summary>The pages drawn as images (A4 at 100 dots per inch, one-inch margins, unless
+        ''' PageSettings gives another page): Mono's own print preview needs an installed printer.</summary>
+        Friend Function RenderPages() As List(Of Image)
+            Dim bounds As New Rectangle(0, 0, 827, 1169)
+            Dim margins As New Printing.Margins(100, 100, 100, 100)
             Try
-                If PageSettings IsNot Nothing Then doc.DefaultPageSettings = PageSettings
+                If PageSettings IsNot Nothing Then
+                    bounds = New Rectangle(0, 0, PageSettings.PaperSize.Width, PageSettings.PaperSize.Height)
+                    If PageSettings.Landscape Then bounds = New Rectangle(0, 0, bounds.Height, bounds.Width)
+                    margins = PageSettings.Margins
+                End If
             Catch
             End Try
-            AddHandler doc.BeginPrint, Sub(s, e)
-                                           _row = 0
-                                           _page = 0
-                                       End Sub
-            AddHandler doc.PrintPage, AddressOf PrintPage
-            Return doc
+            Dim marginBounds As New Rectangle(margins.Left, margins.Top, bounds.Width - margins.Left - margins.Right, bounds.Height - margins.Top - margins.Bottom)
+            Dim pages As New List(Of Image)
+            _row = 0
+            _page = 0
+            Do
+                Dim bmp As New Bitmap(bounds.Width, bounds.Height)
+                bmp.SetResolution(100, 100)
+                Dim more As Boolean
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    Dim e As New PrintPageEventArgs(g, marginBounds, bounds, Nothing)
+                    PrintPage(Me, e)
+                    more = e.HasMorePages
+                End Using
+                pages.Add(bmp)
+                If Not more Then Exit Do
+            Loop
+            Return pages
         End Function
 
+        ''' <summary>Shows the pages in a preview window placed and zoomed as PreviewInfo says.</summary>
         Public Sub PrintPreview()
-            Dim pi As PreviewInfo = _grid.PreviewInfo
-            Using dlg As New PrintPreviewDialog With {.Document = MakeDocument(), .Text = pi.Caption}
-                If pi.Size.Width > 0 AndAlso pi.Size.Height > 0 Then
-                    dlg.StartPosition = FormStartPosition.Manual
-                    dlg.Location = pi.Location
-                    dlg.Size = pi.Size
-                End If
-                If pi.ZoomFactor > 0 Then dlg.PrintPreviewControl.Zoom = pi.ZoomFactor / 100
-                dlg.ShowDialog(_grid.FindForm())
+            Using w As New PreviewWindow(RenderPages(), _grid.PreviewInfo)
+                w.ShowDialog(_grid.FindForm())
             End Using
         End Sub
 
@@ -1078,7 +1094,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 y += 2
             End If
             Dim rows As Integer = _grid.RowCount
-            While _row < rows AndAlso y + lineH <= bottom
+            While _row < rows AndAlso (y + lineH <= bottom OrElse y = m.Top)
                 y = DrawLine(g, _grid.RowTexts(_row), widths, scale, m.Left, y, bodyFont, lineH)
                 _row += 1
             End While
@@ -1096,6 +1112,40 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Next
             Return y + h
         End Function
+    End Class
+
+    ''' <summary>The print preview: the pages one under the other, scrolled.</summary>
+    Friend Class PreviewWindow
+        Inherits Form
+
+        Friend ReadOnly Pages As List(Of Image)
+
+        Friend Sub New(pages As List(Of Image), info As PreviewInfo)
+            Me.Pages = pages
+            Text = info.Caption & " - " & pages.Count & If(pages.Count = 1, " page", " pages")
+            If info.Size.Width > 0 AndAlso info.Size.Height > 0 Then
+                StartPosition = FormStartPosition.Manual
+                Location = info.Location
+                Size = info.Size
+            Else
+                Size = New Size(900, 800)
+            End If
+            Dim zoom As Double = If(info.ZoomFactor > 0, info.ZoomFactor / 100, 1)
+            Dim list As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False, .BackColor = SystemColors.AppWorkspace}
+            For Each p As Image In pages
+                list.Controls.Add(New PictureBox With {.Image = p, .SizeMode = PictureBoxSizeMode.Zoom, .Size = New Size(CInt(p.Width * zoom), CInt(p.Height * zoom)), .Margin = New Padding(10), .BorderStyle = BorderStyle.FixedSingle})
+            Next
+            Controls.Add(list)
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then
+                For Each p As Image In Pages
+                    p.Dispose()
+                Next
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
 End Namespace
