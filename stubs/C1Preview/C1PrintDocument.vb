@@ -384,7 +384,7 @@ Namespace Global.C1.C1Preview
         End Function
 
         Private Shared Function TextFormat(h As AlignHorzEnum, v As AlignVertEnum) As StringFormat
-            Dim sf As New StringFormat()
+            Dim sf As New StringFormat(StringFormatFlags.NoClip)
             sf.Alignment = CType(CInt(h), StringAlignment)
             sf.LineAlignment = CType(CInt(v), StringAlignment)
             Return sf
@@ -459,7 +459,7 @@ Namespace Global.C1.C1Preview
                     If kv.Key.Y = r AndAlso kv.Value.SpanRows = 1 AndAlso Not covered.Contains(kv.Key) Then
                         Dim cx As Integer = Math.Min(nc, kv.Key.X + kv.Value.SpanCols)
                         Dim tw As Single = Math.Max(1, x(cx) - x(kv.Key.X) - 2 * pad)
-                        h(r) = Math.Max(h(r), MeasureMm(kv.Value.Text, f, tw).Height + 2 * pad)
+                        h(r) = Math.Max(h(r), MeasureMm(kv.Value.Text, f, tw).Height + 2 * pad + 0.5F)
                     End If
                 Next
             Next

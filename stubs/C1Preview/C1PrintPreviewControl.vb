@@ -1,7 +1,7 @@
 ' Stand-in for ComponentOne's print preview control (C1.Win.C1Preview.C1PrintPreviewControl and
 ' what its designer sets), which no registry serves. Its pane draws the pages laid out by
 ' C1.C1Preview.C1PrintDocument.Reflow, one at a time, and the tool bar above it pages through
-' them. (WinForms' own PrintPreviewControl needs an installed printer under Mono.)
+' them and zooms. (WinForms' own PrintPreviewControl needs an installed printer under Mono.)
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -32,7 +32,7 @@ Namespace Global.C1.Win.C1Preview
 
     ''' <summary>The pane that shows the document: draws its page StartPage, scaled to fit.</summary>
     Public Class C1PreviewPane
-        Inherits Control
+        Inherits ScrollableControl
         Implements ISupportInitialize
 
         Public ReadOnly Property ExportOptions As New ExportOptions
@@ -40,6 +40,7 @@ Namespace Global.C1.Win.C1Preview
         Friend Event PagesChanged As EventHandler
         Private WithEvents Doc As Global.C1.C1Preview.C1PrintDocument
         Private Pagina As Integer
+        Private Ingrandimento As Single = 1
 
         Public Sub New()
             DoubleBuffered = True
@@ -79,21 +80,30 @@ Namespace Global.C1.Win.C1Preview
             StartPage = 0
         End Sub
 
+        ''' <summary>1 = the whole page fits the pane; larger values scroll.</summary>
+        Friend Property Zoom As Single
+            Get
+                Return Ingrandimento
+            End Get
+            Set(value As Single)
+                Ingrandimento = Math.Max(1, Math.Min(4, value))
+                AutoScrollMinSize = If(PageCount = 0 OrElse Ingrandimento = 1, Size.Empty, New Size(CInt(Width * Ingrandimento), CInt(Height * Ingrandimento)))
+                Invalidate()
+            End Set
+        End Property
+
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             If PageCount = 0 Then Return
             Dim p As Global.C1.C1Preview.C1Page = Doc.Pages(Pagina)
-            ' Pixels per mm, so that the page fits the pane with a 10 pixel border.
-            Dim k As Single = Math.Min((ClientSize.Width - 20) / p.Size.Width, (ClientSize.Height - 20) / p.Size.Height)
+            ' Pixels per mm, so that at zoom 1 the page fits the pane with a 10 pixel border.
+            Dim k As Single = Math.Min((Width - 20) / p.Size.Width, (Height - 20) / p.Size.Height) * Ingrandimento
             If k <= 0 Then Return
-            Using bmp As New Bitmap(CInt(p.Size.Width * k), CInt(p.Size.Height * k))
-                Using g As Graphics = Graphics.FromImage(bmp)
-                    g.Clear(Color.White)
-                    g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-                    p.Draw(g, k)
-                End Using
-                e.Graphics.DrawImage(bmp, (ClientSize.Width - bmp.Width) \ 2, (ClientSize.Height - bmp.Height) \ 2, bmp.Width, bmp.Height)
-            End Using
+            Dim w As Single = p.Size.Width * k, h As Single = p.Size.Height * k
+            e.Graphics.TranslateTransform(Math.Max(10, (ClientSize.Width - w) / 2) + AutoScrollPosition.X, Math.Max(10, (ClientSize.Height - h) / 2) + AutoScrollPosition.Y)
+            e.Graphics.FillRectangle(Brushes.White, 0, 0, w, h)
+            e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+            p.Draw(e.Graphics, k)
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -112,7 +122,7 @@ Namespace Global.C1.Win.C1Preview
         Public ReadOnly Property PreviewTextSearchPanel As New C1PreviewTextSearchPanel
         Public ReadOnly Property PreviewThumbnailView As New C1PreviewThumbnailView
         Private ReadOnly Bar As New ToolStrip
-        Private WithEvents Primo, Indietro, Avanti, Ultimo As ToolStripButton
+        Private WithEvents Primo, Indietro, Avanti, Ultimo, Piu, Meno As ToolStripButton
         Private ReadOnly Pagina As New ToolStripLabel
 
         Public Sub New()
@@ -120,7 +130,9 @@ Namespace Global.C1.Win.C1Preview
             Indietro = New ToolStripButton("<")
             Avanti = New ToolStripButton(">")
             Ultimo = New ToolStripButton(">|")
-            Bar.Items.AddRange(New ToolStripItem() {Primo, Indietro, Pagina, Avanti, Ultimo})
+            Piu = New ToolStripButton("+")
+            Meno = New ToolStripButton("-")
+            Bar.Items.AddRange(New ToolStripItem() {Primo, Indietro, Pagina, Avanti, Ultimo, New ToolStripSeparator, Meno, Piu})
             PreviewPane.Dock = DockStyle.Fill
             Controls.Add(PreviewPane)
             Controls.Add(Bar)
@@ -146,6 +158,14 @@ Namespace Global.C1.Win.C1Preview
 
         Private Sub Ultimo_Click(sender As Object, e As EventArgs) Handles Ultimo.Click
             PreviewPane.StartPage = PreviewPane.PageCount - 1
+        End Sub
+
+        Private Sub Piu_Click(sender As Object, e As EventArgs) Handles Piu.Click
+            PreviewPane.Zoom *= 1.5F
+        End Sub
+
+        Private Sub Meno_Click(sender As Object, e As EventArgs) Handles Meno.Click
+            PreviewPane.Zoom /= 1.5F
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
