@@ -61,8 +61,12 @@ Partial Class MDIParent1
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel3 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.C1StatusBar1 = New C1.Win.C1Ribbon.C1StatusBar()
+        Me.RibbonCheckBox1 = New C1.Win.C1Ribbon.RibbonCheckBox()
+        Me.RibbonCheckBox2 = New C1.Win.C1Ribbon.RibbonCheckBox()
         Me.MenuStrip1.SuspendLayout()
         Me.StatusStrip1.SuspendLayout()
+        CType(Me.C1StatusBar1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'MenuStrip1
@@ -270,11 +274,30 @@ Partial Class MDIParent1
         Me.ToolStripStatusLabel3.Name = "ToolStripStatusLabel3"
         Me.ToolStripStatusLabel3.Text = ""
         '
+        'C1StatusBar1
+        '
+        Me.C1StatusBar1.Location = New System.Drawing.Point(0, 724)
+        Me.C1StatusBar1.Name = "C1StatusBar1"
+        Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonCheckBox1)
+        Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonCheckBox2)
+        Me.C1StatusBar1.Size = New System.Drawing.Size(1024, 22)
+        '
+        'RibbonCheckBox1
+        '
+        Me.RibbonCheckBox1.Name = "RibbonCheckBox1"
+        Me.RibbonCheckBox1.Text = "Schede: una per ogni intestatario"
+        '
+        'RibbonCheckBox2
+        '
+        Me.RibbonCheckBox2.Name = "RibbonCheckBox2"
+        Me.RibbonCheckBox2.Text = "Schede: indennità extra"
+        '
         'MDIParent1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1024, 768)
+        Me.Controls.Add(Me.C1StatusBar1)
         Me.Controls.Add(Me.StatusStrip1)
         Me.Controls.Add(Me.MenuStrip1)
         Me.IsMdiContainer = True
@@ -286,6 +309,7 @@ Partial Class MDIParent1
         Me.MenuStrip1.PerformLayout()
         Me.StatusStrip1.ResumeLayout(False)
         Me.StatusStrip1.PerformLayout()
+        CType(Me.C1StatusBar1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -329,5 +353,8 @@ Partial Class MDIParent1
     Friend WithEvents Print_OrdinanzaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Print_IndennitaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Print_IndennitaIndirizziToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents C1StatusBar1 As C1.Win.C1Ribbon.C1StatusBar
+    Friend WithEvents RibbonCheckBox1 As C1.Win.C1Ribbon.RibbonCheckBox
+    Friend WithEvents RibbonCheckBox2 As C1.Win.C1Ribbon.RibbonCheckBox
 
 End Class

@@ -74,7 +74,7 @@ Partial Class Print_Indennita
         Me.Controls.Add(Me.C1PrintPreviewControl1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.Name = "Print_IndennitaIndirizzi"
+        Me.Name = "Print_Indennita"
         Me.Text = "Stampa - Schede Indennità"
         CType(Me.C1PrintDocument1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.C1PrintPreviewControl1.PreviewPane, System.ComponentModel.ISupportInitialize).EndInit()
