@@ -151,6 +151,7 @@ Namespace Global.C1.Win.C1Ribbon
             End Get
             Set(value As String)
                 CheckBox.Text = value
+                CheckBox.Size = CheckBox.PreferredSize ' Mono's AutoSize keeps a hosted check box at its box's width
             End Set
         End Property
     End Class
