@@ -112,6 +112,7 @@ Public Class BasiCODTests
         f.SaveDBbutton.PerformClick()
         Assert.Equal("NP=Nuda proprieta',PR=Proprietà,US=Usufrutto", Diritti())
         Assert.False(f.SaveDBbutton.Enabled)
+        Assert.Equal({"Proprietà", "Usufrutto", "Nuda proprieta'"}, g.View.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).FormattedValue).ToArray())
 
         g.Row = 2
         Scrivi(g, 2, 1, "Nuda proprietà")                ' the row added above, edited again

@@ -303,8 +303,32 @@ Namespace Global.C1.Win.C1TrueDBGrid
             ElseIf e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _bs.Count - 1 AndAlso
                    TypeOf _bs(e.NewIndex) Is DataRowView AndAlso CType(_bs(e.NewIndex), DataRowView).IsNew Then
                 ' A row added through the list (the navigator's Add) becomes the current row.
-                If _bs.Position <> e.NewIndex AndAlso e.NewIndex < View.Rows.Count Then View.CurrentCell = View(Math.Max(0, Col), e.NewIndex)
+                Resync(e.NewIndex)
+            ElseIf e.ListChangedType = ListChangedType.ItemAdded OrElse e.ListChangedType = ListChangedType.ItemDeleted OrElse
+                   e.ListChangedType = ListChangedType.ItemMoved OrElse e.ListChangedType = ListChangedType.Reset Then
+                Resync(-1)
             End If
+        End Sub
+
+        Private _resyncing As Boolean
+
+        ''' <summary>Mono's DataGridView does not follow rows added or removed in its list (it shows
+        ''' rows twice or in the wrong place), so it is given the list again, on the same row.</summary>
+        Private Sub Resync(row As Integer)
+            If _resyncing OrElse View.DataSource Is Nothing Then Exit Sub
+            _resyncing = True
+            Try
+                Dim pos As Integer = If(row >= 0, row, _bs.Position)
+                Dim c As Integer = Col
+                View.DataSource = Nothing
+                View.DataSource = _bs
+                For Each r As DataGridViewRow In View.Rows
+                    r.Height = _rowHeight
+                Next
+                If pos >= 0 AndAlso pos < View.Rows.Count AndAlso c >= 0 AndAlso c < View.Columns.Count Then View.CurrentCell = View(c, pos)
+            Finally
+                _resyncing = False
+            End Try
         End Sub
 
         ''' <summary>One view column per grid column, in the grid's order.</summary>
