@@ -67,6 +67,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Private _rowHeight As Integer = 17
         Private _filterBusy As Boolean
         Private _rowDirty As Boolean
+        Private _filterBar As Boolean
 
         Public Event BeforeColUpdate As BeforeColUpdateEventHandler
         Public Event AfterColUpdate As ColEventHandler
@@ -86,7 +87,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 .MultiSelect = False,
                 .RowHeadersWidth = 20,
                 .EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2}
-            View.RowTemplate.Height = _rowHeight
+            View.RowTemplate.Height = ShownRowHeight()
             FilterPanel = New Panel With {.Dock = DockStyle.Top, .Height = 22, .Visible = False}
             Controls.Add(View)
             Controls.Add(FilterPanel)
@@ -147,9 +148,10 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Public Property FilterBar As Boolean
             Get
-                Return FilterPanel.Visible
+                Return _filterBar
             End Get
             Set(value As Boolean)
+                _filterBar = value
                 FilterPanel.Visible = value
                 LayoutFilterBar()
             End Set
@@ -188,12 +190,18 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End Get
             Set(value As Integer)
                 _rowHeight = Math.Max(3, value)
-                View.RowTemplate.Height = _rowHeight
+                View.RowTemplate.Height = ShownRowHeight()
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = _rowHeight
+                    r.Height = ShownRowHeight()
                 Next
             End Set
         End Property
+
+        ''' <summary>Mono's DataGridView leaves a cell blank when its text is taller than the row,
+        ''' so rows are at least as tall as their font needs.</summary>
+        Private Function ShownRowHeight() As Integer
+            Return Math.Max(_rowHeight, If(View.DefaultCellStyle.Font, View.Font).Height + 5)
+        End Function
 
         Public Property RecordSelectorWidth As Integer
             Get
@@ -218,6 +226,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
             View.ColumnHeadersDefaultCellStyle.Font = f
             FilterPanel.Font = f
             FilterPanel.Height = f.Height + 8
+            RowHeight = _rowHeight
             LayoutFilterBar()
         End Sub
 #End Region
@@ -323,7 +332,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 View.DataSource = Nothing
                 View.DataSource = _bs
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = _rowHeight
+                    r.Height = ShownRowHeight()
                 Next
                 If pos >= 0 AndAlso pos < View.Rows.Count AndAlso c >= 0 AndAlso c < View.Columns.Count Then View.CurrentCell = View(c, pos)
             Finally
@@ -606,7 +615,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub LayoutFilterBar() Handles View.ColumnWidthChanged, View.Scroll, View.SizeChanged, View.RowHeadersWidthChanged
-            If Not FilterPanel.Visible Then Exit Sub
+            If Not _filterBar Then Exit Sub
             Dim x As Integer = View.RowHeadersWidth - View.HorizontalScrollingOffset
             For Each c As C1DataColumn In _columns
                 If c.FilterBox Is Nothing OrElse c.ViewColumn Is Nothing Then Continue For
