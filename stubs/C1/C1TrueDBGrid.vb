@@ -55,7 +55,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Inherits UserControl
         Implements ISupportInitialize
 
-        Friend WithEvents View As DataGridView
+        Friend WithEvents View As GridView
         Private ReadOnly FilterPanel As Panel
         Private _bs As BindingSource
         Private _source As Object
@@ -77,7 +77,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Public Sub New()
             _columns = New C1DataColumnCollection(Me)
             _splits = New SplitCollection(Me)
-            View = New DataGridView With {
+            View = New GridView With {
                 .Dock = DockStyle.Fill,
                 .AutoGenerateColumns = False,
                 .AllowUserToOrderColumns = False,
@@ -315,11 +315,24 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Resync(e.NewIndex)
             ElseIf e.ListChangedType = ListChangedType.ItemAdded OrElse e.ListChangedType = ListChangedType.ItemDeleted OrElse
                    e.ListChangedType = ListChangedType.ItemMoved OrElse e.ListChangedType = ListChangedType.Reset Then
-                Resync(-1)
+                If View.Busy > 0 AndAlso View.IsHandleCreated Then
+                    ' The view itself changed the list (Esc on a new row): it is given the list
+                    ' again once it has finished.
+                    If Not _resyncPending Then
+                        _resyncPending = True
+                        View.BeginInvoke(New MethodInvoker(Sub()
+                                                               _resyncPending = False
+                                                               Resync(-1)
+                                                           End Sub))
+                    End If
+                Else
+                    Resync(-1)
+                End If
             End If
         End Sub
 
         Private _resyncing As Boolean
+        Private _resyncPending As Boolean
 
         ''' <summary>Mono's DataGridView does not follow rows added or removed in its list (it shows
         ''' rows twice or in the wrong place), so it is given the list again, on the same row.</summary>
@@ -1179,6 +1192,40 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End If
             MyBase.Dispose(disposing)
         End Sub
+    End Class
+
+    ''' <summary>The grid's DataGridView; Busy counts the messages and keys it is handling.</summary>
+    Friend Class GridView
+        Inherits DataGridView
+
+        Friend Busy As Integer
+
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            Busy += 1
+            Try
+                MyBase.WndProc(m)
+            Finally
+                Busy -= 1
+            End Try
+        End Sub
+
+        Public Overrides Function PreProcessMessage(ByRef msg As Message) As Boolean
+            Busy += 1
+            Try
+                Return MyBase.PreProcessMessage(msg)
+            Finally
+                Busy -= 1
+            End Try
+        End Function
+
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            Busy += 1
+            Try
+                Return MyBase.ProcessDialogKey(keyData)
+            Finally
+                Busy -= 1
+            End Try
+        End Function
     End Class
 
 End Namespace
