@@ -17,7 +17,7 @@ Partial Public Class Print_Ordinanza
     ''' </summary>
     Private BGA_Zoom_recSelWidth As Integer
     Private BGA_Zoom_fontSize As Single
-    Private BGA_Zoom_colWidths As ArrayList
+    Private BGA_Zoom_colWidths As New ArrayList()
 
     Public Sub Load_DataBASE(ByVal QRY_STRING As String)
         Try
@@ -429,7 +429,7 @@ Partial Public Class Print_Ordinanza
         End Try
     End Sub 'ToolStripButton1_Click
 
-    Private Sub C1TrueDBGrid1_BeforeColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs)
+    Private Sub C1TrueDBGrid1_BeforeColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs) Handles C1TrueDBGrid1.BeforeColUpdate
         Try
             SaveDBbutton.Enabled = True
         Catch ex As Exception
@@ -441,10 +441,10 @@ Partial Public Class Print_Ordinanza
         End Try
     End Sub 'C1TrueDBGrid1_BeforeColUpdate
 
-    Private Sub C1TrueDBGrid1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub C1TrueDBGrid1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C1TrueDBGrid1.Click
     End Sub 'C1TrueDBGrid1_Click
 
-    Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles C1TrueDBGrid1.KeyDown
         Try
             ' Alt is excluded from both the F3 and the F4 check, so Alt+F4 still closes the window
             ' instead of starting the all-fields search below.
@@ -540,7 +540,7 @@ Partial Public Class Print_Ordinanza
         End Try
     End Sub 'C1TrueDBGrid1_KeyDown
 
-    Private Sub C1TrueDBGrid1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub C1TrueDBGrid1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles C1TrueDBGrid1.KeyUp
         Try
             ' This is handled on KeyUp because by then the grid has already moved its current
             ' cell, so the labels and the button show the new position.
@@ -556,7 +556,7 @@ Partial Public Class Print_Ordinanza
         End Try
     End Sub
 
-    Private Sub C1TrueDBGrid1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub C1TrueDBGrid1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles C1TrueDBGrid1.MouseClick
         Try
             Aggiorna_Dati_Griglia()
         Catch ex As Exception

@@ -231,4 +231,157 @@ Partial Public Class Print_Ordinanza
             Clipboard.SetText(errmsg)
         End Try
     End Sub
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Try
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+
+            ' Aggiorna Tabelle
+            Application.DoEvents()
+
+            Aggiorna_Tabelle_Stampa()
+
+            Load_DataBASE("SELECT * FROM PRINT_DATI_ORDINANZA ")
+            Aggiorna_Dati_Griglia()
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & (New StackFrame).GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+    End Sub
+
+    Private Sub DeleteAllDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteAllDataToolStripMenuItem.Click
+        Try
+            Dim result As DialogResult = MessageBox.Show("Do you want to delete all data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+            If result = Windows.Forms.DialogResult.Yes Then
+                Application.DoEvents()
+                Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+
+                Dim DB_strConn As New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+                DB_strConn.Open()
+                Dim MDB_cmd As New OleDb.OleDbCommand("DELETE * FROM PRINT_DATI_ORDINANZA ", DB_strConn)
+                MDB_cmd.ExecuteNonQuery()
+                DB_strConn.Close()
+
+                Load_DataBASE("SELECT * FROM PRINT_DATI_ORDINANZA ")
+                Aggiorna_Dati_Griglia()
+
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                MsgBox("All data deleted ... ", MsgBoxStyle.Information, "Zaldenix Info")
+            End If
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & (New StackFrame).GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+    End Sub
+
+    'Inserisce nella tabella di stampa i dati di convocazione delle particelle
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+        Try
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+            Update_DataBASE()
+
+            Dim DB_strConn As New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            DB_strConn.Open()
+            Dim MDB_cmd As New OleDb.OleDbCommand("UPDATE PRINT_DATI_ORDINANZA INNER JOIN ZALDENIX_DATI_PARTICELLE ON PRINT_DATI_ORDINANZA.IDENTIFICATIVO_IMMOBILE = ZALDENIX_DATI_PARTICELLE.IDENTIFICATIVO_IMMOBILE SET PRINT_DATI_ORDINANZA.DATA_CONVOCAZIONE = ZALDENIX_DATI_PARTICELLE.DATA_CONVOCAZIONE, PRINT_DATI_ORDINANZA.ORA_CONVOCAZIONE = ZALDENIX_DATI_PARTICELLE.ORA_CONVOCAZIONE, PRINT_DATI_ORDINANZA.TECNICO_CONVOCAZIONE = ZALDENIX_DATI_PARTICELLE.TECNICO_CONVOCAZIONE", DB_strConn)
+            MDB_cmd.ExecuteNonQuery()
+            DB_strConn.Close()
+
+            Load_DataBASE("SELECT * FROM PRINT_DATI_ORDINANZA ")
+            Aggiorna_Dati_Griglia()
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & (New StackFrame).GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Decreto_WORD(True)
+    End Sub
+
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+        Decreto_WORD(False)
+    End Sub
+
+    ''' <summary>
+    ''' Scrive il decreto in WORD dalle righe della griglia per il tipo di indennità scelto
+    ''' (RadioButton1-6): completo, con tutti i dati di ogni particella, o compatto, una riga per
+    ''' particella; con CheckBox1 anche le indennità parziali. Il file va nella cartella di progetto.
+    ''' </summary>
+    Private Sub Decreto_WORD(ByVal Completo As Boolean)
+        Try
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+            Update_DataBASE()
+
+            Dim Tipi() As RadioButton = {RadioButton1, RadioButton2, RadioButton3, RadioButton4, RadioButton5, RadioButton6}
+            Dim Gruppi() As String = {"OCCUPARE_", "ASSERVIRE_", "ESPROPRIARE_", "IND_EXTRA1_", "IND_EXTRA2_", "IND_EXTRA3_"}
+            Dim n As Integer = Array.FindIndex(Tipi, Function(r) r.Checked)
+            If n < 0 Then
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                MsgBox("Selezionare il tipo di indennità ...", MsgBoxStyle.Information, "Zaldenix Info")
+                Exit Sub
+            End If
+            Dim G As String = Gruppi(n)
+
+            Dim WordApp As Object = CreateObject("Word.Application")
+            Dim Documento As Object = WordApp.Documents.Add()
+            Dim Testo As Object = WordApp.Selection
+            Testo.TypeText("DECRETO DI " & UCase(Tipi(n).Text) & " - " & My.Settings.ProjectNAME)
+            Testo.TypeParagraph()
+            Testo.TypeParagraph()
+
+            Dim Totale As Double = 0
+            For Each Riga As DataRow In BGA_dataset.Tables("PRINT_DATI_ORDINANZA").Rows
+                Dim Particella As String = "Comune: " & Riga("COMUNE").ToString & " Sez.: " & Riga("SEZIONE").ToString & " Fg.: " & Riga("FOGLIO").ToString & " Pc.: " & Riga("NUMERO").ToString
+                Dim Parziali As String = "Indennità: € " & Riga(G & "INDENNITA").ToString & " - Maggiorazioni: " & Riga(G & "MAGGIORAZIONIPERC").ToString & " %"
+                Totale += Val(Riga(G & "TOTINDENNITA").ToString)
+                If Completo Then
+                    Testo.TypeText("Ditta n. " & Riga("ID_DITTA").ToString & " - Prog. " & Riga("PROGRESSIVO_PROGETTO").ToString)
+                    Testo.TypeParagraph()
+                    Testo.TypeText(Particella)
+                    Testo.TypeParagraph()
+                    Testo.TypeText("Qualità: " & Riga("QUALITA_DESCRIZIONE").ToString & " Classe: " & Riga("CLASSE").ToString & " - Sup. catastale: ha " & Riga("SUP_ETTARI").ToString & " a " & Riga("SUP_ARE").ToString & " ca " & Riga("SUP_CENTIARE").ToString)
+                    Testo.TypeParagraph()
+                    Testo.TypeText(Tipi(n).Text & ": mq " & Riga(G & "SUPERFICIE").ToString & " - €/mq " & Riga(G & "INDENNITAEUROMQ").ToString)
+                    Testo.TypeParagraph()
+                    If CheckBox1.Checked Then
+                        Testo.TypeText(Parziali)
+                        Testo.TypeParagraph()
+                    End If
+                    Testo.TypeText("Indennità totale: € " & Riga(G & "TOTINDENNITA").ToString)
+                    Testo.TypeParagraph()
+                    Testo.TypeParagraph()
+                Else
+                    Testo.TypeText("Ditta n. " & Riga("ID_DITTA").ToString & " - " & Particella & " - mq " & Riga(G & "SUPERFICIE").ToString & If(CheckBox1.Checked, " - " & Parziali, "") & " - Totale: € " & Riga(G & "TOTINDENNITA").ToString)
+                    Testo.TypeParagraph()
+                End If
+            Next
+            Testo.TypeParagraph()
+            Testo.TypeText("Totale indennità: € " & Totale.ToString("0.00"))
+            Testo.TypeParagraph()
+
+            Dim NomeFile As String = My.Settings.ProjectNAME_FOLDER & "\" & My.Settings.ProjectNAME & " - Decreto " & If(Completo, "completo", "compatto") & " (" & Tipi(n).Text & ").docx"
+            Documento.SaveAs(NomeFile)
+            Documento.Close()
+            WordApp.Quit()
+
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            MsgBox("Decreto creato: " & NomeFile, MsgBoxStyle.Information, "Zaldenix Info")
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim errmsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & (New StackFrame).GetMethod.Name & ")"
+            MsgBox(errmsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(errmsg)
+        End Try
+    End Sub
 End Class
