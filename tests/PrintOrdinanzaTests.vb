@@ -1,0 +1,71 @@
+Imports System.IO
+
+''' <summary>Print_Ordinanza: the decree table and the decree written through the Word stand-in.</summary>
+Public Class PrintOrdinanzaTests
+
+    ' Two listed parcels, the first with two owners of one group, the second with one owner.
+    Private Function Apri_Con_Dati() As RalreNo.Print_Ordinanza
+        Progetto.Nuovo()
+        Progetto.Esegui("INSERT INTO [2000_CODICI_COMUNI] (CODICE, COMUNE) VALUES ('H501', 'ROMA')")
+        For Each p In {New Object() {1, "10", "100", 1001, 250.0, 5.0}, New Object() {2, "11", "7", 1002, 80.0, 2.5}}
+            Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES (?, 'H501', '', ?, ?)", p(0), p(1), p(2))
+            Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, IDENTIFICATIVO_IMMOBILE, ESPROPRIARE_SUPERFICIE, ESPROPRIARE_INDENNITAEUROMQ, ESPROPRIARE_INDENNITA, ESPROPRIARE_TOTINDENNITA, DATA_CONVOCAZIONE, TECNICO_CONVOCAZIONE) VALUES ('H501', '', ?, ?, ?, ?, ?, ?, ?, '20/01/2027', 'Verdi')", p(1), p(2), p(3), p(4), p(5), p(4) * p(5), p(4) * p(5))
+        Next
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (IDENTIFICATIVO_IMMOBILE, COGNOME_RAGIONESOCIALE, ID_DITTA) VALUES (1001, 'ROSSI', '7'), (1001, 'BIANCHI', '7'), (1002, 'NERI', '8')")
+        Dim Finestra = RalreNo.My.Forms.Print_Ordinanza
+        RalreNo.My.Forms.MDIParent1.Show()
+        RalreNo.My.Forms.MDIParent1.Print_OrdinanzaToolStripMenuItem.PerformClick()
+        Return Finestra
+    End Function
+
+    <Fact>
+    Public Sub Apertura_e_Crea_tabella_dati_una_riga_per_particella()
+        Dim Finestra = Apri_Con_Dati()
+        Assert.True(Finestra.Visible)
+        Assert.Equal("Superficie da espropriare", RalreNo.My.Settings.Print_Schede_Titolo3)
+
+        Finestra.Button1.PerformClick()
+        Dim Righe = Progetto.Leggi("SELECT * FROM PRINT_DATI_ORDINANZA ORDER BY NUMERO")
+        Assert.Equal(2, Righe.Rows.Count)
+        Assert.Equal("7", Righe.Rows(0)("ID_DITTA").ToString)
+        Assert.Equal(1250.0, CDbl(Righe.Rows(0)("ESPROPRIARE_TOTINDENNITA")))
+        Assert.Equal(0.0, CDbl(Righe.Rows(1)("OCCUPARE_INDENNITA")))
+        Assert.Equal(2, Finestra.C1TrueDBGrid1.Splits(0).Rows.Count)
+
+        ' Inser. dati di convoc.: each row gets its parcel's convocation
+        Finestra.Button4.PerformClick()
+        Assert.Equal("Verdi", Progetto.Leggi("SELECT * FROM PRINT_DATI_ORDINANZA").Rows(1)("TECNICO_CONVOCAZIONE"))
+
+        Dialoghi.Avvia(DialogResult.Yes)
+        Finestra.DeleteAllDataToolStripMenuItem.PerformClick()
+        Assert.Equal(0, Progetto.Leggi("SELECT * FROM PRINT_DATI_ORDINANZA").Rows.Count)
+        Assert.Contains("All data deleted ... ", Dialoghi.Testi)
+        Finestra.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Decreto_WORD_completo_e_compatto_per_il_tipo_scelto()
+        Dim Finestra = Apri_Con_Dati()
+        Finestra.Button1.PerformClick()
+        Finestra.RadioButton3.Checked = True
+        Finestra.CheckBox1.Checked = False
+        Dialoghi.Avvia(DialogResult.OK)
+
+        Finestra.Button2.PerformClick()
+        Dim Completo = File.ReadAllText(Path.Combine(RalreNo.My.Settings.ProjectNAME_FOLDER, "Prova - Decreto completo (Espropriazione).docx"))
+        Assert.Contains("DECRETO DI ESPROPRIAZIONE", Completo)
+        Assert.Contains("Fg.: 10 Pc.: 100", Completo)
+        Assert.Contains("Indennità totale: € 1250", Completo)
+        Assert.DoesNotContain("Maggiorazioni", Completo)
+        Assert.Contains("Totale indennità: € 1450.00", Completo.Replace(",", "."))
+
+        Finestra.CheckBox1.Checked = True
+        Finestra.Button3.PerformClick()
+        Dim Compatto = File.ReadAllLines(Path.Combine(RalreNo.My.Settings.ProjectNAME_FOLDER, "Prova - Decreto compatto (Espropriazione).docx"))
+        Dim Particelle = Compatto.Where(Function(l) l.StartsWith("Ditta n.")).ToList()
+        Assert.Equal(2, Particelle.Count)
+        Assert.Contains("Maggiorazioni", Particelle(0))
+        Finestra.Close()
+    End Sub
+
+End Class
