@@ -6,7 +6,7 @@ Public Class LoginTests
 
     <Fact>
     Public Sub Login_behind_EULA_opens_the_main_window()
-        RalreNo.My.Settings.User_MYDOCUMENT_APPDATA_FOLDER = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData")
+        RalreNo.My.MyApplication.Cartelle_Predefinite()
         File.Delete(Accettazione.Replace("\", "/"))
         Dim f As New RalreNo.Login
         f.Show()

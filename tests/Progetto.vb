@@ -11,7 +11,7 @@ Public Module Progetto
     Public Function Nuovo(Optional Nome As String = "Prova") As String
         Dim Cartella = Path.Combine(Path.GetTempPath(), "RalreNo-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Cartella)
-        RalreNo.My.Settings.User_MYDOCUMENT_APPDATA_FOLDER = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData")
+        RalreNo.My.MyApplication.Cartelle_Predefinite()
         Using Finestra As New RalreNo.MDIParent1
             Finestra.Crea_Progetto(Path.Combine(Cartella, Nome & ".zaldenix"), "C-01", "Progetto di prova")
             Finestra.Apri_Progetto(Path.Combine(Cartella, Nome & ".zaldenix"))

@@ -2,10 +2,14 @@ Namespace My
 
     Partial Friend Class MyApplication
 
+        Private Sub MyApplication_Startup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
+            Cartelle_Predefinite()
+        End Sub
+
         'First start: each empty folder setting points at a folder that exists
         '(the EULA, grid layouts and report definitions ship in AppData beside the program).
-        Private Sub MyApplication_Startup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
-            Dim AppData As String = System.IO.Path.Combine(Windows.Forms.Application.StartupPath, "AppData")
+        Friend Shared Sub Cartelle_Predefinite()
+            Dim AppData As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData")
             Dim Documenti As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
             If My.Settings.User_MYDOCUMENT_APPDATA_FOLDER = "" Then My.Settings.User_MYDOCUMENT_APPDATA_FOLDER = AppData
             If My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER = "" Then My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER = System.IO.Path.Combine(AppData, "XMLGRID")
