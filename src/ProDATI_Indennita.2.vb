@@ -238,13 +238,10 @@ Partial Public Class ProDATI_Indennita
             QRY = "SELECT * FROM ZALDENIX_DATI_PROPRIETARI WHERE IDENTIFICATIVO_IMMOBILE LIKE '" & C1TrueDBGrid2.Columns("IDENTIFICATIVO_IMMOBILE").Value.ToString().Replace("'", "''") & "' ORDER BY COGNOME_RAGIONESOCIALE, NOME "
             Load_DataBASE_PROPRIETARI(QRY)
             If (CheckBox1.Checked) Then
-                ' Addresses are reloaded only when CheckBox1 is ticked and the current owner, the
-                ' first by surname and name, has a fiscal code; otherwise C1TrueDBGrid4 keeps what
-                ' it showed before.
-                If (Not String.IsNullOrEmpty(C1TrueDBGrid3.Columns("CODICE_FISCALE").Value.ToString())) Then
-                    QRY = "SELECT * FROM ZALDENIX_DATI_INDIRIZZI WHERE CODICE_FISCALE LIKE '" & C1TrueDBGrid3.Columns("CODICE_FISCALE").Value.ToString().Replace("'", "''") & "'"
-                    Load_DataBASE_INDIRIZZI(QRY)
-                End If
+                ' Addresses are reloaded only when CheckBox1 is ticked, for the current owner, the
+                ' first by surname and name; an owner without a fiscal code shows none.
+                QRY = "SELECT * FROM ZALDENIX_DATI_INDIRIZZI WHERE CODICE_FISCALE LIKE '" & C1TrueDBGrid3.Columns("CODICE_FISCALE").Value.ToString().Replace("'", "''") & "'"
+                Load_DataBASE_INDIRIZZI(QRY)
             End If
             '-------------------------------------------------------------------------------------------------------------------------------------------
             Aggiorna_Dati_Griglia()
@@ -269,10 +266,8 @@ Partial Public Class ProDATI_Indennita
             '-------------------------------------------------------------------------------------------------------------------------------------------
             Dim QRY As String
             '-------------------------------------------------------------------------------------------------------------------------------------------
-            If (Not String.IsNullOrEmpty(C1TrueDBGrid3.Columns("CODICE_FISCALE").Value.ToString())) Then
-                QRY = "SELECT * FROM ZALDENIX_DATI_INDIRIZZI WHERE CODICE_FISCALE LIKE '" & C1TrueDBGrid3.Columns("CODICE_FISCALE").Value.ToString().Replace("'", "''") & "'"
-                Load_DataBASE_INDIRIZZI(QRY)
-            End If
+            QRY = "SELECT * FROM ZALDENIX_DATI_INDIRIZZI WHERE CODICE_FISCALE LIKE '" & C1TrueDBGrid3.Columns("CODICE_FISCALE").Value.ToString().Replace("'", "''") & "'"
+            Load_DataBASE_INDIRIZZI(QRY)
             '-------------------------------------------------------------------------------------------------------------------------------------------
             Aggiorna_Dati_Griglia()
             '-------------------------------------------------------------------------------------------------------------------------------------------

@@ -543,8 +543,6 @@ Partial Public Class ProDATI_Indennita
             olecmd.ExecuteNonQuery()
             oleconn.Close()
 
-            Aggiorna_Particelle_Intestati_Indirizzi()
-
             ' The address list is reloaded so the new row appears.
             Aggiorna_Indirizzi()
 
