@@ -225,9 +225,8 @@ Partial Public Class ProDATI_Indennita
                 conn.Open()
 
                 Dim cmd As New OleDbCommand(sql, conn)
-                ' The date is sent as text, in the current culture's format, including the time of
-                ' day.
-                cmd.Parameters.AddWithValue("?", inputVal.ToString)
+                ' The date is sent as text, as dd/MM/yyyy like the other dates of the project.
+                cmd.Parameters.AddWithValue("?", inputVal.ToString("dd/MM/yyyy"))
 
                 'execute the SQL command
                 cmd.ExecuteNonQuery()
