@@ -526,38 +526,40 @@ Partial Class ProDATI_Indennita
         Me.C1SplitterPanel6.Controls.Add(Me.C1SplitContainer4)
         Me.C1SplitterPanel6.Controls.Add(Me.C1SplitContainer2)
         Me.C1SplitterPanel6.Height = 585
-        Me.C1SplitterPanel6.Location = New System.Drawing.Point(0, 21)
+        Me.C1SplitterPanel6.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel6.Name = "C1SplitterPanel6"
-        Me.C1SplitterPanel6.Size = New System.Drawing.Size(1200, 564)
+        Me.C1SplitterPanel6.Size = New System.Drawing.Size(1200, 585)
         Me.C1SplitterPanel6.TabIndex = 0
         Me.C1SplitterPanel6.Text = "Lista ppcc di progetto - Intestati"
         '
         'C1SplitContainer3
         '
         Me.C1SplitContainer3.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.C1SplitContainer3.Location = New System.Drawing.Point(420, 135)
+        Me.C1SplitContainer3.Location = New System.Drawing.Point(420, 161)
         Me.C1SplitContainer3.Name = "C1SplitContainer3"
         Me.C1SplitContainer3.Panels.Add(Me.C1SplitterPanel3)
         Me.C1SplitContainer3.Panels.Add(Me.C1SplitterPanel4)
-        Me.C1SplitContainer3.Size = New System.Drawing.Size(780, 429)
+        Me.C1SplitContainer3.Size = New System.Drawing.Size(780, 424)
         Me.C1SplitContainer3.TabIndex = 2
         '
         'C1SplitterPanel3
         '
         Me.C1SplitterPanel3.Controls.Add(Me.C1TrueDBGrid3)
-        Me.C1SplitterPanel3.Height = 343
-        Me.C1SplitterPanel3.Location = New System.Drawing.Point(0, 21)
+        Me.C1SplitterPanel3.Height = 339
+        Me.C1SplitterPanel3.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel3.Name = "C1SplitterPanel3"
-        Me.C1SplitterPanel3.Size = New System.Drawing.Size(780, 322)
+        Me.C1SplitterPanel3.Size = New System.Drawing.Size(780, 339)
         Me.C1SplitterPanel3.TabIndex = 0
         Me.C1SplitterPanel3.Text = "Intestati"
         '
         'C1TrueDBGrid3
         '
+        Me.C1TrueDBGrid3.AllowAddNew = False
+        Me.C1TrueDBGrid3.AllowDelete = False
         Me.C1TrueDBGrid3.AlternatingRows = True
         Me.C1TrueDBGrid3.BackColor = System.Drawing.SystemColors.ControlDark
         Me.C1TrueDBGrid3.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.C1TrueDBGrid3.Location = New System.Drawing.Point(0, 0)
+        Me.C1TrueDBGrid3.Location = New System.Drawing.Point(0, 21)
         Me.C1TrueDBGrid3.MarqueeStyle = C1.Win.C1TrueDBGrid.MarqueeEnum.HighlightRowRaiseCell
         Me.C1TrueDBGrid3.Name = "C1TrueDBGrid3"
         Me.C1TrueDBGrid3.PreviewInfo.Caption = "PrintPreview"
@@ -565,25 +567,27 @@ Partial Class ProDATI_Indennita
         Me.C1TrueDBGrid3.PreviewInfo.Size = New System.Drawing.Size(0, 0)
         Me.C1TrueDBGrid3.PreviewInfo.ZoomFactor = 75.0R
         Me.C1TrueDBGrid3.RowHeight = 17
-        Me.C1TrueDBGrid3.Size = New System.Drawing.Size(780, 322)
+        Me.C1TrueDBGrid3.Size = New System.Drawing.Size(780, 318)
         Me.C1TrueDBGrid3.TabIndex = 0
         '
         'C1SplitterPanel4
         '
         Me.C1SplitterPanel4.Controls.Add(Me.C1TrueDBGrid4)
-        Me.C1SplitterPanel4.Height = 82
-        Me.C1SplitterPanel4.Location = New System.Drawing.Point(0, 368)
+        Me.C1SplitterPanel4.Height = 81
+        Me.C1SplitterPanel4.Location = New System.Drawing.Point(0, 343)
         Me.C1SplitterPanel4.Name = "C1SplitterPanel4"
-        Me.C1SplitterPanel4.Size = New System.Drawing.Size(780, 61)
+        Me.C1SplitterPanel4.Size = New System.Drawing.Size(780, 81)
         Me.C1SplitterPanel4.TabIndex = 1
         Me.C1SplitterPanel4.Text = "Indirizzi intestato"
         '
         'C1TrueDBGrid4
         '
+        Me.C1TrueDBGrid4.AllowAddNew = False
+        Me.C1TrueDBGrid4.AllowDelete = False
         Me.C1TrueDBGrid4.AlternatingRows = True
         Me.C1TrueDBGrid4.BackColor = System.Drawing.SystemColors.ControlDark
         Me.C1TrueDBGrid4.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.C1TrueDBGrid4.Location = New System.Drawing.Point(0, 0)
+        Me.C1TrueDBGrid4.Location = New System.Drawing.Point(0, 21)
         Me.C1TrueDBGrid4.MarqueeStyle = C1.Win.C1TrueDBGrid.MarqueeEnum.HighlightRowRaiseCell
         Me.C1TrueDBGrid4.Name = "C1TrueDBGrid4"
         Me.C1TrueDBGrid4.PreviewInfo.Caption = "PrintPreview"
@@ -591,16 +595,16 @@ Partial Class ProDATI_Indennita
         Me.C1TrueDBGrid4.PreviewInfo.Size = New System.Drawing.Size(0, 0)
         Me.C1TrueDBGrid4.PreviewInfo.ZoomFactor = 75.0R
         Me.C1TrueDBGrid4.RowHeight = 17
-        Me.C1TrueDBGrid4.Size = New System.Drawing.Size(780, 61)
+        Me.C1TrueDBGrid4.Size = New System.Drawing.Size(780, 60)
         Me.C1TrueDBGrid4.TabIndex = 0
         '
         'C1SplitContainer4
         '
         Me.C1SplitContainer4.Dock = System.Windows.Forms.DockStyle.Top
-        Me.C1SplitContainer4.Location = New System.Drawing.Point(420, 0)
+        Me.C1SplitContainer4.Location = New System.Drawing.Point(420, 21)
         Me.C1SplitContainer4.Name = "C1SplitContainer4"
         Me.C1SplitContainer4.Panels.Add(Me.C1SplitterPanel7)
-        Me.C1SplitContainer4.Size = New System.Drawing.Size(780, 135)
+        Me.C1SplitContainer4.Size = New System.Drawing.Size(780, 140)
         Me.C1SplitContainer4.TabIndex = 1
         '
         'C1SplitterPanel7
@@ -631,17 +635,17 @@ Partial Class ProDATI_Indennita
         Me.C1SplitterPanel7.Controls.Add(Me.Label4)
         Me.C1SplitterPanel7.Controls.Add(Me.TextBox5)
         Me.C1SplitterPanel7.Controls.Add(Me.TextBox6)
-        Me.C1SplitterPanel7.Height = 135
-        Me.C1SplitterPanel7.Location = New System.Drawing.Point(0, 21)
+        Me.C1SplitterPanel7.Height = 140
+        Me.C1SplitterPanel7.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel7.Name = "C1SplitterPanel7"
-        Me.C1SplitterPanel7.Size = New System.Drawing.Size(780, 114)
+        Me.C1SplitterPanel7.Size = New System.Drawing.Size(780, 140)
         Me.C1SplitterPanel7.TabIndex = 0
         Me.C1SplitterPanel7.Text = "Intestato corrente"
         '
         'CheckBox1
         '
         Me.CheckBox1.AutoSize = True
-        Me.CheckBox1.Location = New System.Drawing.Point(352, 88)
+        Me.CheckBox1.Location = New System.Drawing.Point(352, 109)
         Me.CheckBox1.Name = "CheckBox1"
         Me.CheckBox1.Size = New System.Drawing.Size(200, 17)
         Me.CheckBox1.TabIndex = 0
@@ -651,7 +655,7 @@ Partial Class ProDATI_Indennita
         'Label10
         '
         Me.Label10.AutoSize = True
-        Me.Label10.Location = New System.Drawing.Point(6, 11)
+        Me.Label10.Location = New System.Drawing.Point(6, 32)
         Me.Label10.Name = "Label10"
         Me.Label10.Size = New System.Drawing.Size(126, 13)
         Me.Label10.TabIndex = 1
@@ -659,7 +663,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox12
         '
-        Me.TextBox12.Location = New System.Drawing.Point(136, 8)
+        Me.TextBox12.Location = New System.Drawing.Point(136, 29)
         Me.TextBox12.Name = "TextBox12"
         Me.TextBox12.ReadOnly = True
         Me.TextBox12.Size = New System.Drawing.Size(210, 20)
@@ -668,7 +672,7 @@ Partial Class ProDATI_Indennita
         'Label11
         '
         Me.Label11.AutoSize = True
-        Me.Label11.Location = New System.Drawing.Point(352, 11)
+        Me.Label11.Location = New System.Drawing.Point(352, 32)
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(46, 13)
         Me.Label11.TabIndex = 3
@@ -676,7 +680,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox13
         '
-        Me.TextBox13.Location = New System.Drawing.Point(402, 8)
+        Me.TextBox13.Location = New System.Drawing.Point(402, 29)
         Me.TextBox13.Name = "TextBox13"
         Me.TextBox13.ReadOnly = True
         Me.TextBox13.Size = New System.Drawing.Size(160, 20)
@@ -685,7 +689,7 @@ Partial Class ProDATI_Indennita
         'Label13
         '
         Me.Label13.AutoSize = True
-        Me.Label13.Location = New System.Drawing.Point(570, 11)
+        Me.Label13.Location = New System.Drawing.Point(570, 32)
         Me.Label13.Name = "Label13"
         Me.Label13.Size = New System.Drawing.Size(76, 13)
         Me.Label13.TabIndex = 5
@@ -693,7 +697,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox15
         '
-        Me.TextBox15.Location = New System.Drawing.Point(650, 8)
+        Me.TextBox15.Location = New System.Drawing.Point(650, 29)
         Me.TextBox15.Name = "TextBox15"
         Me.TextBox15.ReadOnly = True
         Me.TextBox15.Size = New System.Drawing.Size(130, 20)
@@ -702,7 +706,7 @@ Partial Class ProDATI_Indennita
         'Label14
         '
         Me.Label14.AutoSize = True
-        Me.Label14.Location = New System.Drawing.Point(6, 37)
+        Me.Label14.Location = New System.Drawing.Point(6, 58)
         Me.Label14.Name = "Label14"
         Me.Label14.Size = New System.Drawing.Size(126, 13)
         Me.Label14.TabIndex = 7
@@ -710,7 +714,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox16
         '
-        Me.TextBox16.Location = New System.Drawing.Point(136, 34)
+        Me.TextBox16.Location = New System.Drawing.Point(136, 55)
         Me.TextBox16.Name = "TextBox16"
         Me.TextBox16.ReadOnly = True
         Me.TextBox16.Size = New System.Drawing.Size(100, 20)
@@ -719,7 +723,7 @@ Partial Class ProDATI_Indennita
         'Label15
         '
         Me.Label15.AutoSize = True
-        Me.Label15.Location = New System.Drawing.Point(242, 37)
+        Me.Label15.Location = New System.Drawing.Point(242, 58)
         Me.Label15.Name = "Label15"
         Me.Label15.Size = New System.Drawing.Size(86, 13)
         Me.Label15.TabIndex = 9
@@ -727,7 +731,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox17
         '
-        Me.TextBox17.Location = New System.Drawing.Point(332, 34)
+        Me.TextBox17.Location = New System.Drawing.Point(332, 55)
         Me.TextBox17.Name = "TextBox17"
         Me.TextBox17.ReadOnly = True
         Me.TextBox17.Size = New System.Drawing.Size(160, 20)
@@ -736,7 +740,7 @@ Partial Class ProDATI_Indennita
         'Label12
         '
         Me.Label12.AutoSize = True
-        Me.Label12.Location = New System.Drawing.Point(500, 37)
+        Me.Label12.Location = New System.Drawing.Point(500, 58)
         Me.Label12.Name = "Label12"
         Me.Label12.Size = New System.Drawing.Size(36, 13)
         Me.Label12.TabIndex = 11
@@ -744,7 +748,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox14
         '
-        Me.TextBox14.Location = New System.Drawing.Point(540, 34)
+        Me.TextBox14.Location = New System.Drawing.Point(540, 55)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.ReadOnly = True
         Me.TextBox14.Size = New System.Drawing.Size(200, 20)
@@ -753,7 +757,7 @@ Partial Class ProDATI_Indennita
         'Label5
         '
         Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(6, 63)
+        Me.Label5.Location = New System.Drawing.Point(6, 84)
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(126, 13)
         Me.Label5.TabIndex = 13
@@ -761,7 +765,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox7
         '
-        Me.TextBox7.Location = New System.Drawing.Point(136, 60)
+        Me.TextBox7.Location = New System.Drawing.Point(136, 81)
         Me.TextBox7.Name = "TextBox7"
         Me.TextBox7.ReadOnly = True
         Me.TextBox7.Size = New System.Drawing.Size(60, 20)
@@ -770,7 +774,7 @@ Partial Class ProDATI_Indennita
         'Label6
         '
         Me.Label6.AutoSize = True
-        Me.Label6.Location = New System.Drawing.Point(202, 63)
+        Me.Label6.Location = New System.Drawing.Point(202, 84)
         Me.Label6.Name = "Label6"
         Me.Label6.Size = New System.Drawing.Size(61, 13)
         Me.Label6.TabIndex = 15
@@ -778,7 +782,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox8
         '
-        Me.TextBox8.Location = New System.Drawing.Point(267, 60)
+        Me.TextBox8.Location = New System.Drawing.Point(267, 81)
         Me.TextBox8.Name = "TextBox8"
         Me.TextBox8.ReadOnly = True
         Me.TextBox8.Size = New System.Drawing.Size(60, 20)
@@ -787,7 +791,7 @@ Partial Class ProDATI_Indennita
         'Label7
         '
         Me.Label7.AutoSize = True
-        Me.Label7.Location = New System.Drawing.Point(333, 63)
+        Me.Label7.Location = New System.Drawing.Point(333, 84)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(61, 13)
         Me.Label7.TabIndex = 17
@@ -795,7 +799,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox9
         '
-        Me.TextBox9.Location = New System.Drawing.Point(398, 60)
+        Me.TextBox9.Location = New System.Drawing.Point(398, 81)
         Me.TextBox9.Name = "TextBox9"
         Me.TextBox9.ReadOnly = True
         Me.TextBox9.Size = New System.Drawing.Size(60, 20)
@@ -804,7 +808,7 @@ Partial Class ProDATI_Indennita
         'Label8
         '
         Me.Label8.AutoSize = True
-        Me.Label8.Location = New System.Drawing.Point(464, 63)
+        Me.Label8.Location = New System.Drawing.Point(464, 84)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(41, 13)
         Me.Label8.TabIndex = 19
@@ -812,7 +816,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox10
         '
-        Me.TextBox10.Location = New System.Drawing.Point(509, 60)
+        Me.TextBox10.Location = New System.Drawing.Point(509, 81)
         Me.TextBox10.Name = "TextBox10"
         Me.TextBox10.ReadOnly = True
         Me.TextBox10.Size = New System.Drawing.Size(60, 20)
@@ -821,7 +825,7 @@ Partial Class ProDATI_Indennita
         'Label9
         '
         Me.Label9.AutoSize = True
-        Me.Label9.Location = New System.Drawing.Point(575, 63)
+        Me.Label9.Location = New System.Drawing.Point(575, 84)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(61, 13)
         Me.Label9.TabIndex = 21
@@ -829,7 +833,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox11
         '
-        Me.TextBox11.Location = New System.Drawing.Point(640, 60)
+        Me.TextBox11.Location = New System.Drawing.Point(640, 81)
         Me.TextBox11.Name = "TextBox11"
         Me.TextBox11.ReadOnly = True
         Me.TextBox11.Size = New System.Drawing.Size(95, 20)
@@ -838,7 +842,7 @@ Partial Class ProDATI_Indennita
         'Label4
         '
         Me.Label4.AutoSize = True
-        Me.Label4.Location = New System.Drawing.Point(6, 89)
+        Me.Label4.Location = New System.Drawing.Point(6, 110)
         Me.Label4.Name = "Label4"
         Me.Label4.Size = New System.Drawing.Size(126, 13)
         Me.Label4.TabIndex = 23
@@ -846,7 +850,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox5
         '
-        Me.TextBox5.Location = New System.Drawing.Point(136, 86)
+        Me.TextBox5.Location = New System.Drawing.Point(136, 107)
         Me.TextBox5.Name = "TextBox5"
         Me.TextBox5.ReadOnly = True
         Me.TextBox5.Size = New System.Drawing.Size(100, 20)
@@ -854,7 +858,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox6
         '
-        Me.TextBox6.Location = New System.Drawing.Point(242, 86)
+        Me.TextBox6.Location = New System.Drawing.Point(242, 107)
         Me.TextBox6.Name = "TextBox6"
         Me.TextBox6.ReadOnly = True
         Me.TextBox6.Size = New System.Drawing.Size(100, 20)
@@ -863,7 +867,7 @@ Partial Class ProDATI_Indennita
         'C1SplitContainer2
         '
         Me.C1SplitContainer2.Dock = System.Windows.Forms.DockStyle.Left
-        Me.C1SplitContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.C1SplitContainer2.Location = New System.Drawing.Point(0, 21)
         Me.C1SplitContainer2.Name = "C1SplitContainer2"
         Me.C1SplitContainer2.Panels.Add(Me.C1SplitterPanel1)
         Me.C1SplitContainer2.Size = New System.Drawing.Size(420, 564)
@@ -880,16 +884,16 @@ Partial Class ProDATI_Indennita
         Me.C1SplitterPanel1.Controls.Add(Me.Label3)
         Me.C1SplitterPanel1.Controls.Add(Me.TextBox3)
         Me.C1SplitterPanel1.Height = 564
-        Me.C1SplitterPanel1.Location = New System.Drawing.Point(0, 21)
+        Me.C1SplitterPanel1.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel1.Name = "C1SplitterPanel1"
-        Me.C1SplitterPanel1.Size = New System.Drawing.Size(420, 543)
+        Me.C1SplitterPanel1.Size = New System.Drawing.Size(420, 564)
         Me.C1SplitterPanel1.TabIndex = 0
         Me.C1SplitterPanel1.Text = "Lista ppcc di progetto"
         '
         'Label1
         '
         Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(6, 9)
+        Me.Label1.Location = New System.Drawing.Point(6, 30)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(76, 13)
         Me.Label1.TabIndex = 1
@@ -897,7 +901,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox1
         '
-        Me.TextBox1.Location = New System.Drawing.Point(86, 6)
+        Me.TextBox1.Location = New System.Drawing.Point(86, 27)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.ReadOnly = True
         Me.TextBox1.Size = New System.Drawing.Size(60, 20)
@@ -905,7 +909,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox4
         '
-        Me.TextBox4.Location = New System.Drawing.Point(150, 6)
+        Me.TextBox4.Location = New System.Drawing.Point(150, 27)
         Me.TextBox4.Name = "TextBox4"
         Me.TextBox4.ReadOnly = True
         Me.TextBox4.Size = New System.Drawing.Size(40, 20)
@@ -914,7 +918,7 @@ Partial Class ProDATI_Indennita
         'Label2
         '
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(200, 9)
+        Me.Label2.Location = New System.Drawing.Point(200, 30)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(36, 13)
         Me.Label2.TabIndex = 4
@@ -922,7 +926,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(240, 6)
+        Me.TextBox2.Location = New System.Drawing.Point(240, 27)
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.ReadOnly = True
         Me.TextBox2.Size = New System.Drawing.Size(50, 20)
@@ -931,7 +935,7 @@ Partial Class ProDATI_Indennita
         'Label3
         '
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(300, 9)
+        Me.Label3.Location = New System.Drawing.Point(300, 30)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(51, 13)
         Me.Label3.TabIndex = 6
@@ -939,7 +943,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox3
         '
-        Me.TextBox3.Location = New System.Drawing.Point(355, 6)
+        Me.TextBox3.Location = New System.Drawing.Point(355, 27)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.ReadOnly = True
         Me.TextBox3.Size = New System.Drawing.Size(60, 20)
@@ -947,13 +951,15 @@ Partial Class ProDATI_Indennita
         '
         'C1TrueDBGrid1
         '
+        Me.C1TrueDBGrid1.AllowAddNew = False
+        Me.C1TrueDBGrid1.AllowDelete = False
         Me.C1TrueDBGrid1.AlternatingRows = True
         Me.C1TrueDBGrid1.BackColor = System.Drawing.SystemColors.ControlDark
         Me.C1TrueDBGrid1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.C1TrueDBGrid1.FilterBar = True
-        Me.C1TrueDBGrid1.Location = New System.Drawing.Point(0, 32)
+        Me.C1TrueDBGrid1.Location = New System.Drawing.Point(0, 53)
         Me.C1TrueDBGrid1.MarqueeStyle = C1.Win.C1TrueDBGrid.MarqueeEnum.HighlightRowRaiseCell
         Me.C1TrueDBGrid1.Name = "C1TrueDBGrid1"
         Me.C1TrueDBGrid1.PreviewInfo.Caption = "PrintPreview"
@@ -968,18 +974,20 @@ Partial Class ProDATI_Indennita
         '
         Me.C1SplitterPanel2.Controls.Add(Me.C1TrueDBGrid2)
         Me.C1SplitterPanel2.Height = 124
-        Me.C1SplitterPanel2.Location = New System.Drawing.Point(0, 610)
+        Me.C1SplitterPanel2.Location = New System.Drawing.Point(0, 589)
         Me.C1SplitterPanel2.Name = "C1SplitterPanel2"
-        Me.C1SplitterPanel2.Size = New System.Drawing.Size(1200, 103)
+        Me.C1SplitterPanel2.Size = New System.Drawing.Size(1200, 124)
         Me.C1SplitterPanel2.TabIndex = 1
         Me.C1SplitterPanel2.Text = "Particella"
         '
         'C1TrueDBGrid2
         '
+        Me.C1TrueDBGrid2.AllowAddNew = False
+        Me.C1TrueDBGrid2.AllowDelete = False
         Me.C1TrueDBGrid2.AlternatingRows = True
         Me.C1TrueDBGrid2.BackColor = System.Drawing.SystemColors.ControlDark
         Me.C1TrueDBGrid2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.C1TrueDBGrid2.Location = New System.Drawing.Point(0, 0)
+        Me.C1TrueDBGrid2.Location = New System.Drawing.Point(0, 21)
         Me.C1TrueDBGrid2.MarqueeStyle = C1.Win.C1TrueDBGrid.MarqueeEnum.HighlightRowRaiseCell
         Me.C1TrueDBGrid2.Name = "C1TrueDBGrid2"
         Me.C1TrueDBGrid2.PreviewInfo.Caption = "PrintPreview"
@@ -1032,7 +1040,6 @@ Partial Class ProDATI_Indennita
         CType(Me.C1TrueDBGrid2, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
-
 
     End Sub
 
