@@ -663,6 +663,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox12
         '
+        Me.TextBox12.CausesValidation = False
         Me.TextBox12.Location = New System.Drawing.Point(136, 29)
         Me.TextBox12.Name = "TextBox12"
         Me.TextBox12.ReadOnly = True
@@ -680,6 +681,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox13
         '
+        Me.TextBox13.CausesValidation = False
         Me.TextBox13.Location = New System.Drawing.Point(402, 29)
         Me.TextBox13.Name = "TextBox13"
         Me.TextBox13.ReadOnly = True
@@ -697,6 +699,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox15
         '
+        Me.TextBox15.CausesValidation = False
         Me.TextBox15.Location = New System.Drawing.Point(650, 29)
         Me.TextBox15.Name = "TextBox15"
         Me.TextBox15.ReadOnly = True
@@ -714,6 +717,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox16
         '
+        Me.TextBox16.CausesValidation = False
         Me.TextBox16.Location = New System.Drawing.Point(136, 55)
         Me.TextBox16.Name = "TextBox16"
         Me.TextBox16.ReadOnly = True
@@ -731,6 +735,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox17
         '
+        Me.TextBox17.CausesValidation = False
         Me.TextBox17.Location = New System.Drawing.Point(332, 55)
         Me.TextBox17.Name = "TextBox17"
         Me.TextBox17.ReadOnly = True
@@ -748,6 +753,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox14
         '
+        Me.TextBox14.CausesValidation = False
         Me.TextBox14.Location = New System.Drawing.Point(540, 55)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.ReadOnly = True
@@ -765,6 +771,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox7
         '
+        Me.TextBox7.CausesValidation = False
         Me.TextBox7.Location = New System.Drawing.Point(136, 81)
         Me.TextBox7.Name = "TextBox7"
         Me.TextBox7.ReadOnly = True
@@ -782,6 +789,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox8
         '
+        Me.TextBox8.CausesValidation = False
         Me.TextBox8.Location = New System.Drawing.Point(267, 81)
         Me.TextBox8.Name = "TextBox8"
         Me.TextBox8.ReadOnly = True
@@ -799,6 +807,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox9
         '
+        Me.TextBox9.CausesValidation = False
         Me.TextBox9.Location = New System.Drawing.Point(398, 81)
         Me.TextBox9.Name = "TextBox9"
         Me.TextBox9.ReadOnly = True
@@ -816,6 +825,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox10
         '
+        Me.TextBox10.CausesValidation = False
         Me.TextBox10.Location = New System.Drawing.Point(509, 81)
         Me.TextBox10.Name = "TextBox10"
         Me.TextBox10.ReadOnly = True
@@ -833,6 +843,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox11
         '
+        Me.TextBox11.CausesValidation = False
         Me.TextBox11.Location = New System.Drawing.Point(640, 81)
         Me.TextBox11.Name = "TextBox11"
         Me.TextBox11.ReadOnly = True
@@ -850,6 +861,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox5
         '
+        Me.TextBox5.CausesValidation = False
         Me.TextBox5.Location = New System.Drawing.Point(136, 107)
         Me.TextBox5.Name = "TextBox5"
         Me.TextBox5.ReadOnly = True
@@ -858,6 +870,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox6
         '
+        Me.TextBox6.CausesValidation = False
         Me.TextBox6.Location = New System.Drawing.Point(242, 107)
         Me.TextBox6.Name = "TextBox6"
         Me.TextBox6.ReadOnly = True
@@ -901,6 +914,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox1
         '
+        Me.TextBox1.CausesValidation = False
         Me.TextBox1.Location = New System.Drawing.Point(86, 27)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.ReadOnly = True
@@ -909,6 +923,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox4
         '
+        Me.TextBox4.CausesValidation = False
         Me.TextBox4.Location = New System.Drawing.Point(150, 27)
         Me.TextBox4.Name = "TextBox4"
         Me.TextBox4.ReadOnly = True
@@ -926,6 +941,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox2
         '
+        Me.TextBox2.CausesValidation = False
         Me.TextBox2.Location = New System.Drawing.Point(240, 27)
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.ReadOnly = True
@@ -943,6 +959,7 @@ Partial Class ProDATI_Indennita
         '
         'TextBox3
         '
+        Me.TextBox3.CausesValidation = False
         Me.TextBox3.Location = New System.Drawing.Point(355, 27)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.ReadOnly = True
