@@ -78,13 +78,13 @@ Public Class ProDATIIndennitaTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Types a value into a cell of the current row and confirms it (Enter).</summary>
+    ''' <summary>Types a value into a cell of the current row and confirms it (Tab).</summary>
     Private Shared Sub Scrivi(g As C1TrueDBGrid, Campo As String, Testo As String)
         g.Col = g.Columns.IndexOf(g.Columns(Campo))
         g.View.BeginEdit(True)
         g.View.EditingControl.Text = Testo
         g.View.NotifyCurrentCellDirty(True)
-        g.View.EndEdit()
+        GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g.View, {Keys.Tab})
         Application.DoEvents()
     End Sub
 
@@ -184,6 +184,7 @@ Public Class ProDATIIndennitaTests
             Dialoghi.Avvia(DialogResult.Yes, "1*")
             Tasto(g, Keys.F3)
             Assert.Equal({"10", "10", "11", "12"}, Valori(g, "FOGLIO"))
+            g.Col = g.Columns.IndexOf(g.Columns("FOGLIO"))
             Dialoghi.Avvia(DialogResult.Yes, "11")
             Tasto(g, Keys.F3)
             Assert.Equal({"5"}, Valori(g, "NUMERO"))

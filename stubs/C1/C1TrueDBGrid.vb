@@ -67,6 +67,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Private _rowHeight As Integer = 17
         Private _filterBusy As Boolean
         Private _rowDirty As Boolean
+        Private _inBeforeColUpdate As Boolean
 
         Public Event BeforeColUpdate As BeforeColUpdateEventHandler
         Public Event AfterColUpdate As ColEventHandler
@@ -265,6 +266,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End If
             If _bs IsNot Nothing AndAlso _bs IsNot bs Then RemoveHandler _bs.ListChanged, AddressOf List_Changed
             If bs IsNot Nothing AndAlso _bs IsNot bs Then AddHandler bs.ListChanged, AddressOf List_Changed
+            If _bs IsNot Nothing AndAlso _bs IsNot bs Then RemoveHandler _bs.CurrencyManager.ListChanged, AddressOf List_Reset
+            If bs IsNot Nothing AndAlso _bs IsNot bs Then AddHandler bs.CurrencyManager.ListChanged, AddressOf List_Reset
             _bs = bs
             If Not holdFields OrElse _columns.Count = 0 OrElse _columns.AutoMade Then _columns.FromList(bs)
             BuildViewColumns()
@@ -303,6 +306,17 @@ Namespace Global.C1.Win.C1TrueDBGrid
             ElseIf e.ListChangedType = ListChangedType.Reset OrElse e.ListChangedType = ListChangedType.ItemAdded Then
                 If View.RowTemplate.Height <> _rowHeight Then View.RowTemplate.Height = _rowHeight
             End If
+        End Sub
+
+        ''' <summary>A new list in the BindingSource starts at its first row, as the grid does when
+        ''' bound again (heard before the rows view, which would keep the old row number, past the end of a
+        ''' shorter list).</summary>
+        Private Sub List_Reset(sender As Object, e As ListChangedEventArgs)
+            If e.ListChangedType <> ListChangedType.Reset AndAlso e.ListChangedType <> ListChangedType.PropertyDescriptorChanged Then Exit Sub
+            Dim cm As CurrencyManager = _bs.CurrencyManager
+            ' Mono keeps the old position over a new list; one past its end cannot even be left.
+            If cm.Position >= cm.Count Then GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, -1)
+            If cm.Position <> 0 Then _bs.Position = 0
         End Sub
 
         ''' <summary>One view column per grid column, in the grid's order.</summary>
@@ -424,7 +438,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Friend Sub SetValue(row As Integer, c As C1DataColumn, value As Object)
             If _bs Is Nothing OrElse row < 0 OrElse row >= _bs.Count Then Exit Sub
-            If View.IsCurrentCellInEditMode Then View.EndEdit()
+            ' Only an edit of this very cell ends first; the row's other cells are written while it goes on.
+            If View.IsCurrentCellInEditMode AndAlso View.CurrentCell.OwningColumn Is c.ViewColumn AndAlso row = _bs.Position Then View.EndEdit()
             Dim pd As PropertyDescriptor = FindProperty(c.DataField)
             If pd Is Nothing Then Throw New ArgumentException("No field " & c.DataField & " in the bound data")
             If value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso pd.PropertyType IsNot GetType(String)) Then value = DBNull.Value
@@ -465,11 +480,18 @@ Namespace Global.C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub View_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles View.CellValidating
-            If Not View.IsCurrentCellDirty Then Exit Sub
+            ' Under Mono the edit is no longer "dirty" here: a text that differs from the cell's still counts.
+            If Not View.IsCurrentCellDirty AndAlso Not (View.IsCurrentCellInEditMode AndAlso Not Equals(e.FormattedValue, View(e.ColumnIndex, e.RowIndex).FormattedValue)) Then Exit Sub
             Dim old As Object = Nothing
             If e.RowIndex < RowCount Then old = GetBoundValue(e.RowIndex, e.ColumnIndex)
             Dim a As New BeforeColUpdateEventArgs(e.ColumnIndex, old)
-            RaiseEvent BeforeColUpdate(Me, a)
+            If _inBeforeColUpdate Then Exit Sub
+            _inBeforeColUpdate = True
+            Try
+                RaiseEvent BeforeColUpdate(Me, a)
+            Finally
+                _inBeforeColUpdate = False
+            End Try
             If a.Cancel Then
                 e.Cancel = True
                 View.CancelEdit()
@@ -492,6 +514,11 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If Not _rowDirty Then Exit Sub
             _rowDirty = False
             RaiseEvent AfterUpdate(Me, EventArgs.Empty)
+        End Sub
+
+        Private Sub View_Leave(sender As Object, e As EventArgs) Handles View.Leave
+            ' Leaving the grid commits its row as moving to another row does.
+            View_RowValidated(sender, Nothing)
         End Sub
 
         Private Sub View_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles View.DataError
