@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("RalreNo.Tests"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+e6e21f4fbce530d273ecefcbe90f696a4f4d345f"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+f58b11fba13143c9028a48114faed78a598ee006"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("RalreNo.Tests"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("RalreNo.Tests"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
