@@ -87,6 +87,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 .MultiSelect = False,
                 .RowHeadersWidth = 20,
                 .EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2}
+            View.RowTemplate.Height = ShownRowHeight()
             FilterPanel = New Panel With {.Dock = DockStyle.Top, .Height = 22, .Visible = False}
             Controls.Add(View)
             Controls.Add(FilterPanel)
@@ -188,11 +189,18 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End Get
             Set(value As Integer)
                 _rowHeight = Math.Max(3, value)
+                View.RowTemplate.Height = ShownRowHeight()
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = _rowHeight
+                    r.Height = ShownRowHeight()
                 Next
             End Set
         End Property
+
+        ''' <summary>The height the rows view gives a row: the grid's row height, but never so low that Mono
+        ''' draws no text in the cells (it needs the font's height and 5 points more).</summary>
+        Private Function ShownRowHeight() As Integer
+            Return Math.Max(_rowHeight, View.Font.Height + 5)
+        End Function
 
         Public Property RecordSelectorWidth As Integer
             Get
@@ -301,6 +309,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
                     _columns.FromList(_bs)
                     BuildViewColumns()
                 End If
+            ElseIf e.ListChangedType = ListChangedType.Reset OrElse e.ListChangedType = ListChangedType.ItemAdded Then
+                If View.RowTemplate.Height <> ShownRowHeight() Then View.RowTemplate.Height = ShownRowHeight()
             End If
         End Sub
 
@@ -510,14 +520,6 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If Not _rowDirty Then Exit Sub
             _rowDirty = False
             RaiseEvent AfterUpdate(Me, EventArgs.Empty)
-        End Sub
-
-        ''' <summary>Rows take the grid's row height (under Mono a rows view whose row template was
-        ''' touched draws no cell text, so the height is given row by row).</summary>
-        Private Sub View_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles View.RowsAdded
-            For i As Integer = e.RowIndex To Math.Min(e.RowIndex + e.RowCount, View.Rows.Count) - 1
-                View.Rows(i).Height = _rowHeight
-            Next
         End Sub
 
         Private Sub View_Leave(sender As Object, e As EventArgs) Handles View.Leave
