@@ -154,7 +154,7 @@ Partial Class ProDATI_Indennita
         Me.BindingNavigator1.MovePreviousItem = Me.BindingNavigatorMovePreviousItem
         Me.BindingNavigator1.Name = "BindingNavigator1"
         Me.BindingNavigator1.PositionItem = Me.BindingNavigatorPositionItem
-        Me.BindingNavigator1.Size = New System.Drawing.Size(1140, 25)
+        Me.BindingNavigator1.Size = New System.Drawing.Size(1100, 25)
         Me.BindingNavigator1.TabIndex = 0
         Me.BindingNavigator1.Text = "BindingNavigator1"
         '
@@ -488,12 +488,12 @@ Partial Class ProDATI_Indennita
         '
         'C1StatusBar1
         '
-        Me.C1StatusBar1.Location = New System.Drawing.Point(0, 658)
+        Me.C1StatusBar1.Location = New System.Drawing.Point(0, 618)
         Me.C1StatusBar1.Name = "C1StatusBar1"
         Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonButton1)
         Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonLabel1)
         Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonLabel2)
-        Me.C1StatusBar1.Size = New System.Drawing.Size(1140, 22)
+        Me.C1StatusBar1.Size = New System.Drawing.Size(1100, 22)
         '
         'RibbonButton1
         '
@@ -517,7 +517,7 @@ Partial Class ProDATI_Indennita
         Me.C1SplitContainer1.Name = "C1SplitContainer1"
         Me.C1SplitContainer1.Panels.Add(Me.C1SplitterPanel6)
         Me.C1SplitContainer1.Panels.Add(Me.C1SplitterPanel2)
-        Me.C1SplitContainer1.Size = New System.Drawing.Size(1140, 633)
+        Me.C1SplitContainer1.Size = New System.Drawing.Size(1100, 593)
         Me.C1SplitContainer1.TabIndex = 1
         '
         'C1SplitterPanel6
@@ -525,10 +525,10 @@ Partial Class ProDATI_Indennita
         Me.C1SplitterPanel6.Controls.Add(Me.C1SplitContainer3)
         Me.C1SplitterPanel6.Controls.Add(Me.C1SplitContainer4)
         Me.C1SplitterPanel6.Controls.Add(Me.C1SplitContainer2)
-        Me.C1SplitterPanel6.Height = 505
+        Me.C1SplitterPanel6.Height = 470
         Me.C1SplitterPanel6.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel6.Name = "C1SplitterPanel6"
-        Me.C1SplitterPanel6.Size = New System.Drawing.Size(1140, 505)
+        Me.C1SplitterPanel6.Size = New System.Drawing.Size(1100, 470)
         Me.C1SplitterPanel6.TabIndex = 0
         Me.C1SplitterPanel6.Text = "Lista ppcc di progetto - Intestati"
         '
@@ -539,16 +539,16 @@ Partial Class ProDATI_Indennita
         Me.C1SplitContainer3.Name = "C1SplitContainer3"
         Me.C1SplitContainer3.Panels.Add(Me.C1SplitterPanel3)
         Me.C1SplitContainer3.Panels.Add(Me.C1SplitterPanel4)
-        Me.C1SplitContainer3.Size = New System.Drawing.Size(720, 344)
+        Me.C1SplitContainer3.Size = New System.Drawing.Size(680, 309)
         Me.C1SplitContainer3.TabIndex = 2
         '
         'C1SplitterPanel3
         '
         Me.C1SplitterPanel3.Controls.Add(Me.C1TrueDBGrid3)
-        Me.C1SplitterPanel3.Height = 270
+        Me.C1SplitterPanel3.Height = 240
         Me.C1SplitterPanel3.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel3.Name = "C1SplitterPanel3"
-        Me.C1SplitterPanel3.Size = New System.Drawing.Size(720, 270)
+        Me.C1SplitterPanel3.Size = New System.Drawing.Size(680, 240)
         Me.C1SplitterPanel3.TabIndex = 0
         Me.C1SplitterPanel3.Text = "Intestati"
         '
@@ -567,16 +567,16 @@ Partial Class ProDATI_Indennita
         Me.C1TrueDBGrid3.PreviewInfo.Size = New System.Drawing.Size(0, 0)
         Me.C1TrueDBGrid3.PreviewInfo.ZoomFactor = 75.0R
         Me.C1TrueDBGrid3.RowHeight = 17
-        Me.C1TrueDBGrid3.Size = New System.Drawing.Size(720, 249)
+        Me.C1TrueDBGrid3.Size = New System.Drawing.Size(680, 219)
         Me.C1TrueDBGrid3.TabIndex = 0
         '
         'C1SplitterPanel4
         '
         Me.C1SplitterPanel4.Controls.Add(Me.C1TrueDBGrid4)
-        Me.C1SplitterPanel4.Height = 70
-        Me.C1SplitterPanel4.Location = New System.Drawing.Point(0, 274)
+        Me.C1SplitterPanel4.Height = 65
+        Me.C1SplitterPanel4.Location = New System.Drawing.Point(0, 244)
         Me.C1SplitterPanel4.Name = "C1SplitterPanel4"
-        Me.C1SplitterPanel4.Size = New System.Drawing.Size(720, 70)
+        Me.C1SplitterPanel4.Size = New System.Drawing.Size(680, 65)
         Me.C1SplitterPanel4.TabIndex = 1
         Me.C1SplitterPanel4.Text = "Indirizzi intestato"
         '
@@ -595,7 +595,7 @@ Partial Class ProDATI_Indennita
         Me.C1TrueDBGrid4.PreviewInfo.Size = New System.Drawing.Size(0, 0)
         Me.C1TrueDBGrid4.PreviewInfo.ZoomFactor = 75.0R
         Me.C1TrueDBGrid4.RowHeight = 17
-        Me.C1TrueDBGrid4.Size = New System.Drawing.Size(720, 49)
+        Me.C1TrueDBGrid4.Size = New System.Drawing.Size(680, 44)
         Me.C1TrueDBGrid4.TabIndex = 0
         '
         'C1SplitContainer4
@@ -604,7 +604,7 @@ Partial Class ProDATI_Indennita
         Me.C1SplitContainer4.Location = New System.Drawing.Point(420, 21)
         Me.C1SplitContainer4.Name = "C1SplitContainer4"
         Me.C1SplitContainer4.Panels.Add(Me.C1SplitterPanel7)
-        Me.C1SplitContainer4.Size = New System.Drawing.Size(720, 140)
+        Me.C1SplitContainer4.Size = New System.Drawing.Size(680, 140)
         Me.C1SplitContainer4.TabIndex = 1
         '
         'C1SplitterPanel7
@@ -638,7 +638,7 @@ Partial Class ProDATI_Indennita
         Me.C1SplitterPanel7.Height = 140
         Me.C1SplitterPanel7.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel7.Name = "C1SplitterPanel7"
-        Me.C1SplitterPanel7.Size = New System.Drawing.Size(720, 140)
+        Me.C1SplitterPanel7.Size = New System.Drawing.Size(680, 140)
         Me.C1SplitterPanel7.TabIndex = 0
         Me.C1SplitterPanel7.Text = "Intestato corrente"
         '
@@ -667,13 +667,13 @@ Partial Class ProDATI_Indennita
         Me.TextBox12.Location = New System.Drawing.Point(136, 29)
         Me.TextBox12.Name = "TextBox12"
         Me.TextBox12.ReadOnly = True
-        Me.TextBox12.Size = New System.Drawing.Size(170, 20)
+        Me.TextBox12.Size = New System.Drawing.Size(150, 20)
         Me.TextBox12.TabIndex = 2
         '
         'Label11
         '
         Me.Label11.AutoSize = True
-        Me.Label11.Location = New System.Drawing.Point(312, 32)
+        Me.Label11.Location = New System.Drawing.Point(292, 32)
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(41, 13)
         Me.Label11.TabIndex = 3
@@ -682,16 +682,16 @@ Partial Class ProDATI_Indennita
         'TextBox13
         '
         Me.TextBox13.CausesValidation = False
-        Me.TextBox13.Location = New System.Drawing.Point(357, 29)
+        Me.TextBox13.Location = New System.Drawing.Point(337, 29)
         Me.TextBox13.Name = "TextBox13"
         Me.TextBox13.ReadOnly = True
-        Me.TextBox13.Size = New System.Drawing.Size(130, 20)
+        Me.TextBox13.Size = New System.Drawing.Size(120, 20)
         Me.TextBox13.TabIndex = 4
         '
         'Label13
         '
         Me.Label13.AutoSize = True
-        Me.Label13.Location = New System.Drawing.Point(493, 32)
+        Me.Label13.Location = New System.Drawing.Point(463, 32)
         Me.Label13.Name = "Label13"
         Me.Label13.Size = New System.Drawing.Size(81, 13)
         Me.Label13.TabIndex = 5
@@ -700,10 +700,10 @@ Partial Class ProDATI_Indennita
         'TextBox15
         '
         Me.TextBox15.CausesValidation = False
-        Me.TextBox15.Location = New System.Drawing.Point(578, 29)
+        Me.TextBox15.Location = New System.Drawing.Point(548, 29)
         Me.TextBox15.Name = "TextBox15"
         Me.TextBox15.ReadOnly = True
-        Me.TextBox15.Size = New System.Drawing.Size(130, 20)
+        Me.TextBox15.Size = New System.Drawing.Size(125, 20)
         Me.TextBox15.TabIndex = 6
         '
         'Label14
@@ -739,13 +739,13 @@ Partial Class ProDATI_Indennita
         Me.TextBox17.Location = New System.Drawing.Point(337, 55)
         Me.TextBox17.Name = "TextBox17"
         Me.TextBox17.ReadOnly = True
-        Me.TextBox17.Size = New System.Drawing.Size(150, 20)
+        Me.TextBox17.Size = New System.Drawing.Size(120, 20)
         Me.TextBox17.TabIndex = 10
         '
         'Label12
         '
         Me.Label12.AutoSize = True
-        Me.Label12.Location = New System.Drawing.Point(493, 58)
+        Me.Label12.Location = New System.Drawing.Point(463, 58)
         Me.Label12.Name = "Label12"
         Me.Label12.Size = New System.Drawing.Size(36, 13)
         Me.Label12.TabIndex = 11
@@ -754,10 +754,10 @@ Partial Class ProDATI_Indennita
         'TextBox14
         '
         Me.TextBox14.CausesValidation = False
-        Me.TextBox14.Location = New System.Drawing.Point(533, 55)
+        Me.TextBox14.Location = New System.Drawing.Point(503, 55)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.ReadOnly = True
-        Me.TextBox14.Size = New System.Drawing.Size(175, 20)
+        Me.TextBox14.Size = New System.Drawing.Size(170, 20)
         Me.TextBox14.TabIndex = 12
         '
         'Label5
@@ -793,13 +793,13 @@ Partial Class ProDATI_Indennita
         Me.TextBox8.Location = New System.Drawing.Point(257, 81)
         Me.TextBox8.Name = "TextBox8"
         Me.TextBox8.ReadOnly = True
-        Me.TextBox8.Size = New System.Drawing.Size(50, 20)
+        Me.TextBox8.Size = New System.Drawing.Size(45, 20)
         Me.TextBox8.TabIndex = 16
         '
         'Label7
         '
         Me.Label7.AutoSize = True
-        Me.Label7.Location = New System.Drawing.Point(313, 84)
+        Me.Label7.Location = New System.Drawing.Point(308, 84)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(61, 13)
         Me.Label7.TabIndex = 17
@@ -808,16 +808,16 @@ Partial Class ProDATI_Indennita
         'TextBox9
         '
         Me.TextBox9.CausesValidation = False
-        Me.TextBox9.Location = New System.Drawing.Point(378, 81)
+        Me.TextBox9.Location = New System.Drawing.Point(373, 81)
         Me.TextBox9.Name = "TextBox9"
         Me.TextBox9.ReadOnly = True
-        Me.TextBox9.Size = New System.Drawing.Size(50, 20)
+        Me.TextBox9.Size = New System.Drawing.Size(45, 20)
         Me.TextBox9.TabIndex = 18
         '
         'Label8
         '
         Me.Label8.AutoSize = True
-        Me.Label8.Location = New System.Drawing.Point(434, 84)
+        Me.Label8.Location = New System.Drawing.Point(424, 84)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(41, 13)
         Me.Label8.TabIndex = 19
@@ -826,16 +826,16 @@ Partial Class ProDATI_Indennita
         'TextBox10
         '
         Me.TextBox10.CausesValidation = False
-        Me.TextBox10.Location = New System.Drawing.Point(479, 81)
+        Me.TextBox10.Location = New System.Drawing.Point(469, 81)
         Me.TextBox10.Name = "TextBox10"
         Me.TextBox10.ReadOnly = True
-        Me.TextBox10.Size = New System.Drawing.Size(60, 20)
+        Me.TextBox10.Size = New System.Drawing.Size(55, 20)
         Me.TextBox10.TabIndex = 20
         '
         'Label9
         '
         Me.Label9.AutoSize = True
-        Me.Label9.Location = New System.Drawing.Point(545, 84)
+        Me.Label9.Location = New System.Drawing.Point(530, 84)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(66, 13)
         Me.Label9.TabIndex = 21
@@ -844,10 +844,10 @@ Partial Class ProDATI_Indennita
         'TextBox11
         '
         Me.TextBox11.CausesValidation = False
-        Me.TextBox11.Location = New System.Drawing.Point(615, 81)
+        Me.TextBox11.Location = New System.Drawing.Point(600, 81)
         Me.TextBox11.Name = "TextBox11"
         Me.TextBox11.ReadOnly = True
-        Me.TextBox11.Size = New System.Drawing.Size(93, 20)
+        Me.TextBox11.Size = New System.Drawing.Size(73, 20)
         Me.TextBox11.TabIndex = 22
         '
         'Label4
@@ -883,7 +883,7 @@ Partial Class ProDATI_Indennita
         Me.C1SplitContainer2.Location = New System.Drawing.Point(0, 21)
         Me.C1SplitContainer2.Name = "C1SplitContainer2"
         Me.C1SplitContainer2.Panels.Add(Me.C1SplitterPanel1)
-        Me.C1SplitContainer2.Size = New System.Drawing.Size(420, 484)
+        Me.C1SplitContainer2.Size = New System.Drawing.Size(420, 449)
         Me.C1SplitContainer2.TabIndex = 0
         '
         'C1SplitterPanel1
@@ -896,10 +896,10 @@ Partial Class ProDATI_Indennita
         Me.C1SplitterPanel1.Controls.Add(Me.TextBox2)
         Me.C1SplitterPanel1.Controls.Add(Me.Label3)
         Me.C1SplitterPanel1.Controls.Add(Me.TextBox3)
-        Me.C1SplitterPanel1.Height = 484
+        Me.C1SplitterPanel1.Height = 449
         Me.C1SplitterPanel1.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel1.Name = "C1SplitterPanel1"
-        Me.C1SplitterPanel1.Size = New System.Drawing.Size(420, 484)
+        Me.C1SplitterPanel1.Size = New System.Drawing.Size(420, 449)
         Me.C1SplitterPanel1.TabIndex = 0
         Me.C1SplitterPanel1.Text = "Lista ppcc di progetto"
         '
@@ -984,16 +984,16 @@ Partial Class ProDATI_Indennita
         Me.C1TrueDBGrid1.PreviewInfo.Size = New System.Drawing.Size(0, 0)
         Me.C1TrueDBGrid1.PreviewInfo.ZoomFactor = 75.0R
         Me.C1TrueDBGrid1.RowHeight = 17
-        Me.C1TrueDBGrid1.Size = New System.Drawing.Size(420, 431)
+        Me.C1TrueDBGrid1.Size = New System.Drawing.Size(420, 396)
         Me.C1TrueDBGrid1.TabIndex = 0
         '
         'C1SplitterPanel2
         '
         Me.C1SplitterPanel2.Controls.Add(Me.C1TrueDBGrid2)
-        Me.C1SplitterPanel2.Height = 124
-        Me.C1SplitterPanel2.Location = New System.Drawing.Point(0, 509)
+        Me.C1SplitterPanel2.Height = 119
+        Me.C1SplitterPanel2.Location = New System.Drawing.Point(0, 474)
         Me.C1SplitterPanel2.Name = "C1SplitterPanel2"
-        Me.C1SplitterPanel2.Size = New System.Drawing.Size(1140, 124)
+        Me.C1SplitterPanel2.Size = New System.Drawing.Size(1100, 119)
         Me.C1SplitterPanel2.TabIndex = 1
         Me.C1SplitterPanel2.Text = "Particella"
         '
@@ -1012,14 +1012,14 @@ Partial Class ProDATI_Indennita
         Me.C1TrueDBGrid2.PreviewInfo.Size = New System.Drawing.Size(0, 0)
         Me.C1TrueDBGrid2.PreviewInfo.ZoomFactor = 75.0R
         Me.C1TrueDBGrid2.RowHeight = 17
-        Me.C1TrueDBGrid2.Size = New System.Drawing.Size(1140, 103)
+        Me.C1TrueDBGrid2.Size = New System.Drawing.Size(1100, 98)
         Me.C1TrueDBGrid2.TabIndex = 0
         '
         'ProDATI_Indennita
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1140, 680)
+        Me.ClientSize = New System.Drawing.Size(1100, 640)
         Me.Controls.Add(Me.C1SplitContainer1)
         Me.Controls.Add(Me.C1StatusBar1)
         Me.Controls.Add(Me.BindingNavigator1)
