@@ -87,7 +87,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 .MultiSelect = False,
                 .RowHeadersWidth = 20,
                 .EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2}
-            View.RowTemplate.Height = ShownRowHeight()
+            View.RowTemplate.Height = _rowHeight
             FilterPanel = New Panel With {.Dock = DockStyle.Top, .Height = 22, .Visible = False}
             Controls.Add(View)
             Controls.Add(FilterPanel)
@@ -188,19 +188,14 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _rowHeight
             End Get
             Set(value As Integer)
-                _rowHeight = Math.Max(3, value)
-                View.RowTemplate.Height = ShownRowHeight()
+                ' Mono draws no text in a cell lower than the font's height and 5 points more.
+                _rowHeight = Math.Max(View.Font.Height + 5, value)
+                View.RowTemplate.Height = _rowHeight
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = ShownRowHeight()
+                    r.Height = _rowHeight
                 Next
             End Set
         End Property
-
-        ''' <summary>The height the rows view gives a row: the grid's row height, but never so low that Mono
-        ''' draws no text in the cells (it needs the font's height and 5 points more).</summary>
-        Private Function ShownRowHeight() As Integer
-            Return Math.Max(_rowHeight, View.Font.Height + 5)
-        End Function
 
         Public Property RecordSelectorWidth As Integer
             Get
@@ -282,6 +277,17 @@ Namespace Global.C1.Win.C1TrueDBGrid
             RowHeight = _rowHeight
         End Sub
 
+        ''' <summary>A new list in the BindingSource starts at its first row, as the grid does when
+        ''' bound again (heard before the rows view, which would keep the old row number, past the end of a
+        ''' shorter list).</summary>
+        Private Sub List_Reset(sender As Object, e As ListChangedEventArgs)
+            If e.ListChangedType <> ListChangedType.Reset AndAlso e.ListChangedType <> ListChangedType.PropertyDescriptorChanged Then Exit Sub
+            Dim cm As CurrencyManager = _bs.CurrencyManager
+            ' Mono keeps the old position over a new list; one past its end cannot even be left.
+            If cm.Position >= cm.Count Then GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, -1)
+            If cm.Position <> 0 Then _bs.Position = 0
+        End Sub
+
         Private Shared Function HasProperty(bs As BindingSource, name As String) As Boolean
             Try
                 Return bs.GetItemProperties(Nothing).Find(name, True) IsNot Nothing
@@ -310,19 +316,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
                     BuildViewColumns()
                 End If
             ElseIf e.ListChangedType = ListChangedType.Reset OrElse e.ListChangedType = ListChangedType.ItemAdded Then
-                If View.RowTemplate.Height <> ShownRowHeight() Then View.RowTemplate.Height = ShownRowHeight()
+                If View.RowTemplate.Height <> _rowHeight Then View.RowTemplate.Height = _rowHeight
             End If
-        End Sub
-
-        ''' <summary>A new list in the BindingSource starts at its first row, as the grid does when
-        ''' bound again (heard before the rows view, which would keep the old row number, past the end of a
-        ''' shorter list).</summary>
-        Private Sub List_Reset(sender As Object, e As ListChangedEventArgs)
-            If e.ListChangedType <> ListChangedType.Reset AndAlso e.ListChangedType <> ListChangedType.PropertyDescriptorChanged Then Exit Sub
-            Dim cm As CurrencyManager = _bs.CurrencyManager
-            ' Mono keeps the old position over a new list; one past its end cannot even be left.
-            If cm.Position >= cm.Count Then GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, -1)
-            If cm.Position <> 0 Then _bs.Position = 0
         End Sub
 
         ''' <summary>One view column per grid column, in the grid's order.</summary>
@@ -486,11 +481,13 @@ Namespace Global.C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub View_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles View.CellValidating
-            ' Under Mono the edit is no longer "dirty" here: a text that differs from the cell's still counts.
-            If Not View.IsCurrentCellDirty AndAlso Not (View.IsCurrentCellInEditMode AndAlso Not Equals(e.FormattedValue, View(e.ColumnIndex, e.RowIndex).FormattedValue)) Then Exit Sub
+            ' A cell edit is being committed: its text differs from the value it shows.
+            If Not View.IsCurrentCellInEditMode OrElse e.RowIndex < 0 Then Exit Sub
+            If String.Equals(Convert.ToString(e.FormattedValue), Convert.ToString(View(e.ColumnIndex, e.RowIndex).FormattedValue)) Then Exit Sub
             Dim old As Object = Nothing
             If e.RowIndex < RowCount Then old = GetBoundValue(e.RowIndex, e.ColumnIndex)
             Dim a As New BeforeColUpdateEventArgs(e.ColumnIndex, old)
+            ' The handler may write other cells of the row; that starts no second BeforeColUpdate.
             If _inBeforeColUpdate Then Exit Sub
             _inBeforeColUpdate = True
             Try
@@ -522,14 +519,16 @@ Namespace Global.C1.Win.C1TrueDBGrid
             RaiseEvent AfterUpdate(Me, EventArgs.Empty)
         End Sub
 
-        Private Sub View_Leave(sender As Object, e As EventArgs) Handles View.Leave
-            ' Leaving the grid commits its row as moving to another row does.
-            View_RowValidated(sender, Nothing)
-        End Sub
-
         Private Sub View_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles View.DataError
             MessageBox.Show(e.Exception.Message, "Grid", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             e.ThrowException = False
+        End Sub
+
+        Private Sub View_Leave(sender As Object, e As EventArgs) Handles View.Leave
+            ' Leaving the grid ends the update of a changed row too.
+            If Not _rowDirty Then Exit Sub
+            _rowDirty = False
+            RaiseEvent AfterUpdate(Me, EventArgs.Empty)
         End Sub
 #End Region
 
