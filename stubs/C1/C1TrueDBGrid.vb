@@ -188,11 +188,11 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _rowHeight
             End Get
             Set(value As Integer)
+                _rowHeight = value
                 ' Mono draws no text in a cell lower than the font's height and 5 points more.
-                _rowHeight = Math.Max(View.Font.Height + 5, value)
-                View.RowTemplate.Height = _rowHeight
+                View.RowTemplate.Height = Math.Max(View.Font.Height + 5, value)
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = _rowHeight
+                    r.Height = View.RowTemplate.Height
                 Next
             End Set
         End Property
