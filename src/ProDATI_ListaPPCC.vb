@@ -422,15 +422,16 @@ Public Class ProDATI_ListaPPCC
         '
         Try
             '
+            Dim Attivo As Boolean = ColumnFilterToolStripMenuItem.Checked
             For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Attivo = False Then
                     C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
             '

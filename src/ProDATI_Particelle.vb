@@ -401,15 +401,16 @@ Public Class ProDATI_Particelle
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
             Dim i As Integer
+            Dim Attivo As Boolean = Me.ColumnFilterToolStripMenuItem.Checked
             For i = 0 To Me.C1TrueDBGrid1.Columns.Count - 1
-                If Me.ColumnFilterToolStripMenuItem.Checked = True Then
+                If Attivo = False Then
                     Me.C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     Me.C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    Me.ColumnFilterToolStripMenuItem.Checked = False
+                    Me.ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     Me.C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     Me.C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    Me.ColumnFilterToolStripMenuItem.Checked = True
+                    Me.ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
         Catch ex As Exception

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Test helper: answers the modal message boxes and input boxes that the program shows while a
+''' Test helper: answers the modal message boxes, input boxes and file dialogs that the program shows while a
 ''' test runs, records their text, and closes them as a user would.
 ''' </summary>
 Public Module Dialoghi
@@ -20,7 +20,12 @@ Public Module Dialoghi
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal Then Continue For
             Dim Caselle = f.Controls.OfType(Of TextBox)().ToList()
-            If Caselle.Count > 0 AndAlso Input.Count > 0 Then
+            Dim NomeFile = f.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+            If NomeFile IsNot Nothing AndAlso TypeOf f.AcceptButton Is Button AndAlso Input.Count > 0 Then
+                ' A file dialog: the queued path goes into its file name box, then Open/Save.
+                NomeFile.Text = Input.Dequeue()
+                CType(f.AcceptButton, Button).PerformClick()
+            ElseIf Caselle.Count > 0 AndAlso Input.Count > 0 Then
                 Caselle(0).Text = Input.Dequeue()
                 f.DialogResult = DialogResult.OK
             Else
