@@ -1,12 +1,10 @@
 Imports System.IO
-Imports System.Data.OleDb
 Imports C1.Win.C1TrueDBGrid
 
 ''' <summary>
 ''' ProDATI_ListaPPCC (project parcel list), ProDATI_Particelle (parcels) and ProDATI_ImportZALDENIX4
 ''' (import of a Zaldenix 4 project), opened from MDIParent1's menu on a new project.
 ''' </summary>
-<Collection("Progetto")>
 Public Class ProDATIParticelleTests
 
     '---------------------------------------------------------------------------------------------
@@ -90,12 +88,12 @@ Public Class ProDATIParticelleTests
     ' Another database file (SQLite, as the OleDb replacement opens it) made by the SQL given.
     Private Function Database(percorso As String, ParamArray sql() As String) As String
         File.WriteAllBytes(percorso, {})
-        Using c As New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & percorso)
-            c.Open()
-            For Each s In sql
-                Call New OleDbCommand(s, c).ExecuteNonQuery()
-            Next
-        End Using
+        Dim c = Progetto.OleDb("OleDbConnection", "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & percorso)
+        c.Open()
+        For Each s In sql
+            Progetto.OleDb("OleDbCommand", s, c).ExecuteNonQuery()
+        Next
+        c.Close()
         Return percorso
     End Function
 
