@@ -664,7 +664,7 @@ Public Class ProDATI_ListaPPCC
             '
             ' In caso di base dati non vuota  
             '
-            If C1TrueDBGrid1.Splits(0).Rows.Count - 1 <> 0 Then
+            If C1TrueDBGrid1.Splits(0).Rows.Count - 1 <> -1 Then
                 MsgBox("Importazione possibile solo con base dati vuota ...", MsgBoxStyle.Exclamation, "Zaldenix Info")
                 Exit Sub
             End If
@@ -772,8 +772,8 @@ Public Class ProDATI_ListaPPCC
             Cursor = Cursors.WaitCursor
             '
             If myResult = DialogResult.Yes Then
-                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
-                    C1TrueDBGrid1.Row = i
+                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
+                    C1TrueDBGrid1.Row = 0
                     C1TrueDBGrid1.Delete()
                     Update_DataBASE()
                 Next
@@ -1073,7 +1073,7 @@ Public Class ProDATI_ListaPPCC
                 '
                 Cursor = Cursors.WaitCursor
                 '
-                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
                     C1TrueDBGrid1.Row = i
                     C1TrueDBGrid1.Columns("PROGRESSIVO_PROGETTO").Value = myString.ToString
                     '

@@ -23,6 +23,7 @@ Public Class ProDATIParticelleTests
         RalreNo.My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = Cartella
         RalreNo.My.Settings.User_MYDOCUMENT_FOLDER = Cartella
         RalreNo.My.Forms.MDIParent1.Show()
+        Dialoghi.Avvia(DialogResult.OK)
         Return Cartella
     End Function
 
@@ -191,7 +192,7 @@ Public Class ProDATIParticelleTests
         Dim f = Lista()
         Dialoghi.Avvia(DialogResult.Yes, "20")
         f.ToolStripButton6.PerformClick()
-        Assert.Equal({"20", "21", "22"}, Valori("SELECT PROGRESSIVO_PROGETTO FROM ZALDENIX_LISTA_PROGETTO ORDER BY NUMERO, FOGLIO"))
+        Assert.Equal({"20", "21", "22"}, Valori("SELECT PROGRESSIVO_PROGETTO FROM ZALDENIX_LISTA_PROGETTO ORDER BY ID"))
         Chiudi(f)
     End Sub
 
