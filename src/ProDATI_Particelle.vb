@@ -732,7 +732,7 @@ Public Class ProDATI_Particelle
                 ' database at once. If the loop stops partway, the earlier deletions are already
                 ' saved.
                 For i As Integer = 0 To Me.C1TrueDBGrid1.Splits(0).Rows.Count - 1
-                    Me.C1TrueDBGrid1.Row = (i - 1)
+                    Me.C1TrueDBGrid1.Row = 0
                     Me.C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)
                 Next i

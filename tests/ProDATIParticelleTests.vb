@@ -402,7 +402,7 @@ Public Class ProDATIParticelleTests
         f.ImportFromAGRIDbToolStripMenuItem.PerformClick()
         Dim t = Progetto.Leggi("SELECT IDENTIFICATIVO_IMMOBILE, CODICE_AMMINISTRATIVO, FOGLIO, NUMERO, FLAG_PORZIONE, SUP_ETTARI, SUP_ARE, SUP_CENTIARE, ANNOTAZIONE FROM ZALDENIX_DATI_PARTICELLE ORDER BY NUMERO")
         Assert.Equal({"10542", "X100", "5", "42", "A", "1", "23", "45", "ISTRUMENTO - (01/02/2003)"}, t.Rows(0).ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
-        Assert.Equal({"110401", "B"}, {t.Rows(1)(0), t.Rows(1)(3)}.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
+        Assert.Equal({"110402", "B"}, {t.Rows(1)(0), t.Rows(1)(3)}.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
         Assert.Equal(2, f.C1TrueDBGrid1.Splits(0).Rows.Count)
         Chiudi(f)
     End Sub

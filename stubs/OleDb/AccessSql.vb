@@ -21,7 +21,7 @@ Namespace Global.System.Data.OleDb
 
         ' A Windows path (as the program builds it, with "\") read as a path of this system.
         Function Percorso(p As String) As String
-            Return If(IO.Path.DirectorySeparatorChar = "\"c, p, p.Replace("\"c, IO.Path.DirectorySeparatorChar))
+            Return ComeSulDisco(If(IO.Path.DirectorySeparatorChar = "\"c, p, p.Replace("\"c, IO.Path.DirectorySeparatorChar)))
         End Function
 
         ' Runs azione on the SQLite command for cmd. Adapters (apri) open a closed connection and
@@ -128,6 +128,20 @@ Namespace Global.System.Data.OleDb
             Return Risultato
         End Function
 
+        ' A path whose letters differ in case from the file's (the program upper-cases some, as
+        ' Windows does not mind): the path of the file as it is on the disk, where one fits.
+        Function ComeSulDisco(p As String) As String
+            If IO.File.Exists(p) OrElse Not IO.Path.IsPathRooted(p) Then Return p
+            Dim Reale = IO.Path.GetPathRoot(p)
+            For Each Parte In p.Substring(Reale.Length).Split(IO.Path.DirectorySeparatorChar)
+                If Parte = "" Then Continue For
+                Dim Trovato As String = Nothing
+                If IO.Directory.Exists(Reale) Then Trovato = IO.Directory.GetFileSystemEntries(Reale).Select(Function(x) IO.Path.GetFileName(x)).FirstOrDefault(Function(x) String.Equals(x, Parte, StringComparison.OrdinalIgnoreCase))
+                Reale = IO.Path.Combine(Reale, If(Trovato, Parte))
+            Next
+            Return Reale
+        End Function
+
     End Module
 
     ' Access Val(): the number at the start of a text ("12 B" is 12, "B" is 0).
@@ -158,7 +172,9 @@ Namespace Global.System.Data.OleDb
         Inherits SqliteFunction
         Public Overrides Function Invoke(args() As Object) As Object
             If IsDBNull(args(0)) Then Return DBNull.Value
-            Return Math.Floor(Convert.ToDouble(args(0), Globalization.CultureInfo.InvariantCulture))
+            Dim v = Math.Floor(Convert.ToDouble(args(0), Globalization.CultureInfo.InvariantCulture))
+            ' A whole number as an integer, so that it reads as text the way Access writes it ("10542", not "10542.0").
+            Return If(Math.Abs(v) < Long.MaxValue, CObj(CLng(v)), v)
         End Function
     End Class
 
