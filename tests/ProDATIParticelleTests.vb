@@ -133,6 +133,22 @@ Public Class ProDATIParticelleTests
         Chiudi(f)
     End Sub
 
+    ' A search that finds fewer rows than the row the user stood on (the last of many).
+    <Fact>
+    Public Sub Lista_F3_from_the_last_row_to_fewer_rows_shows_them()
+        Avvia()
+        Righe({1, "A001", "", "5", "3"}, {2, "B002", "", "5", "4"}, {3, "B002", "", "6", "1"})
+        Dim f = Lista()
+        Dim g = f.C1TrueDBGrid1
+        g.MoveLast()
+        g.Col = 1
+        Dialoghi.Avvia(DialogResult.No, "A*")
+        Tasto(g, Keys.F3)
+        Assert.Empty(Dialoghi.Testi)
+        Assert.Equal({"1"}, Colonna(g, "PROGRESSIVO_PROGETTO"))
+        Chiudi(f)
+    End Sub
+
     <Fact>
     Public Sub Lista_Column_Filter_turns_the_dropdowns_of_every_column_on_and_off()
         Avvia()
@@ -403,6 +419,7 @@ Public Class ProDATIParticelleTests
         Dim t = Progetto.Leggi("SELECT IDENTIFICATIVO_IMMOBILE, CODICE_AMMINISTRATIVO, FOGLIO, NUMERO, FLAG_PORZIONE, SUP_ETTARI, SUP_ARE, SUP_CENTIARE, ANNOTAZIONE FROM ZALDENIX_DATI_PARTICELLE ORDER BY NUMERO")
         Assert.Equal({"10542", "X100", "5", "42", "A", "1", "23", "45", "ISTRUMENTO - (01/02/2003)"}, t.Rows(0).ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
         Assert.Equal({"110402", "B"}, {t.Rows(1)(0), t.Rows(1)(3)}.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
+        Assert.True(IsDBNull(t.Rows(1)("ANNOTAZIONE")))
         Assert.Equal(2, f.C1TrueDBGrid1.Splits(0).Rows.Count)
         Chiudi(f)
     End Sub
