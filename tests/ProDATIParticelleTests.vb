@@ -86,6 +86,19 @@ Public Class ProDATIParticelleTests
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New KeyEventArgs(k)})
     End Sub
 
+    ' Closes the print preview, and any message it shows while it opens, as a user would.
+    Private Sub Anteprima(stampa As ToolStripButton)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                   d.DialogResult = DialogResult.OK
+                               Next
+                           End Sub
+        t.Start()
+        stampa.PerformClick()
+        t.Dispose()
+    End Sub
+
     ' Another database file (SQLite, as the OleDb replacement opens it) made by the SQL given.
     Private Function Database(percorso As String, ParamArray sql() As String) As String
         File.WriteAllBytes(percorso, {})
@@ -261,8 +274,7 @@ Public Class ProDATIParticelleTests
         Dialoghi.Avvia(DialogResult.OK, Esportato)
         f.ExportDataToolStripMenuItem.PerformClick()
         Assert.Contains("A001", File.ReadAllText(Esportato))
-        Dialoghi.Avvia(DialogResult.OK)
-        f.ToolStripButton3.PerformClick()
+        Anteprima(f.ToolStripButton3)
         Assert.Equal("Zaldenix.Evo - Archivio Dati di progetto (ZALDENIX_LISTA_PROGETTO)", f.C1TrueDBGrid1.PrintInfo.PageHeader)
         Chiudi(f)
         Assert.Contains("NUMERO", File.ReadAllText(Path.Combine(RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER, "ProDATI_ListaPPCC.xml")))
@@ -322,8 +334,7 @@ Public Class ProDATIParticelleTests
         Dialoghi.Avvia(DialogResult.OK, Esportato)
         f.ExportDataToolStripMenuItem.PerformClick()
         Assert.Contains("A001", File.ReadAllText(Esportato))
-        Dialoghi.Avvia(DialogResult.OK)
-        f.ToolStripButton3.PerformClick()
+        Anteprima(f.ToolStripButton3)
         Assert.Equal("Zaldenix.Evo - Archivio Dati di progetto (ZALDENIX_DATI_PARTICELLE)", f.C1TrueDBGrid1.PrintInfo.PageHeader)
         Chiudi(f)
         Assert.Contains("IDENTIFICATIVO_IMMOBILE", File.ReadAllText(Path.Combine(RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER, "ProDATI_Particelle.xml")))
