@@ -941,7 +941,7 @@ Public Class ProDATI_ListaPPCC
             ' Incrementa di uno il progressivo 
             '
             C1TrueDBGrid1.MoveLast()
-            Dim Progr As Integer = C1TrueDBGrid1.Columns("PROGRESSIVO_PROGETTO").Value
+            Dim Progr As Integer = TORMEDOR_dataset.Tables("ZALDENIX_LISTA_PROGETTO").Compute("Max(PROGRESSIVO_PROGETTO)", "")
             C1TrueDBGrid1.Row += 1
             C1TrueDBGrid1.Select()
             '

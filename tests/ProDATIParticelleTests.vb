@@ -202,10 +202,11 @@ Public Class ProDATIParticelleTests
     End Sub
 
     <Fact>
-    Public Sub Lista_Duplica_record_adds_the_next_progressivo_with_comune_sezione_foglio()
+    Public Sub Lista_Duplica_record_adds_the_next_progressivo_with_comune_sezione_foglio_also_after_a_sort()
         Avvia()
-        Righe({1, "A001", "S", "5", "3"}, {2, "B002", "", "6", "4"})
+        Righe({1, "B002", "", "6", "4"}, {2, "A001", "S", "5", "3"})
         Dim f = Lista()
+        f.OrdinamentoGlobaleToolStripMenuItem.PerformClick()
         f.C1TrueDBGrid1.Row = 0
         f.ToolStripButton4.PerformClick()
         Dim t = Progetto.Leggi("SELECT PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO FROM ZALDENIX_LISTA_PROGETTO WHERE PROGRESSIVO_PROGETTO = 3")
