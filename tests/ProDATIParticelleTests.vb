@@ -277,6 +277,7 @@ Public Class ProDATIParticelleTests
         Assert.Contains("A001", File.ReadAllText(Esportato))
         Anteprima(f.ToolStripButton3)
         Assert.Equal("Zaldenix.Evo - Archivio Dati di progetto (ZALDENIX_LISTA_PROGETTO)", f.C1TrueDBGrid1.PrintInfo.PageHeader)
+        File.Delete(Path.Combine(RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER, "ProDATI_ListaPPCC.xml"))
         Chiudi(f)
         Assert.Contains("NUMERO", File.ReadAllText(Path.Combine(RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER, "ProDATI_ListaPPCC.xml")))
     End Sub
