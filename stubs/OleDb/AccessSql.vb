@@ -140,7 +140,7 @@ Namespace Global.System.Data.OleDb
             For Each Parte In p.Substring(Reale.Length).Split(IO.Path.DirectorySeparatorChar)
                 If Parte = "" Then Continue For
                 Dim Trovato As String = Nothing
-                If IO.Directory.Exists(Reale) Then Trovato = IO.Directory.GetFileSystemEntries(Reale).Select(Function(x) IO.Path.GetFileName(x)).FirstOrDefault(Function(x) String.Equals(x, Parte, StringComparison.OrdinalIgnoreCase))
+                If IO.Directory.Exists(Reale) AndAlso Not IO.Directory.Exists(IO.Path.Combine(Reale, Parte)) Then Trovato = IO.Directory.GetFileSystemEntries(Reale).Select(Function(x) IO.Path.GetFileName(x)).FirstOrDefault(Function(x) String.Equals(x, Parte, StringComparison.OrdinalIgnoreCase))
                 Reale = IO.Path.Combine(Reale, If(Trovato, Parte))
             Next
             Return Reale
