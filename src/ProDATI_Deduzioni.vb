@@ -421,22 +421,22 @@ Public Class ProDATI_Deduzioni
     End Sub
 
     ''' <summary>
-    ''' The checked state is read once, before the loop. When the item was checked, the filter
-    ''' dropdowns are turned on and the item becomes unchecked, and the reverse happens otherwise.
+    ''' The checked state is read once, before the loop. When the item was unchecked, the filter
+    ''' dropdowns are turned on and the item becomes checked, and the reverse happens otherwise.
     ''' With no columns, nothing changes.
     ''' </summary>
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
-            Dim Filtro_Attivo As Boolean = ColumnFilterToolStripMenuItem.Checked
+            Dim Filtro_Attivo As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For I As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                 If (Filtro_Attivo) Then
                     C1TrueDBGrid1.Columns(I).FilterDropdown = True
                     C1TrueDBGrid1.Columns(I).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(I).FilterDropdown = False
                     C1TrueDBGrid1.Columns(I).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
 
@@ -754,7 +754,7 @@ Public Class ProDATI_Deduzioni
             MSGB_Result = MessageBox.Show("Do you want to delete all filtered data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             Cursor = Cursors.WaitCursor
             If MSGB_Result = vbYes Then
-                For I As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For I As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = I
                     C1TrueDBGrid1.Delete()
                     ' Each deletion is written to the database at once by calling the Save

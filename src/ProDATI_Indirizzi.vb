@@ -504,18 +504,19 @@ Public Class ProDATI_Indirizzi
         Try
 
             ' Aggiungo o rimuovo FILTER DropDOWN BUTTON da tutte le colonne
+            Dim Filtro_Attivo As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For Numero_Colonne As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
 
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro_Attivo Then
                     ' aggiungo FILTER DropDOWN BUTTON
                     C1TrueDBGrid1.Columns(Numero_Colonne).FilterDropdown = True
                     C1TrueDBGrid1.Columns(Numero_Colonne).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     ' Rimuovo FILTER DropDOWN BUTTON
                     C1TrueDBGrid1.Columns(Numero_Colonne).FilterDropdown = False
                     C1TrueDBGrid1.Columns(Numero_Colonne).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
 
             Next
@@ -854,7 +855,7 @@ Public Class ProDATI_Indirizzi
             If DIALOG_result = System.Windows.Forms.DialogResult.Yes Then
                 ' The upper bound is read once, before the first deletion. The loop runs as many
                 ' times as there were rows when it started.
-                For n As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
+                For n As Integer = C1TrueDBGrid1.Splits(0).Rows.Count To 1 Step -1
 
                     C1TrueDBGrid1.Row = n - 1
                     C1TrueDBGrid1.Delete()

@@ -400,15 +400,16 @@ Public Class ProDATI_Porzioni
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
             Dim TORMEDOR_COLUMNS_Count As Int32 = C1TrueDBGrid1.Columns.Count - 1
+            Dim Filtro_Attivo As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For TORMEDOR_Col = 0 To TORMEDOR_COLUMNS_Count
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro_Attivo Then
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterDropdown = True
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterDropdown = False
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
         Catch ex As Exception
@@ -735,7 +736,7 @@ Public Class ProDATI_Porzioni
 
             Me.Cursor = Cursors.WaitCursor
             If TORMEDOR_Rispondi = Windows.Forms.DialogResult.Yes Then
-                For TORMEDOR_Row_numer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For TORMEDOR_Row_numer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = TORMEDOR_Row_numer
                     C1TrueDBGrid1.Delete()
                     Call SaveDBbutton_Click(sender, e)

@@ -378,15 +378,16 @@ Public Class ProDATI_Proprietari
 
   Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
     Try
+      Dim Filtro_Attivo As Boolean = Not ColumnFilterToolStripMenuItem.Checked
       For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
-        If ColumnFilterToolStripMenuItem.Checked = True Then
+        If Filtro_Attivo Then
           C1TrueDBGrid1.Columns(i).FilterDropdown = True
           C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-          ColumnFilterToolStripMenuItem.Checked = False
+          ColumnFilterToolStripMenuItem.Checked = True
         Else
           C1TrueDBGrid1.Columns(i).FilterDropdown = False
           C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-          ColumnFilterToolStripMenuItem.Checked = True
+          ColumnFilterToolStripMenuItem.Checked = False
         End If
       Next
     Catch ex As Exception
@@ -694,7 +695,7 @@ Public Class ProDATI_Proprietari
       If result = DialogResult.Yes Then
         ' Runs Rows.Count times, deleting one displayed row per pass. Each deletion is written at
         ' once through SaveDBbutton_Click, which also disables Save.
-        For i = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2 Step 1
+        For i = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
           C1TrueDBGrid1.Row = i
           C1TrueDBGrid1.Delete()
           SaveDBbutton_Click(sender, e)

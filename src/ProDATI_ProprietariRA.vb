@@ -395,15 +395,16 @@ Public Class ProDATI_ProprietariRA
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
             Dim i As Integer
+            Dim Filtro_Attivo As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For i = 0 To C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked Then
+                If Filtro_Attivo Then
                     C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
 
@@ -602,7 +603,7 @@ Public Class ProDATI_ProprietariRA
             ' The wait cursor is set even when the answer is No, and it is reset below.
             Me.Cursor = Cursors.WaitCursor
             If DLG_Resp = DialogResult.Yes Then
-                For i As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For i As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = i
                     C1TrueDBGrid1.Delete()
                     ' Each deletion is written to the database at once, not in one batch at the

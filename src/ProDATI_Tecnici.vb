@@ -425,7 +425,7 @@ Public Class ProDATI_Tecnici
     Private Sub ColumnFilterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         'Controllo i dati della griglia C1TrueDBGrid1
         Try
-            Dim bAttiva As Boolean = ColumnFilterToolStripMenuItem.Checked
+            Dim bAttiva As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             Dim i As Integer
             For i = 0 To C1TrueDBGrid1.Columns.Count - 1
                 If bAttiva = True Then
@@ -436,7 +436,7 @@ Public Class ProDATI_Tecnici
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
                 End If
             Next i
-            ColumnFilterToolStripMenuItem.Checked = Not bAttiva
+            ColumnFilterToolStripMenuItem.Checked = bAttiva
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim mb As System.Reflection.MethodBase = New StackFrame().GetMethod()

@@ -353,16 +353,16 @@ Private Sub ColumnFilterToolStripMenuItem_Click(ByVal sender As System.Object, B
  Try
   ' Checked is read once before the loop, so setting it inside the loop never changes the branch
   ' taken for the remaining columns.
-  Dim Filtro_Attivo As Boolean = ColumnFilterToolStripMenuItem.Checked
+  Dim Filtro_Attivo As Boolean = Not ColumnFilterToolStripMenuItem.Checked
   For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
    If Filtro_Attivo Then
     C1TrueDBGrid1.Columns(i).FilterDropdown = True
     C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-    ColumnFilterToolStripMenuItem.Checked = False
+    ColumnFilterToolStripMenuItem.Checked = True
    Else
     C1TrueDBGrid1.Columns(i).FilterDropdown = False
     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-    ColumnFilterToolStripMenuItem.Checked = True
+    ColumnFilterToolStripMenuItem.Checked = False
    End If
   Next
  Catch ex As Exception
@@ -617,7 +617,7 @@ Private Sub DeleteFilteredDataToolStripMenuItem_Click(ByVal sender As System.Obj
   Dim retval As DialogResult = MessageBox.Show("Do you want to delete all filtered data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
   Me.Cursor = Cursors.WaitCursor
   If retval = Windows.Forms.DialogResult.Yes Then
-   For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
+   For i As Integer = C1TrueDBGrid1.Splits(0).Rows.Count To 1 Step -1
     C1TrueDBGrid1.Row = i - 1
     C1TrueDBGrid1.Delete()
     ' Each deletion is written at once through the Save handler.
