@@ -22,10 +22,15 @@ Public Module Dialoghi
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Modal Then Continue For
+        ' Only the topmost modal form: one shown over another (an error in a preview) goes first.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal).Reverse().Take(1).ToList()
             Dim Caselle = f.Controls.OfType(Of TextBox)().ToList()
-            If Caselle.Count > 0 AndAlso Input.Count > 0 Then
+            ' A file dialog (Mono draws it as a form): the queued string is the file name, then Open/Save.
+            Dim NomeFile = f.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+            If NomeFile IsNot Nothing AndAlso Input.Count > 0 Then
+                NomeFile.Text = Input.Dequeue()
+                f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+            ElseIf Caselle.Count > 0 AndAlso Input.Count > 0 Then
                 Caselle(0).Text = Input.Dequeue()
                 f.DialogResult = DialogResult.OK
             Else

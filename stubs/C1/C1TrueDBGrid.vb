@@ -80,7 +80,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 .Dock = DockStyle.Fill,
                 .AutoGenerateColumns = False,
                 .AllowUserToOrderColumns = False,
-                .AllowUserToAddRows = True,
+                .AllowUserToAddRows = False,
                 .AllowUserToDeleteRows = True,
                 .SelectionMode = DataGridViewSelectionMode.CellSelect,
                 .MultiSelect = False,
@@ -455,7 +455,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         ''' <summary>Deletes the current row from the bound data.</summary>
         Public Sub Delete()
             If _bs Is Nothing OrElse _bs.Count = 0 OrElse _bs.Position < 0 Then Exit Sub
-            View.CancelEdit()
+            If View.IsCurrentCellInEditMode Then View.CancelEdit()
             _bs.RemoveAt(_bs.Position)
         End Sub
 
