@@ -151,33 +151,6 @@ Public Class ProDATIEditorsTests
     End Sub
 
     <Fact>
-    Public Sub Filtro_colonne_si_accende_e_si_spegne()
-        Tecnici("Rossi|A")
-        Dim f = Apri("ProDATI_Tecnici")
-        Dim g = Griglia(f)
-        Dim Voce_Filtro = CType(Voce(f, "ColumnFilterToolStripMenuItem"), ToolStripMenuItem)
-        Clic(f, "ColumnFilterToolStripMenuItem")
-        Assert.True(Voce_Filtro.Checked)
-        Assert.All(g.Columns.Cast(Of C1DataColumn), Sub(c) Assert.True(c.FilterDropdown AndAlso c.FilterMultiSelect))
-        Clic(f, "ColumnFilterToolStripMenuItem")
-        Assert.False(Voce_Filtro.Checked)
-        Assert.All(g.Columns.Cast(Of C1DataColumn), Sub(c) Assert.False(c.FilterDropdown))
-    End Sub
-
-    <Fact>
-    Public Sub Cancella_i_dati_filtrati()
-        Tecnici("Rossi|A", "Bianchi|B", "Rossetti|C", "Rossini|D", "Verdi|E")
-        Dim f = Apri("ProDATI_Tecnici")
-        Dim g = Griglia(f)
-        g.Columns("TECNICO").FilterText = "ross"
-        Assert.Equal(3, g.Splits(0).Rows.Count)
-        Dialoghi.Avvia(DialogResult.Yes)
-        Clic(f, "DeleteFilteredDataToolStripMenuItem")
-        Assert.Contains("All data filtered deleted ... ", Dialoghi.Testi)
-        Assert.Equal({"Bianchi", "Verdi"}, Valori("SELECT TECNICO FROM ZALDENIX_TECNICI ORDER BY TECNICO"))
-    End Sub
-
-    <Fact>
     Public Sub Esporta_le_righe_in_un_file()
         Tecnici("Rossi|Comune")
         Dim f = Apri("ProDATI_Tecnici")
@@ -243,6 +216,187 @@ Public Class ProDATIEditorsTests
         Assert.Equal("Comune", Cella.Text)
         Cella.PerformClick()
         Assert.Equal("Comune", Clipboard.GetText())
+    End Sub
+
+    ' Column Filter and Delete Filtered data are written differently in each editor: tried in all seven.
+    <Theory>
+    <InlineData("ProDATI_Tecnici", "ZALDENIX_TECNICI", "TECNICO")>
+    <InlineData("ProDATI_Deduzioni", "ZALDENIX_DATI_PARTICELLE_DEDUZIONI", "SIMBOLO_DEDUZIONE")>
+    <InlineData("ProDATI_Indirizzi", "ZALDENIX_DATI_INDIRIZZI", "COGNOMENOME_RAGIONESOCIALE")>
+    <InlineData("ProDATI_Porzioni", "ZALDENIX_DATI_PARTICELLE_PORZIONI", "QUALITA")>
+    <InlineData("ProDATI_Proprietari", "ZALDENIX_DATI_PROPRIETARI", "COGNOME_RAGIONESOCIALE")>
+    <InlineData("ProDATI_ProprietariRA", "ZALDENIX_DATI_PROPRIETARI", "COGNOME_RAGIONESOCIALE")>
+    <InlineData("ProDATI_Riserve", "ZALDENIX_DATI_PARTICELLE_RISERVE", "CODICE_RISERVA")>
+    Public Sub Filtro_colonne_e_cancella_i_dati_filtrati(nome As String, tabella As String, campo As String)
+        Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES ('A001', '', '1', '10')")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, IDENTIFICATIVO_IMMOBILE) VALUES ('A001', '', '1', '10', '77')")
+        Dim Immobile = If(tabella = "ZALDENIX_TECNICI", "ENTE", If(tabella = "ZALDENIX_DATI_INDIRIZZI", "CODICE_FISCALE", "IDENTIFICATIVO_IMMOBILE"))
+        For Each v In {"Rossi", "Bianchi", "Rossetti", "Rossini"}
+            Progetto.Esegui("INSERT INTO " & tabella & " (" & campo & ", " & Immobile & ") VALUES (?, '77')", v)
+        Next
+        If tabella = "ZALDENIX_DATI_PROPRIETARI" Then Progetto.Esegui("UPDATE ZALDENIX_DATI_PROPRIETARI SET INVIO_DOC_1 = 0")
+        Dim f = Apri(nome)
+        Dim g = Griglia(f)
+        Assert.Equal(4, g.Splits(0).Rows.Count)
+        Dim Filtro = CType(Voce(f, "ColumnFilterToolStripMenuItem"), ToolStripMenuItem)
+        Clic(f, "ColumnFilterToolStripMenuItem")
+        Assert.True(Filtro.Checked)
+        Assert.All(g.Columns.Cast(Of C1DataColumn), Sub(c) Assert.True(c.FilterDropdown AndAlso c.FilterMultiSelect))
+        Clic(f, "ColumnFilterToolStripMenuItem")
+        Assert.False(Filtro.Checked)
+        Assert.All(g.Columns.Cast(Of C1DataColumn), Sub(c) Assert.False(c.FilterDropdown))
+
+        g.Columns(campo).FilterText = "ross"
+        Assert.Equal(3, g.Splits(0).Rows.Count)
+        Dialoghi.Avvia(DialogResult.Yes)
+        Clic(f, "DeleteFilteredDataToolStripMenuItem")
+        Assert.Contains("All data filtered deleted ... ", Dialoghi.Testi)
+        Assert.Equal({"Bianchi"}, Valori("SELECT " & campo & " FROM " & tabella))
+    End Sub
+
+    ' ---- Import from XREF db: another project's .accdb with the 2000_* tables ----
+
+    Private Function Database(nome As String, sql As String) As String
+        Dim Percorso = Path.Combine(Cartella, nome)
+        File.WriteAllBytes(Percorso, {})
+        Dim Connessione = Progetto.OleDb("OleDbConnection", "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Percorso)
+        Connessione.Open()
+        Progetto.OleDb("OleDbCommand", sql, Connessione).ExecuteNonQuery()
+        Connessione.Close()
+        Return Percorso
+    End Function
+
+    Private Function Catasto() As String
+        Return Database("Catasto.accdb",
+            "CREATE TABLE [2000_DATI_PARTICELLE_DEDUZIONI] (CODICE_AMMINISTRATIVO TEXT, SEZIONE TEXT, IDENTIFICATIVO_IMMOBILE TEXT, TIPO_IMMOBILE TEXT, PROGRESSIVO TEXT, TIPO_RECORD TEXT, SIMBOLO_DEDUZIONE TEXT);" &
+            "INSERT INTO [2000_DATI_PARTICELLE_DEDUZIONI] VALUES ('H501', 'A', '1001', 'T', '1', '5', 'D7');" &
+            "CREATE TABLE [2000_DATI_INDIRIZZI] (CODICE_FISCALE TEXT, COGNOMENOME_RAGIONESOCIALE TEXT, DATA_DI_NASCITA TEXT, LUOGO_DI_NASCITA TEXT, PROVINCIA_DI_NASCITA TEXT, COMUNE_DI_RESIDENZA TEXT, LOCALITA_DI_RESIDENZA TEXT, PROVINCIA_DI_RESIDENZA TEXT, INDIRIZZO_DI_RESIDENZA TEXT, CIVICO_DI_RESIDENZA TEXT, CAP_RESIDENZA TEXT);" &
+            "INSERT INTO [2000_DATI_INDIRIZZI] VALUES ('RSSMRA65C21H501X', 'ROSSI MARIO', '21/03/1965', 'ROMA', 'RM', 'ROMA', '', 'RM', 'VIA APPIA', '12', '00184');" &
+            "CREATE TABLE [2000_DATI_PARTICELLE_PORZIONI] (CODICE_AMMINISTRATIVO TEXT, SEZIONE TEXT, IDENTIFICATIVO_IMMOBILE TEXT, TIPO_IMMOBILE TEXT, PROGRESSIVO TEXT, TIPO_RECORD TEXT, IDENTIFICATIVO_PORZIONE TEXT, QUALITA TEXT, CLASSE TEXT, SUP_ETTARI DOUBLE, SUP_ARE DOUBLE, SUP_CENTIARE DOUBLE);" &
+            "INSERT INTO [2000_DATI_PARTICELLE_PORZIONI] VALUES ('H501', 'A', '1001', 'T', '1', '4', 'AA', '1', '2', 0, 12, 35);" &
+            "CREATE TABLE [2000_DATI_PARTICELLE_RISERVE] (CODICE_AMMINISTRATIVO TEXT, SEZIONE TEXT, IDENTIFICATIVO_IMMOBILE TEXT, TIPO_IMMOBILE TEXT, PROGRESSIVO TEXT, TIPO_RECORD TEXT, CODICE_RISERVA TEXT, PARTITA_ISCRIZIONE_RISERVA TEXT);" &
+            "INSERT INTO [2000_DATI_PARTICELLE_RISERVE] VALUES ('H501', 'A', '1001', 'T', '1', '6', 'R3', '4455');" &
+            "CREATE TABLE [2000_DATI_TITOLARITA] (IDENTIFICATIVO_IMMOBILE TEXT, TIPO_IMMOBILE TEXT, CODICE_DIRITTO TEXT, TITOLO_NON_CODIFICATO TEXT, QUOTA_NUMERATORE DOUBLE, QUOTA_DENOMINATORE DOUBLE, REGIME TEXT, SOGGETTO_DI_RIFERIMENTO TEXT, PARTITA TEXT, CODICE_AMMINISTRATIVO TEXT, SEZIONE TEXT, IDENTIFICATIVO_SOGGETTO TEXT);" &
+            "INSERT INTO [2000_DATI_TITOLARITA] VALUES ('1001', 'T', '1', '', 1, 2, '', '', '77', 'H501', 'A', 'S1');" &
+            "INSERT INTO [2000_DATI_TITOLARITA] VALUES ('1002', 'T', '2', '', 1, 1, '', '', '78', 'H501', 'A', 'S2');" &
+            "CREATE TABLE [2000_DATI_PERSONEFISICHE] (IDENTIFICATIVO_SOGGETTO TEXT, TIPO_SOGGETTO TEXT, COGNOME TEXT, NOME TEXT, SESSO TEXT, DATA_DI_NASCITA TEXT, LUOGO_DI_NASCITA TEXT, CODICE_FISCALE TEXT, INDICAZIONI_SUPPLEMENTARI TEXT);" &
+            "INSERT INTO [2000_DATI_PERSONEFISICHE] VALUES ('S1', 'P', 'ROSSI', 'MARIO', '1', '21031965', 'H501', 'RSSMRA65C21H501X', '');" &
+            "CREATE TABLE [2000_DATI_PERSONEGIURIDICHE] (IDENTIFICATIVO_SOGGETTO TEXT, TIPO_SOGGETTO TEXT, DENOMINAZIONE TEXT, SEDE TEXT, CODICE_FISCALE TEXT);" &
+            "INSERT INTO [2000_DATI_PERSONEGIURIDICHE] VALUES ('S2', 'G', 'ACME SPA', 'H501', '01234567890');")
+    End Function
+
+    <Theory>
+    <InlineData("ProDATI_Deduzioni", "SELECT DATA_ESTRAZIONEDATI_UTE, IDENTIFICATIVO_IMMOBILE, SIMBOLO_DEDUZIONE FROM ZALDENIX_DATI_PARTICELLE_DEDUZIONI", "1001 D7")>
+    <InlineData("ProDATI_Indirizzi", "SELECT DATA_ESTRAZIONEDATI, COGNOMENOME_RAGIONESOCIALE, INDIRIZZO_DI_RESIDENZA, CAP_RESIDENZA FROM ZALDENIX_DATI_INDIRIZZI", "ROSSI MARIO VIA APPIA 00184")>
+    <InlineData("ProDATI_Porzioni", "SELECT DATA_ESTRAZIONEDATI_UTE, QUALITA, CLASSE, SUP_ARE, SUP_CENTIARE FROM ZALDENIX_DATI_PARTICELLE_PORZIONI", "1 2 12 35")>
+    <InlineData("ProDATI_Riserve", "SELECT DATA_ESTRAZIONEDATI_UTE, CODICE_RISERVA, PARTITA_ISCRIZIONE_RISERVA FROM ZALDENIX_DATI_PARTICELLE_RISERVE", "R3 4455")>
+    <InlineData("ProDATI_Proprietari", "SELECT DATA_ESTRAZIONEDATI_UTE, IDENTIFICATIVO_IMMOBILE, COGNOME_RAGIONESOCIALE, NOME, SEDE, QUOTA_DENOMINATORE FROM ZALDENIX_DATI_PROPRIETARI ORDER BY IDENTIFICATIVO_IMMOBILE", "1001 ROSSI MARIO  2", "1002 ACME SPA  H501 1")>
+    Public Sub Importa_da_XREF_nella_tabella_vuota(nome As String, sql As String, ParamArray righe() As String)
+        Dim File_Catasto = Catasto()
+        Dim f = Apri(nome)
+        Dialoghi.Avvia(DialogResult.OK, File_Catasto)
+        Clic(f, "ImportFromXREFToolStripMenuItem")
+        Dim Letti = Progetto.Leggi(sql).Rows.Cast(Of DataRow)
+        Assert.Equal(righe, Letti.Select(Function(r) String.Join(" ", r.ItemArray.Skip(1))))
+        Assert.All(Letti, Sub(r) Assert.Equal(Oggi, r(0)))
+        Assert.Equal(righe.Length, Griglia(f).Splits(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Importa_da_XREF_solo_in_tabella_vuota()
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE_RISERVE (CODICE_RISERVA) VALUES ('R1')")
+        Dim f = Apri("ProDATI_Riserve")
+        Dialoghi.Avvia(DialogResult.OK, Catasto())
+        Clic(f, "ImportFromXREFToolStripMenuItem")
+        Assert.Equal({"Importazione possibile solo con base dati vuota ..."}, Dialoghi.Testi)
+        Assert.Equal({"R1"}, Valori("SELECT CODICE_RISERVA FROM ZALDENIX_DATI_PARTICELLE_RISERVE"))
+    End Sub
+
+    ' ---- ProDATI_Proprietari ----
+
+    <Fact>
+    Public Sub Proprietari_aggiorna_data_di_nascita()
+        For Each d In {"21031965", ""}
+            Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (COGNOME_RAGIONESOCIALE, DATA_DI_NASCITA) VALUES ('Rossi', ?)", d)
+        Next
+        Dim f = Apri("ProDATI_Proprietari")
+        Dialoghi.Avvia(DialogResult.Yes)
+        Clic(f, "ToolStripButton4")
+        Assert.Equal({"Si vuole aggiornare il formato della data di nascita ?", "Aggiornamento dati eseguito ..."}, Dialoghi.Testi)
+        Assert.Equal({"21/03/1965", ""}, Valori("SELECT DATA_DI_NASCITA FROM ZALDENIX_DATI_PROPRIETARI ORDER BY ID"))
+        Assert.Equal({"21/03/1965", ""}, Valori(Griglia(f), "DATA_DI_NASCITA"))
+    End Sub
+
+    <Theory>
+    <InlineData("ProDATI_Proprietari")>
+    <InlineData("ProDATI_ProprietariRA")>
+    Public Sub Proprietari_cancella_tutti_i_dati(nome As String)
+        For Each c In {"Rossi", "Bianchi"}
+            Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (COGNOME_RAGIONESOCIALE, INVIO_DOC_1) VALUES (?, 0)", c)
+        Next
+        Dim f = Apri(nome)
+        Dialoghi.Avvia(DialogResult.Yes)
+        Clic(f, "DeleteAllDataToolStripMenuItem")
+        Assert.Equal({"Do you want to delete all data ?", "All data deleted ... "}, Dialoghi.Testi)
+        Assert.Empty(Valori("SELECT * FROM ZALDENIX_DATI_PROPRIETARI"))
+        Assert.Equal(0, Griglia(f).Splits(0).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Proprietari_azzera_le_celle_vuote()
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (COGNOME_RAGIONESOCIALE) VALUES ('Rossi')")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (COGNOME_RAGIONESOCIALE, OCCUPARE_MAGGIORAZIONIPERC, COD_RA) VALUES ('Bianchi', 25, 7)")
+        Dim f = Apri("ProDATI_Proprietari")
+        Clic(f, "ClearNullCellValueToolStripMenuItem")
+        Assert.Equal({"0 0 0 0", "25 0 7 0"}, Progetto.Leggi("SELECT OCCUPARE_MAGGIORAZIONIPERC, IND_EXTRA3_MAGGIORAZIONIPERC, COD_RA, PROG_MOD69_AGENZIAENTRATE FROM ZALDENIX_DATI_PROPRIETARI ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+    End Sub
+
+    <Fact>
+    Public Sub Proprietari_importa_da_AGRI()
+        Dim Agri = Database("Agri.mdb",
+            "CREATE TABLE BD_SOGGETTI (COMUNE TEXT, FOGLIO INTEGER, NUMERO TEXT, DENOMINAZIONE_INT TEXT, NOME_INT TEXT, SESSO_INT TEXT, DATANASCITA_INT TEXT, COMUNENASCITA_INT TEXT, CODICEFISCALE_INT TEXT, INDI_SUPP TEXT, CODICE_DIRITTO TEXT, QUOTA_DIVIDENDO DOUBLE, QUOTA_DIVISORE DOUBLE, DATA_ATTO TEXT);" &
+            "INSERT INTO BD_SOGGETTI VALUES ('G123', 5, 'A', 'ROSSI', 'MARIO', 'M', '1965-03-21 00:00:00', 'ROMA', 'RSSMRA65C21H501X', '', '1', 1, 2, '01/02/2000');" &
+            "INSERT INTO BD_SOGGETTI VALUES ('G123', 5, '12', 'BIANCHI', 'ANNA', 'F', NULL, 'BARI', 'BNCNNA70A41A662Y', '', '2', 1, 1, '03/04/2001');")
+        Dim f = Apri("ProDATI_Proprietari")
+        Dialoghi.Avvia(DialogResult.OK, Agri)
+        Clic(f, "ImportFromAGRIDbToolStripMenuItem")
+        Assert.Equal({"112701 ROSSI MARIO 21031965 ROMA 1 2 01/02/2000 0", "12812 BIANCHI ANNA 00000000 BARI 1 1 03/04/2001 0"},
+                     Progetto.Leggi("SELECT IDENTIFICATIVO_IMMOBILE, COGNOME_RAGIONESOCIALE, NOME, DATA_DI_NASCITA, LUOGO_DI_NASCITA, QUOTA_NUMERATORE, QUOTA_DENOMINATORE, NOTE_GENERICHE_CON, COD_RA FROM ZALDENIX_DATI_PROPRIETARI ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+        Assert.Equal(2, Griglia(f).Splits(0).Rows.Count)
+    End Sub
+
+    ' ---- ProDATI_ProprietariRA ----
+
+    Private Sub Proprietari_del_progetto()
+        Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES ('A001', '', '1', '10'), ('A001', '', '1', '11')")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, IDENTIFICATIVO_IMMOBILE) VALUES ('A001', '', '1', '10', '77'), ('A001', '', '1', '11', '78'), ('A001', '', '1', '12', '79')")
+        For Each p In {"Rossi|Mario|RSSMRA|77|0", "Bianchi|Anna|BNCNNA|77|0", "Bianchi|Anna|BNCNNA|78|0", "Verdi|Luca|VRDLCU|79|0", "Neri|Ugo|NREUGO|78|-1"}
+            Dim v = p.Split("|"c)
+            Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (COGNOME_RAGIONESOCIALE, NOME, CODICE_FISCALE, IDENTIFICATIVO_IMMOBILE, INVIO_DOC_1) VALUES (?, ?, ?, ?, ?)", v(0), v(1), v(2), v(3), CInt(v(4)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ProprietariRA_numera_le_raccomandate()
+        Proprietari_del_progetto()
+        Dim f = Apri("ProDATI_ProprietariRA")
+        Assert.Equal({"Bianchi", "Bianchi", "Rossi"}, Valori(Griglia(f), "COGNOME_RAGIONESOCIALE"))
+        CType(Voce(f, "RibbonTextBox1"), ToolStripItem).Text = "100"
+        Dialoghi.Avvia(DialogResult.Yes)
+        Clic(f, "ToolStripButton4")
+        Assert.Contains("Aggiornamento dati eseguito ...", Dialoghi.Testi)
+        Assert.Equal({"Rossi 101", "Bianchi 100", "Bianchi 100", "Verdi ", "Neri "},
+                     Progetto.Leggi("SELECT COGNOME_RAGIONESOCIALE, COD_RA FROM ZALDENIX_DATI_PROPRIETARI ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1).ToString()))
+    End Sub
+
+    <Fact>
+    Public Sub ProprietariRA_senza_numero_di_partenza_non_numera()
+        Proprietari_del_progetto()
+        Dim f = Apri("ProDATI_ProprietariRA")
+        Dialoghi.Avvia(DialogResult.Yes)
+        Clic(f, "ToolStripButton4")
+        Assert.Contains("Inserire codice RA ...", Dialoghi.Testi)
+        Assert.All(Valori("SELECT COD_RA FROM ZALDENIX_DATI_PROPRIETARI"), Sub(c) Assert.Equal("", c))
     End Sub
 
 End Class

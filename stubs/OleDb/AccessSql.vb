@@ -162,7 +162,8 @@ Namespace Global.System.Data.OleDb
         Inherits SqliteFunction
         Public Overrides Function Invoke(args() As Object) As Object
             If IsDBNull(args(0)) Then Return DBNull.Value
-            Return Math.Floor(Convert.ToDouble(args(0), Globalization.CultureInfo.InvariantCulture))
+            ' A whole number, kept as an integer: written into a text column it reads 112701, as in Access, not 112701.0.
+            Return CLng(Math.Floor(Convert.ToDouble(args(0), Globalization.CultureInfo.InvariantCulture)))
         End Function
     End Class
 
