@@ -188,9 +188,11 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End Get
             Set(value As Integer)
                 _rowHeight = Math.Max(3, value)
-                View.RowTemplate.Height = _rowHeight
+                ' Mono's view draws no text in a row lower than its font plus 6 pixels (17 at 8.25 pt).
+                Dim h As Integer = Math.Max(_rowHeight, View.Font.Height + 6)
+                View.RowTemplate.Height = h
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = _rowHeight
+                    r.Height = h
                 Next
             End Set
         End Property
@@ -218,6 +220,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
             View.ColumnHeadersDefaultCellStyle.Font = f
             FilterPanel.Font = f
             FilterPanel.Height = f.Height + 8
+            RowHeight = _rowHeight
             LayoutFilterBar()
         End Sub
 #End Region
