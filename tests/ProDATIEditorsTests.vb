@@ -168,7 +168,7 @@ Public Class ProDATIEditorsTests
         Dim f = Apri("ProDATI_Tecnici")
         Dialoghi.Avvia(DialogResult.OK)
         Clic(f, "ToolStripButton3")
-        Assert.Contains("PrintPreview", Dialoghi.Testi)
+        Assert.Equal({"PrintPreview"}, Dialoghi.Testi)
         Dim Stampa = Griglia(f).PrintInfo
         Assert.Equal("Zaldenix.Evo - Archivio Dati di progetto (ZALDENIX_TECNICI)", Stampa.PageHeader)
         Assert.True(Stampa.PageHeaderStyle.Font.Bold)

@@ -1033,6 +1033,11 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Public Sub PrintPreview()
             Dim pi As PreviewInfo = _grid.PreviewInfo
+            ' With no printer installed Mono's preview shows only an error: the pages are drawn on images.
+            If PrinterSettings.InstalledPrinters.Count = 0 Then
+                PreviewOnImages(pi)
+                Exit Sub
+            End If
             Using dlg As New PrintPreviewDialog With {.Document = MakeDocument(), .Text = pi.Caption}
                 If pi.Size.Width > 0 AndAlso pi.Size.Height > 0 Then
                     dlg.StartPosition = FormStartPosition.Manual
@@ -1040,6 +1045,36 @@ Namespace Global.C1.Win.C1TrueDBGrid
                     dlg.Size = pi.Size
                 End If
                 If pi.ZoomFactor > 0 Then dlg.PrintPreviewControl.Zoom = pi.ZoomFactor / 100
+                dlg.ShowDialog(_grid.FindForm())
+            End Using
+        End Sub
+
+        ''' <summary>The pages (A4 at 100 dpi) drawn on images, one under the other in a window.</summary>
+        Private Sub PreviewOnImages(pi As PreviewInfo)
+            Dim pages As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False, .BackColor = Color.Gray}
+            _row = 0
+            _page = 0
+            Dim more As Boolean = True
+            While more
+                Dim bmp As New Bitmap(827, 1169)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    Dim e As New PrintPageEventArgs(g, New Rectangle(80, 80, 667, 1009), New Rectangle(0, 0, 827, 1169), Nothing)
+                    PrintPage(Me, e)
+                    more = e.HasMorePages
+                End Using
+                pages.Controls.Add(New PictureBox With {.Image = bmp, .SizeMode = PictureBoxSizeMode.AutoSize, .Margin = New Padding(10)})
+            End While
+            Using dlg As New Form With {.Text = pi.Caption, .Size = New Size(900, 700), .StartPosition = FormStartPosition.CenterParent}
+                If pi.Size.Width > 0 AndAlso pi.Size.Height > 0 Then
+                    dlg.StartPosition = FormStartPosition.Manual
+                    dlg.Location = pi.Location
+                    dlg.Size = pi.Size
+                End If
+                Dim closeButton As New Button With {.Text = "Close", .Dock = DockStyle.Top, .DialogResult = DialogResult.Cancel}
+                dlg.Controls.Add(pages)
+                dlg.Controls.Add(closeButton)
+                dlg.CancelButton = closeButton
                 dlg.ShowDialog(_grid.FindForm())
             End Using
         End Sub
