@@ -168,7 +168,7 @@ Public Class ProDATIEditorsTests
         Dim f = Apri("ProDATI_Tecnici")
         Dialoghi.Avvia(DialogResult.OK)
         Clic(f, "ToolStripButton3")
-        Assert.Equal({"PrintPreview"}, Dialoghi.Testi)
+        Assert.StartsWith("PrintPreview", Dialoghi.Testi.Single())
         Dim Stampa = Griglia(f).PrintInfo
         Assert.Equal("Zaldenix.Evo - Archivio Dati di progetto (ZALDENIX_TECNICI)", Stampa.PageHeader)
         Assert.True(Stampa.PageHeaderStyle.Font.Bold)

@@ -270,8 +270,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If bs IsNot Nothing AndAlso _bs IsNot bs Then AddHandler bs.ListChanged, AddressOf List_Changed
             _bs = bs
             If Not holdFields OrElse _columns.Count = 0 OrElse _columns.AutoMade Then _columns.FromList(bs)
-            BuildViewColumns()
             View.DataSource = bs
+            BuildViewColumns()
             ApplyFilter()
             RowHeight = _rowHeight
         End Sub
@@ -303,14 +303,18 @@ Namespace Global.C1.Win.C1TrueDBGrid
                     _columns.FromList(_bs)
                     BuildViewColumns()
                 End If
-            ElseIf e.ListChangedType = ListChangedType.Reset OrElse e.ListChangedType = ListChangedType.ItemAdded Then
-                If View.RowTemplate.Height <> _rowHeight Then View.RowTemplate.Height = _rowHeight
+            ElseIf e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _bs.Count - 1 AndAlso
+                   TypeOf _bs(e.NewIndex) Is DataRowView AndAlso CType(_bs(e.NewIndex), DataRowView).IsNew Then
+                ' A row added through the list (the navigator's Add) becomes the current row.
+                If _bs.Position <> e.NewIndex AndAlso e.NewIndex < View.Rows.Count Then View.CurrentCell = View(Math.Max(0, Col), e.NewIndex)
             End If
         End Sub
 
         ''' <summary>One view column per grid column, in the grid's order.</summary>
         Friend Sub BuildViewColumns()
-            Dim widths As New Dictionary(Of C1DataColumn, Integer)
+            ' The view binds its columns to the list when it is given the list, so it is given it again.
+            Dim src As Object = View.DataSource
+            View.DataSource = Nothing
             View.Columns.Clear()
             For Each c As C1DataColumn In _columns
                 Dim vc As New DataGridViewTextBoxColumn With {
@@ -323,6 +327,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 View.Columns.Add(vc)
                 c.ViewColumn = vc
             Next
+            View.DataSource = src
             BuildFilterBar()
         End Sub
 
@@ -458,17 +463,27 @@ Namespace Global.C1.Win.C1TrueDBGrid
         ''' <summary>Deletes the current row from the bound data.</summary>
         Public Sub Delete()
             If _bs Is Nothing OrElse _bs.Count = 0 OrElse _bs.Position < 0 Then Exit Sub
-            If View.IsCurrentCellInEditMode Then View.CancelEdit()
+            View.CancelEdit()
             _bs.RemoveAt(_bs.Position)
         End Sub
 
+        Private _lastRow As Integer = -1
+
         Private Sub View_CurrentCellChanged(sender As Object, e As EventArgs) Handles View.CurrentCellChanged
             If View.CurrentCell IsNot Nothing Then _col = View.CurrentCell.ColumnIndex
+            ' Leaving a row whose cells were changed: the row's update is done.
+            If Row <> _lastRow AndAlso _rowDirty Then
+                _rowDirty = False
+                RaiseEvent AfterUpdate(Me, EventArgs.Empty)
+            End If
+            _lastRow = Row
             RaiseEvent RowColChange(Me, EventArgs.Empty)
         End Sub
 
         Private Sub View_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles View.CellValidating
-            If Not View.IsCurrentCellDirty Then Exit Sub
+            ' A cell edit is being committed: its text differs from the value it shows.
+            If Not View.IsCurrentCellInEditMode OrElse e.RowIndex < 0 Then Exit Sub
+            If String.Equals(Convert.ToString(e.FormattedValue), Convert.ToString(View(e.ColumnIndex, e.RowIndex).FormattedValue)) Then Exit Sub
             Dim old As Object = Nothing
             If e.RowIndex < RowCount Then old = GetBoundValue(e.RowIndex, e.ColumnIndex)
             Dim a As New BeforeColUpdateEventArgs(e.ColumnIndex, old)
@@ -489,12 +504,6 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If e.RowIndex < 0 Then Exit Sub
             _rowDirty = True
             RaiseEvent AfterColUpdate(Me, New ColEventArgs(e.ColumnIndex))
-        End Sub
-
-        Private Sub View_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles View.RowValidated
-            If Not _rowDirty Then Exit Sub
-            _rowDirty = False
-            RaiseEvent AfterUpdate(Me, EventArgs.Empty)
         End Sub
 
         Private Sub View_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles View.DataError
@@ -982,7 +991,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
     End Class
 
     ''' <summary>Printing the rows shown: a page header, the column captions, the rows, and a page
-    ''' footer in which \p is the page number, previewed in a PrintPreviewDialog.</summary>
+    ''' footer in which \p is the page number, previewed in a window of page images.</summary>
     Public Class PrintInfo
         Public Enum MeasurementDeviceEnum
             Screen
@@ -1017,65 +1026,43 @@ Namespace Global.C1.Win.C1TrueDBGrid
         End Function
 
         ''' <summary>The document that prints the rows.</summary>
-        Public Function MakeDocument() As PrintDocument
-            Dim doc As New PrintDocument With {.DocumentName = If(PageHeader, "Grid")}
+        ''' <summary>The pages drawn as images (A4 at 100 dots per inch, one-inch margins, unless
+        ''' PageSettings gives another page): Mono's own print preview needs an installed printer.</summary>
+        Friend Function RenderPages() As List(Of Image)
+            Dim bounds As New Rectangle(0, 0, 827, 1169)
+            Dim margins As New Printing.Margins(100, 100, 100, 100)
             Try
-                If PageSettings IsNot Nothing Then doc.DefaultPageSettings = PageSettings
+                If PageSettings IsNot Nothing Then
+                    bounds = New Rectangle(0, 0, PageSettings.PaperSize.Width, PageSettings.PaperSize.Height)
+                    If PageSettings.Landscape Then bounds = New Rectangle(0, 0, bounds.Height, bounds.Width)
+                    margins = PageSettings.Margins
+                End If
             Catch
             End Try
-            AddHandler doc.BeginPrint, Sub(s, e)
-                                           _row = 0
-                                           _page = 0
-                                       End Sub
-            AddHandler doc.PrintPage, AddressOf PrintPage
-            Return doc
-        End Function
-
-        Public Sub PrintPreview()
-            Dim pi As PreviewInfo = _grid.PreviewInfo
-            ' With no printer installed Mono's preview shows only an error: the pages are drawn on images.
-            If PrinterSettings.InstalledPrinters.Count = 0 Then
-                PreviewOnImages(pi)
-                Exit Sub
-            End If
-            Using dlg As New PrintPreviewDialog With {.Document = MakeDocument(), .Text = pi.Caption}
-                If pi.Size.Width > 0 AndAlso pi.Size.Height > 0 Then
-                    dlg.StartPosition = FormStartPosition.Manual
-                    dlg.Location = pi.Location
-                    dlg.Size = pi.Size
-                End If
-                If pi.ZoomFactor > 0 Then dlg.PrintPreviewControl.Zoom = pi.ZoomFactor / 100
-                dlg.ShowDialog(_grid.FindForm())
-            End Using
-        End Sub
-
-        ''' <summary>The pages (A4 at 100 dpi) drawn on images, one under the other in a window.</summary>
-        Private Sub PreviewOnImages(pi As PreviewInfo)
-            Dim pages As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False, .BackColor = Color.Gray}
+            Dim marginBounds As New Rectangle(margins.Left, margins.Top, bounds.Width - margins.Left - margins.Right, bounds.Height - margins.Top - margins.Bottom)
+            Dim pages As New List(Of Image)
             _row = 0
             _page = 0
-            Dim more As Boolean = True
-            While more
-                Dim bmp As New Bitmap(827, 1169)
+            Do
+                Dim bmp As New Bitmap(bounds.Width, bounds.Height)
+                bmp.SetResolution(100, 100)
+                Dim more As Boolean
                 Using g As Graphics = Graphics.FromImage(bmp)
                     g.Clear(Color.White)
-                    Dim e As New PrintPageEventArgs(g, New Rectangle(80, 80, 667, 1009), New Rectangle(0, 0, 827, 1169), Nothing)
+                    Dim e As New PrintPageEventArgs(g, marginBounds, bounds, Nothing)
                     PrintPage(Me, e)
                     more = e.HasMorePages
                 End Using
-                pages.Controls.Add(New PictureBox With {.Image = bmp, .SizeMode = PictureBoxSizeMode.AutoSize, .Margin = New Padding(10)})
-            End While
-            Using dlg As New Form With {.Text = pi.Caption, .Size = New Size(900, 700), .StartPosition = FormStartPosition.CenterParent}
-                If pi.Size.Width > 0 AndAlso pi.Size.Height > 0 Then
-                    dlg.StartPosition = FormStartPosition.Manual
-                    dlg.Location = pi.Location
-                    dlg.Size = pi.Size
-                End If
-                Dim closeButton As New Button With {.Text = "Close", .Dock = DockStyle.Top, .DialogResult = DialogResult.Cancel}
-                dlg.Controls.Add(pages)
-                dlg.Controls.Add(closeButton)
-                dlg.CancelButton = closeButton
-                dlg.ShowDialog(_grid.FindForm())
+                pages.Add(bmp)
+                If Not more Then Exit Do
+            Loop
+            Return pages
+        End Function
+
+        ''' <summary>Shows the pages in a preview window placed and zoomed as PreviewInfo says.</summary>
+        Public Sub PrintPreview()
+            Using w As New PreviewWindow(RenderPages(), _grid.PreviewInfo)
+                w.ShowDialog(_grid.FindForm())
             End Using
         End Sub
 
@@ -1110,7 +1097,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 y += 2
             End If
             Dim rows As Integer = _grid.RowCount
-            While _row < rows AndAlso y + lineH <= bottom
+            While _row < rows AndAlso (y + lineH <= bottom OrElse y = m.Top)
                 y = DrawLine(g, _grid.RowTexts(_row), widths, scale, m.Left, y, bodyFont, lineH)
                 _row += 1
             End While
@@ -1128,6 +1115,40 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Next
             Return y + h
         End Function
+    End Class
+
+    ''' <summary>The print preview: the pages one under the other, scrolled.</summary>
+    Friend Class PreviewWindow
+        Inherits Form
+
+        Friend ReadOnly Pages As List(Of Image)
+
+        Friend Sub New(pages As List(Of Image), info As PreviewInfo)
+            Me.Pages = pages
+            Text = info.Caption & " - " & pages.Count & If(pages.Count = 1, " page", " pages")
+            If info.Size.Width > 0 AndAlso info.Size.Height > 0 Then
+                StartPosition = FormStartPosition.Manual
+                Location = info.Location
+                Size = info.Size
+            Else
+                Size = New Size(900, 800)
+            End If
+            Dim zoom As Double = If(info.ZoomFactor > 0, info.ZoomFactor / 100, 1)
+            Dim list As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False, .BackColor = SystemColors.AppWorkspace}
+            For Each p As Image In pages
+                list.Controls.Add(New PictureBox With {.Image = p, .SizeMode = PictureBoxSizeMode.Zoom, .Size = New Size(CInt(p.Width * zoom), CInt(p.Height * zoom)), .Margin = New Padding(10), .BorderStyle = BorderStyle.FixedSingle})
+            Next
+            Controls.Add(list)
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then
+                For Each p As Image In Pages
+                    p.Dispose()
+                Next
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
 End Namespace
