@@ -1,7 +1,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Test helper: answers the modal message boxes and input boxes that the program shows while a
+''' Test helper: answers the modal message boxes, input boxes and file dialogs that the program shows while a
 ''' test runs, records their text, and closes them as a user would.
 ''' </summary>
 Public Module Dialoghi
@@ -22,14 +22,14 @@ Public Module Dialoghi
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
-        ' Only the topmost modal form: one shown over another (an error in a preview) goes first.
-        For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal).Reverse().Take(1).ToList()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal Then Continue For
             Dim Caselle = f.Controls.OfType(Of TextBox)().ToList()
-            ' A file dialog (Mono draws it as a form): the queued string is the file name, then Open/Save.
             Dim NomeFile = f.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-            If NomeFile IsNot Nothing AndAlso Input.Count > 0 Then
+            If NomeFile IsNot Nothing AndAlso TypeOf f.AcceptButton Is Button AndAlso Input.Count > 0 Then
+                ' A file dialog: the queued path goes into its file name box, then Open/Save.
                 NomeFile.Text = Input.Dequeue()
-                f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                CType(f.AcceptButton, Button).PerformClick()
             ElseIf Caselle.Count > 0 AndAlso Input.Count > 0 Then
                 Caselle(0).Text = Input.Dequeue()
                 f.DialogResult = DialogResult.OK

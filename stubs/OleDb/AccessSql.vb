@@ -162,8 +162,9 @@ Namespace Global.System.Data.OleDb
         Inherits SqliteFunction
         Public Overrides Function Invoke(args() As Object) As Object
             If IsDBNull(args(0)) Then Return DBNull.Value
-            ' A whole number, kept as an integer: written into a text column it reads 112701, as in Access, not 112701.0.
-            Return CLng(Math.Floor(Convert.ToDouble(args(0), Globalization.CultureInfo.InvariantCulture)))
+            Dim v = Math.Floor(Convert.ToDouble(args(0), Globalization.CultureInfo.InvariantCulture))
+            ' A whole number as an integer, so that it reads as text the way Access writes it ("10542", not "10542.0").
+            Return If(Math.Abs(v) < Long.MaxValue, CObj(CLng(v)), v)
         End Function
     End Class
 
