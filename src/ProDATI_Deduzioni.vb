@@ -754,7 +754,7 @@ Public Class ProDATI_Deduzioni
             MSGB_Result = MessageBox.Show("Do you want to delete all filtered data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             Cursor = Cursors.WaitCursor
             If MSGB_Result = vbYes Then
-                For I As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For I As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = I
                     C1TrueDBGrid1.Delete()
                     ' Each deletion is written to the database at once by calling the Save

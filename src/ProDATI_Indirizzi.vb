@@ -855,7 +855,7 @@ Public Class ProDATI_Indirizzi
             If DIALOG_result = System.Windows.Forms.DialogResult.Yes Then
                 ' The upper bound is read once, before the first deletion. The loop runs as many
                 ' times as there were rows when it started.
-                For n As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
+                For n As Integer = C1TrueDBGrid1.Splits(0).Rows.Count To 1 Step -1
 
                     C1TrueDBGrid1.Row = n - 1
                     C1TrueDBGrid1.Delete()

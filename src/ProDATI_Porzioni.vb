@@ -736,7 +736,7 @@ Public Class ProDATI_Porzioni
 
             Me.Cursor = Cursors.WaitCursor
             If TORMEDOR_Rispondi = Windows.Forms.DialogResult.Yes Then
-                For TORMEDOR_Row_numer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For TORMEDOR_Row_numer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = TORMEDOR_Row_numer
                     C1TrueDBGrid1.Delete()
                     Call SaveDBbutton_Click(sender, e)

@@ -695,7 +695,7 @@ Public Class ProDATI_Proprietari
       If result = DialogResult.Yes Then
         ' Runs Rows.Count times, deleting one displayed row per pass. Each deletion is written at
         ' once through SaveDBbutton_Click, which also disables Save.
-        For i = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2 Step 1
+        For i = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
           C1TrueDBGrid1.Row = i
           C1TrueDBGrid1.Delete()
           SaveDBbutton_Click(sender, e)

@@ -603,7 +603,7 @@ Public Class ProDATI_ProprietariRA
             ' The wait cursor is set even when the answer is No, and it is reset below.
             Me.Cursor = Cursors.WaitCursor
             If DLG_Resp = DialogResult.Yes Then
-                For i As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For i As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = i
                     C1TrueDBGrid1.Delete()
                     ' Each deletion is written to the database at once, not in one batch at the

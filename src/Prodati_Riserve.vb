@@ -617,7 +617,7 @@ Private Sub DeleteFilteredDataToolStripMenuItem_Click(ByVal sender As System.Obj
   Dim retval As DialogResult = MessageBox.Show("Do you want to delete all filtered data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
   Me.Cursor = Cursors.WaitCursor
   If retval = Windows.Forms.DialogResult.Yes Then
-   For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
+   For i As Integer = C1TrueDBGrid1.Splits(0).Rows.Count To 1 Step -1
     C1TrueDBGrid1.Row = i - 1
     C1TrueDBGrid1.Delete()
     ' Each deletion is written at once through the Save handler.

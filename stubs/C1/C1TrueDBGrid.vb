@@ -188,11 +188,9 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End Get
             Set(value As Integer)
                 _rowHeight = Math.Max(3, value)
-                ' Mono's view draws no text in a row lower than its font plus 6 pixels (17 at 8.25 pt).
-                Dim h As Integer = Math.Max(_rowHeight, View.Font.Height + 6)
-                View.RowTemplate.Height = h
+                View.RowTemplate.Height = ViewRowHeight()
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = h
+                    r.Height = ViewRowHeight()
                 Next
             End Set
         End Property
@@ -220,7 +218,6 @@ Namespace Global.C1.Win.C1TrueDBGrid
             View.ColumnHeadersDefaultCellStyle.Font = f
             FilterPanel.Font = f
             FilterPanel.Height = f.Height + 8
-            RowHeight = _rowHeight
             LayoutFilterBar()
         End Sub
 #End Region
@@ -268,6 +265,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End If
             If _bs IsNot Nothing AndAlso _bs IsNot bs Then RemoveHandler _bs.ListChanged, AddressOf List_Changed
             If bs IsNot Nothing AndAlso _bs IsNot bs Then AddHandler bs.ListChanged, AddressOf List_Changed
+            KeepPositionInRange(bs)
             _bs = bs
             If Not holdFields OrElse _columns.Count = 0 OrElse _columns.AutoMade Then _columns.FromList(bs)
             View.DataSource = bs
@@ -361,6 +359,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _bs.Position
             End Get
             Set(value As Integer)
+                If _bs IsNot Nothing AndAlso value = _bs.Count AndAlso value > 0 Then AddNewRow() : Exit Property
                 If _bs Is Nothing OrElse _bs.Count = 0 Then Exit Property
                 View.EndEdit()
                 Dim n As Integer = Math.Max(0, Math.Min(value, _bs.Count - 1))
@@ -723,6 +722,38 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Next
             Return t.ToArray()
         End Function
+#End Region
+
+#Region "Added for ProDATI_ListaPPCC and ProDATI_Particelle (parc, issue 6)"
+        ''' <summary>The view's rows are never lower than their text: Mono draws no text in a cell
+        ''' lower than the font's line plus its padding (RowHeight = 17 leaves every cell blank).</summary>
+        Private Function ViewRowHeight() As Integer
+            Return Math.Max(_rowHeight, View.Font.Height + 5)
+        End Function
+
+        ''' <summary>Row = the number of rows (one past the last, where "Duplica record" moves):
+        ''' the add-new row, whose values set next make a new row of the list.</summary>
+        Private Sub AddNewRow()
+            View.EndEdit()
+            _bs.AddNew()
+            If _bs.Position <> _bs.Count - 1 Then _bs.Position = _bs.Count - 1
+        End Sub
+
+        Private ReadOnly _guarded As New List(Of CurrencyManager)
+
+        ''' <summary>Mono keeps the old position when a BindingSource gets a shorter list (a new
+        ''' DataSet after a search from a lower row) and the view then fails with "list position":
+        ''' the position is brought back among the rows before the view reads it.</summary>
+        Private Sub KeepPositionInRange(bs As BindingSource)
+            If bs Is Nothing OrElse _guarded.Contains(bs.CurrencyManager) Then Exit Sub
+            _guarded.Add(bs.CurrencyManager)
+            AddHandler bs.CurrencyManager.ListChanged,
+                Sub(sender, e)
+                    Dim cm As CurrencyManager = CType(sender, CurrencyManager)
+                    Dim f As Reflection.FieldInfo = GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    If f IsNot Nothing AndAlso CInt(f.GetValue(cm)) >= cm.Count Then f.SetValue(cm, cm.Count - 1)
+                End Sub
+        End Sub
 #End Region
 
     End Class
