@@ -31,7 +31,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("AutoCAD.2018")>  _
         Public Property BGA_PRJ_CADVersion() As String
             Get
                 Return CType(Me("BGA_PRJ_CADVersion"),String)
@@ -235,7 +235,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("AutoCAD.2018")>  _
         Public Property TORMEDOR_PRJ_CADVersion() As String
             Get
                 Return CType(Me("TORMEDOR_PRJ_CADVersion"),String)
@@ -281,6 +281,18 @@ Namespace My
             End Set
         End Property
 
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Drawing1.txt")>  _
+        Public Property User_MYDOCUMENT_CAD_DRAWING() As String
+            Get
+                Return CType(Me("User_MYDOCUMENT_CAD_DRAWING"),String)
+            End Get
+            Set
+                Me("User_MYDOCUMENT_CAD_DRAWING") = value
+            End Set
+        End Property
+        
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("")>  _
