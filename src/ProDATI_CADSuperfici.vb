@@ -256,7 +256,7 @@ Public Class ProDATI_CADSuperfici
             Clipboard.SetText(oMsg)
         End Try
     End Sub
-    Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles C1TrueDBGrid1.KeyDown
         Try
             Dim QRY_STRING As String
             Dim CurrentValue As String
@@ -569,9 +569,9 @@ Public Class ProDATI_CADSuperfici
                 If RadioButton1.Checked = True Then SuperficieOcc = CDbl(TextBox6.Text)
                 If RadioButton2.Checked = True Then SuperficieAss = CDbl(TextBox6.Text)
                 If RadioButton3.Checked = True Then SuperficieEspro1 = CDbl(TextBox6.Text)
-                If RadioButton4.Checked = True Then SuperficieEspro1 = CDbl(TextBox6.Text)
-                If RadioButton5.Checked = True Then SuperficieEspro2 = CDbl(TextBox6.Text)
-                If RadioButton6.Checked = True Then SuperficieEspro3 = CDbl(TextBox6.Text)
+                If RadioButton4.Checked = True Then SuperficieEspro2 = CDbl(TextBox6.Text)
+                If RadioButton5.Checked = True Then SuperficieEspro3 = CDbl(TextBox6.Text)
+                If RadioButton6.Checked = True Then SuperficieIndex = CDbl(TextBox6.Text)
                 Dim Sql_esegue_query As String
                 Sql_esegue_query = "INSERT INTO ZALDENIX_DATI_CAD_PARTICELLE ( DATA_ESTRAZIONEDATI_UTE, " &
                     "CODICE_AMMINISTRATIVO, " &
