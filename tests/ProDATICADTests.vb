@@ -1,0 +1,129 @@
+Imports System.IO
+
+''' <summary>
+''' ProDATI_CAD and ProDATI_CADSuperfici, opened from MDIParent1's menu on a new project with
+''' parcels, driving the AutoCAD stand-in through a drawing file written here.
+''' </summary>
+Public Class ProDATICADTests
+
+    Private Disegno As String
+
+    ' A new project with three parcels, two technicians and two comuni; the drawing file holds
+    ' the given lines. Returns the panel opened from its menu entry.
+    Private Function Apri(Voce As String, ParamArray Righe() As String) As Form
+        Dim Cartella = Progetto.Nuovo()
+        RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData", "XMLGRID")
+        For Each p In {({"H501", "A", "12", "101"}), ({"H501", "A", "12", "102"}), ({"F205", "B", "7", "55"})}
+            Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES (?, ?, ?, ?)", p)
+        Next
+        Progetto.Esegui("INSERT INTO ZALDENIX_TECNICI (TECNICO) VALUES (?), (?)", "Rossi", "Bianchi")
+        Progetto.Esegui("INSERT INTO 2000_CODICI_COMUNI (CODICE, COMUNE) VALUES (?, ?), (?, ?)", "H501", "ROMA", "F205", "MILANO")
+        Disegno = Path.Combine(Cartella, "Disegno.txt")
+        File.WriteAllLines(Disegno, Righe)
+        RalreNo.My.Settings.User_MYDOCUMENT_CAD_DRAWING = Disegno
+        Dim Padre = RalreNo.My.Forms.MDIParent1
+        Padre.Show()
+        CType(CallByName(Padre, Voce & "ToolStripMenuItem", CallType.Get), ToolStripMenuItem).PerformClick()
+        Application.DoEvents()
+        Return Padre.MdiChildren.Last()
+    End Function
+
+    Private Shared Sub Tasto(Griglia As Control, Tasto As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Griglia, {New KeyEventArgs(Tasto)})
+    End Sub
+
+    Private Shared Sub Chiudi(f As Form)
+        Dialoghi.Avvia(DialogResult.No)
+        f.Close()
+        RalreNo.My.Forms.MDIParent1.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CAD_lists_fill_and_Seleziona_particella_copies_the_parcel()
+        Dim f As RalreNo.ProDATI_CAD = Apri("ProDATI_CAD")
+        Assert.Equal(3, f.C1TrueDBGrid1.Splits(0).Rows.Count)
+        Assert.Equal({"Bianchi", "Rossi"}, f.ComboBox1.Items.Cast(Of String)())
+        Assert.Equal({"F205", "H501"}, f.ComboBox2.Items.Cast(Of String)())
+        Assert.Equal({"12", "7"}, f.ComboBox3.Items.Cast(Of String)())
+        Assert.Equal({"A", "B"}, f.ComboBox4.Items.Cast(Of String)())
+        f.C1TrueDBGrid1.Row = 2
+        f.Button2.PerformClick()
+        Assert.Equal("F205", f.ComboBox2.Text)
+        Assert.Equal("MILANO", f.TextBox1.Text)
+        Assert.Equal("7", f.ComboBox3.Text)
+        Assert.Equal("B", f.ComboBox4.Text)
+        Assert.Equal("55", f.TextBox4.Text)
+        Chiudi(f)
+    End Sub
+
+    <Fact>
+    Public Sub CAD_Prendi_dati_CAD_marks_the_text_and_fills_the_parcel_then_Save_writes_it()
+        Dim f As RalreNo.ProDATI_CAD = Apri("ProDATI_CAD", "TEXT;1;1;2;256;100", "*TEXT;1234.56789;987.6543;2;256;101", "*POLYLINE;P;10;256")
+        f.TextBox2.Text = "15/12/2026"
+        f.TextBox3.Text = "10:30"
+        f.ComboBox1.Text = "Rossi"
+        f.CheckBox3.Checked = True
+        f.RadioButton3.Checked = True
+        f.CheckBox2.Checked = True
+        f.Button1.PerformClick()
+        Assert.Equal("1234.568", f.TextBox5.Text)
+        Assert.Equal("987.654", f.TextBox6.Text)
+        Assert.Equal(1, f.BindingSource1.Position)
+        Assert.Equal({"TEXT;1;1;2;256;100", "*TEXT;1234.56789;987.6543;2;1;%%U101", "*POLYLINE;P;10;256"}, File.ReadAllLines(Disegno))
+        f.ToolStripButton1.PerformClick()
+        Dim r = Progetto.Leggi("SELECT * FROM ZALDENIX_DATI_PARTICELLE WHERE NUMERO = '101'").Rows(0)
+        Assert.Equal({"15/12/2026", "10:30", "Rossi", "1234.568", "987.654"}, {r("DATA_CONVOCAZIONE"), r("ORA_CONVOCAZIONE"), r("TECNICO_CONVOCAZIONE"), CDbl(r("ESTRATTO_MAPPA_X")).ToString(), CDbl(r("ESTRATTO_MAPPA_Y")).ToString()})
+        Chiudi(f)
+    End Sub
+
+    <Fact>
+    Public Sub CAD_Replace_Data_replaces_text_in_the_current_column()
+        Dim f As RalreNo.ProDATI_CAD = Apri("ProDATI_CAD")
+        Progetto.Esegui("UPDATE ZALDENIX_DATI_PARTICELLE SET TECNICO_CONVOCAZIONE = ?", "Geom. Rossi")
+        f.C1TrueDBGrid1.Col = 51
+        Assert.Equal("TECNICO_CONVOCAZIONE", f.C1TrueDBGrid1.Columns(f.C1TrueDBGrid1.Col).DataField)
+        Dialoghi.Avvia(DialogResult.Yes, "Geom.", "Ing.")
+        f.ToolsToolStripMenuItem.PerformClick()
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal(3, Progetto.Leggi("SELECT * FROM ZALDENIX_DATI_PARTICELLE WHERE TECNICO_CONVOCAZIONE = 'Ing. Rossi'").Rows.Count)
+        f.C1TrueDBGrid1.Col = 8
+        Dialoghi.Avvia(DialogResult.Yes, "1", "9")
+        f.ToolsToolStripMenuItem.PerformClick()
+        Assert.Contains("Column not editable ...", Dialoghi.Testi)
+        Chiudi(f)
+    End Sub
+
+    <Fact>
+    Public Sub CAD_F3_and_F4_search()
+        Dim f As RalreNo.ProDATI_CAD = Apri("ProDATI_CAD")
+        f.C1TrueDBGrid1.Col = 8
+        Dialoghi.Avvia(DialogResult.No, "10*")
+        Tasto(f.C1TrueDBGrid1, Keys.F3)
+        Assert.Equal(2, f.C1TrueDBGrid1.Splits(0).Rows.Count)
+        Dialoghi.Avvia(DialogResult.No, "f205")
+        Tasto(f.C1TrueDBGrid1, Keys.F4)
+        Assert.Equal(1, f.C1TrueDBGrid1.Splits(0).Rows.Count)
+        Assert.Equal("55", f.C1TrueDBGrid1.Columns("NUMERO").Value)
+        Chiudi(f)
+    End Sub
+
+    <Fact>
+    Public Sub CADSuperfici_Prendi_dati_CAD_sums_the_polylines_labels_the_drawing_and_appends_a_row()
+        Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici", "*TEXT;10.5;20.25;1;256;45", "*POLYLINE;OCC;12.3456;256", "POLYLINE;OCC;99;256", "*POLYLINE;OCC;7.0004;256", "POINT;50;60")
+        f.ComboBox1.Text = "H501"
+        f.ComboBox2.Text = "A"
+        f.ComboBox3.Text = "12"
+        f.TextBox4.Text = "Rilievo "
+        f.RadioButton2.Checked = True
+        Dialoghi.Avvia(DialogResult.No)
+        f.Button1.PerformClick()
+        Assert.Equal({"Si vuole selezionare un altro poligono ?"}, Dialoghi.Testi)
+        Assert.Equal({"*TEXT;10.5;20.25;1;2;45", "*POLYLINE;OCC;12.3456;2", "POLYLINE;OCC;99;256", "*POLYLINE;OCC;7.0004;2", "POINT;50;60", "TEXT;50;60;1;256;Rilievo Pc.:45 Sup.:19.346"}, File.ReadAllLines(Disegno))
+        Dim r = Progetto.Leggi("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows(0)
+        Assert.Equal({"H501", "A", "12", "45", Date.Now.ToString("dd/MM/yyyy")}, {r("CODICE_AMMINISTRATIVO"), r("SEZIONE"), r("FOGLIO"), r("NUMERO"), r("DATA_ESTRAZIONEDATI_UTE")})
+        Assert.Equal({0, 0, 19.346, 0, 0, 0, 0, 10.5, 20.25}, {r("SUPERFICIE"), r("OCCUPARE_SUPERFICIE"), r("ASSERVIRE_SUPERFICIE"), r("ESPROPRIARE_SUPERFICIE"), r("IND_EXTRA1_SUPERFICIE"), r("IND_EXTRA2_SUPERFICIE"), r("IND_EXTRA3_SUPERFICIE"), r("COORDINATA_X"), r("COORDINATA_Y")}.Select(Function(v) CDbl(v)))
+        Assert.Equal(1, f.C1TrueDBGrid1.Splits(0).Rows.Count - 1)
+        Chiudi(f)
+    End Sub
+
+End Class
