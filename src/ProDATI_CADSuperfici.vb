@@ -513,7 +513,7 @@ Public Class ProDATI_CADSuperfici
                                     ' For example, 12.3456 and 7.0004 add as 12.346 + 7.000 =
                                     ' 19.346.
                                     Area_Campo = Format(acadEntity1.Area, "0.000")
-                                    TextBox6.Text = Val(TextBox6.Text) + Val(Area_Campo)
+                                    TextBox6.Text = CDbl(TextBox6.Text) + CDbl(Area_Campo)
                                     If CheckBox1.Checked = True Then
                                         If RadioButton10.Checked = True Then
                                             acadEntity1.Color = AutoCAD.ACAD_COLOR.acYellow

@@ -126,4 +126,94 @@ Public Class ProDATICADTests
         Chiudi(f)
     End Sub
 
+    <Fact>
+    Public Sub CADSuperfici_Save_writes_a_grid_edit()
+        Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_CAD_PARTICELLE (NUMERO, SUPERFICIE) VALUES (?, ?)", "45", 10)
+        f.Load_DataBASE("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE ")
+        f.C1TrueDBGrid1.Columns("NUMERO").Value = "46"
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal("46", Progetto.Leggi("SELECT NUMERO FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows(0)(0))
+        Chiudi(f)
+    End Sub
+
+    <Fact>
+    Public Sub CADSuperfici_F3_and_F4_search()
+        Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_CAD_PARTICELLE (CODICE_AMMINISTRATIVO, NUMERO) VALUES (?, ?), (?, ?), (?, ?)", "H501", "45", "H501", "46", "F205", "7")
+        f.Load_DataBASE("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE ")
+        f.C1TrueDBGrid1.Col = f.C1TrueDBGrid1.Columns.IndexOf(f.C1TrueDBGrid1.Columns("NUMERO"))
+        Dialoghi.Avvia(DialogResult.No, "4*")
+        Tasto(f.C1TrueDBGrid1, Keys.F3)
+        Assert.Equal(2, Progetto.Leggi(RalreNo.My.Settings.BGA_LastQRY).Rows.Count)
+        Assert.Equal(2, f.BindingSource1.Count)
+        Dialoghi.Avvia(DialogResult.No, "f205")
+        Tasto(f.C1TrueDBGrid1, Keys.F4)
+        Assert.Equal(1, f.BindingSource1.Count)
+        Chiudi(f)
+    End Sub
+
+    ' The option picked under "Superfici" decides the one column that receives the summed area.
+    <Theory>
+    <InlineData("RadioButton7", "SUPERFICIE")>
+    <InlineData("RadioButton1", "OCCUPARE_SUPERFICIE")>
+    <InlineData("RadioButton3", "ESPROPRIARE_SUPERFICIE")>
+    <InlineData("RadioButton4", "IND_EXTRA1_SUPERFICIE")>
+    <InlineData("RadioButton5", "IND_EXTRA2_SUPERFICIE")>
+    <InlineData("RadioButton6", "IND_EXTRA3_SUPERFICIE")>
+    Public Sub CADSuperfici_each_surface_option_fills_its_own_column(Opzione As String, Colonna As String)
+        Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici", "*TEXT;1;2;1;256;45", "*POLYLINE;OCC;3.5;256")
+        f.CheckBox2.Checked = False
+        CType(CallByName(f, Opzione, CallType.Get), RadioButton).Checked = True
+        Dialoghi.Avvia(DialogResult.No)
+        f.Button1.PerformClick()
+        Dim r = Progetto.Leggi("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows(0)
+        For Each c In {"SUPERFICIE", "OCCUPARE_SUPERFICIE", "ASSERVIRE_SUPERFICIE", "ESPROPRIARE_SUPERFICIE", "IND_EXTRA1_SUPERFICIE", "IND_EXTRA2_SUPERFICIE", "IND_EXTRA3_SUPERFICIE"}
+            Assert.Equal(If(c = Colonna, 3.5, 0), CDbl(r(c)))
+        Next
+        Chiudi(f)
+    End Sub
+
+    ' Areas are summed with the decimals of the user's culture (Italian: comma).
+    <Fact>
+    Public Sub CADSuperfici_sums_areas_with_Italian_decimals()
+        Dim Cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici", "*TEXT;1;2;1;256;45", "*POLYLINE;OCC;12.3456;256", "*POLYLINE;OCC;7.0004;256", "POINT;5;6")
+            Dialoghi.Avvia(DialogResult.No)
+            f.Button1.PerformClick()
+            Assert.Equal("19,346", f.TextBox6.Text)
+            Assert.Equal(19.346, CDbl(Progetto.Leggi("SELECT OCCUPARE_SUPERFICIE FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows(0)(0)))
+            Assert.Equal("TEXT;5;6;1;256;Pc.:45 Sup.:19,346", File.ReadAllLines(Disegno).Last())
+            Chiudi(f)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Cultura
+        End Try
+    End Sub
+
+    ' Each CAD version setting value starts the matching AutoCAD; any other value stops the pick
+    ' with an error and writes nothing.
+    <Theory>
+    <InlineData("AutoCAD.2013", True)>
+    <InlineData("AutoCAD.2014", True)>
+    <InlineData("AutoCAD.2015", True)>
+    <InlineData("AutoCAD.2016", True)>
+    <InlineData("AutoCAD.2017", True)>
+    <InlineData("AutoCAD.2018", True)>
+    <InlineData("AutoCAD.2019", False)>
+    Public Sub CAD_version_setting_chooses_the_AutoCAD_to_start(Versione As String, Avviato As Boolean)
+        Dim f As RalreNo.ProDATI_CAD = Apri("ProDATI_CAD", "*TEXT;3;4;1;256;101")
+        RalreNo.My.Settings.TORMEDOR_PRJ_CADVersion = Versione
+        Try
+            Dialoghi.Avvia(DialogResult.OK)
+            f.Button1.PerformClick()
+            Assert.Equal(If(Avviato, "3.000", ""), f.TextBox5.Text)
+            Assert.Equal(Not Avviato, Dialoghi.Testi.Count = 1)
+        Finally
+            RalreNo.My.Settings.TORMEDOR_PRJ_CADVersion = "AutoCAD.2018"
+        End Try
+        Chiudi(f)
+    End Sub
+
 End Class
