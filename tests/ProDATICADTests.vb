@@ -21,9 +21,11 @@ Public Class ProDATICADTests
         Disegno = Path.Combine(Cartella, "Disegno.txt")
         File.WriteAllLines(Disegno, Righe)
         RalreNo.My.Settings.User_MYDOCUMENT_CAD_DRAWING = Disegno
+        RalreNo.My.Settings.TORMEDOR_PRJ_CADVersion = "AutoCAD.2018"
+        RalreNo.My.Settings.BGA_PRJ_CADVersion = "AutoCAD.2018"
         Dim Padre = RalreNo.My.Forms.MDIParent1
         Padre.Show()
-        CType(CallByName(Padre, Voce & "ToolStripMenuItem", CallType.Get), ToolStripMenuItem).PerformClick()
+        If Voce = "ProDATI_CAD" Then Padre.ProDATI_CADToolStripMenuItem.PerformClick() Else Padre.ProDATI_CADSuperficiToolStripMenuItem.PerformClick()
         Application.DoEvents()
         Return Padre.MdiChildren.Last()
     End Function
@@ -80,6 +82,7 @@ Public Class ProDATICADTests
     Public Sub CAD_Replace_Data_replaces_text_in_the_current_column()
         Dim f As RalreNo.ProDATI_CAD = Apri("ProDATI_CAD")
         Progetto.Esegui("UPDATE ZALDENIX_DATI_PARTICELLE SET TECNICO_CONVOCAZIONE = ?", "Geom. Rossi")
+        f.Load_DataBASE("SELECT * FROM ZALDENIX_DATI_PARTICELLE ")
         f.C1TrueDBGrid1.Col = 51
         Assert.Equal("TECNICO_CONVOCAZIONE", f.C1TrueDBGrid1.Columns(f.C1TrueDBGrid1.Col).DataField)
         Dialoghi.Avvia(DialogResult.Yes, "Geom.", "Ing.")
@@ -122,7 +125,28 @@ Public Class ProDATICADTests
         Dim r = Progetto.Leggi("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows(0)
         Assert.Equal({"H501", "A", "12", "45", Date.Now.ToString("dd/MM/yyyy")}, {r("CODICE_AMMINISTRATIVO"), r("SEZIONE"), r("FOGLIO"), r("NUMERO"), r("DATA_ESTRAZIONEDATI_UTE")})
         Assert.Equal({0, 0, 19.346, 0, 0, 0, 0, 10.5, 20.25}, {r("SUPERFICIE"), r("OCCUPARE_SUPERFICIE"), r("ASSERVIRE_SUPERFICIE"), r("ESPROPRIARE_SUPERFICIE"), r("IND_EXTRA1_SUPERFICIE"), r("IND_EXTRA2_SUPERFICIE"), r("IND_EXTRA3_SUPERFICIE"), r("COORDINATA_X"), r("COORDINATA_Y")}.Select(Function(v) CDbl(v)))
-        Assert.Equal(1, f.C1TrueDBGrid1.Splits(0).Rows.Count - 1)
+        Assert.Equal(1, f.C1TrueDBGrid1.Splits(0).Rows.Count)
+        Chiudi(f)
+    End Sub
+
+    <Fact>
+    Public Sub CADSuperfici_Export_data_writes_the_grid_rows()
+        Dialoghi.Avvia(DialogResult.OK)
+        Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_CAD_PARTICELLE (NUMERO, SUPERFICIE) VALUES (?, ?)", "45", 10)
+        f.Load_DataBASE("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE ")
+        Dim Esportato = Path.Combine(Path.GetDirectoryName(Disegno), "Superfici.csv")
+        Dim Risposta As New Timer With {.Interval = 200}
+        AddHandler Risposta.Tick, Sub()
+                                      For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Text = "Export data").ToList()
+                                          d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Esportato
+                                          d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                                      Next
+                                  End Sub
+        Risposta.Start()
+        f.Button2.PerformClick()
+        Risposta.Dispose()
+        Assert.Contains("45", File.ReadAllLines(Esportato)(1).Split(";"c))
         Chiudi(f)
     End Sub
 
@@ -164,7 +188,7 @@ Public Class ProDATICADTests
     Public Sub CADSuperfici_each_surface_option_fills_its_own_column(Opzione As String, Colonna As String)
         Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici", "*TEXT;1;2;1;256;45", "*POLYLINE;OCC;3.5;256")
         f.CheckBox2.Checked = False
-        CType(CallByName(f, Opzione, CallType.Get), RadioButton).Checked = True
+        CType(f.Controls.Find(Opzione, True)(0), RadioButton).Checked = True
         Dialoghi.Avvia(DialogResult.No)
         f.Button1.PerformClick()
         Dim r = Progetto.Leggi("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows(0)
