@@ -13,6 +13,7 @@ Namespace My
             If My.Settings.User_MYDOCUMENT_FOLDER = "" Then My.Settings.User_MYDOCUMENT_FOLDER = Documenti
             If My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = "" Then My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = Documenti
             System.IO.Directory.CreateDirectory(Documenti)
+            PdfSharp.Fonts.GlobalFontSettings.FontResolver = New CaratteriPDF
         End Sub
 
     End Class

@@ -1,0 +1,39 @@
+Imports System.Data.OleDb
+
+''' <summary>
+''' Report window of Print_AvvioProcedimento. It shows the report whose file
+''' My.Settings.ProjectREPORT names (chosen in the combo of Print_AvvioProcedimento) over the rows
+''' of PRINT_DATI_AVVIO_PROCEDIMENTO.
+''' </summary>
+Public Class Print_AvvioProcedimento_RPT
+
+    Private Sub Print_AvvioProcedimento_RPT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Try
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+
+            Dim BGA_connection As New OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            BGA_connection.Open()
+            Dim BGA_dataset As New DataSet
+            Dim BGA_dataadapter As New OleDbDataAdapter("SELECT * FROM PRINT_DATI_AVVIO_PROCEDIMENTO ", BGA_connection)
+            BGA_dataadapter.Fill(BGA_dataset, "PRINT_DATI_AVVIO_PROCEDIMENTO")
+            BGA_connection.Close()
+
+            C1FlexReport1.Load(My.Settings.ProjectREPORT, System.IO.Path.GetFileNameWithoutExtension(My.Settings.ProjectREPORT))
+            C1FlexReport1.DataSource.Recordset = BGA_dataset.Tables("PRINT_DATI_AVVIO_PROCEDIMENTO")
+            C1FlexViewer1.DocumentSource = C1FlexReport1
+
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+        Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Dim st As New StackTrace(New StackFrame(True))
+            Dim sf As StackFrame = st.GetFrame(0)
+            Dim currentMethodName = sf.GetMethod()
+            Dim DMsg As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & currentMethodName.Name & ")"
+            MsgBox(DMsg, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(DMsg)
+            Exit Sub
+        End Try
+    End Sub
+
+End Class
