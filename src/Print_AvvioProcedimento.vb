@@ -432,13 +432,12 @@ Public Class Print_AvvioProcedimento
                 If ColumnFilterToolStripMenuItem.Checked Then
                     Me.C1TrueDBGrid1.Columns(ContaCols).FilterDropdown = True
                     Me.C1TrueDBGrid1.Columns(ContaCols).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
                 Else
                     Me.C1TrueDBGrid1.Columns(ContaCols).FilterDropdown = False
                     Me.C1TrueDBGrid1.Columns(ContaCols).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
                 End If
             Next
+            ColumnFilterToolStripMenuItem.Checked = Not ColumnFilterToolStripMenuItem.Checked
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Dim st As New StackTrace(New StackFrame(True))
@@ -486,7 +485,7 @@ Public Class Print_AvvioProcedimento
         End Try
     End Sub
 
-    Private Sub C1TrueDBGrid1_BeforeColUpdate(sender As Object, e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs)
+    Private Sub C1TrueDBGrid1_BeforeColUpdate(sender As Object, e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs) Handles C1TrueDBGrid1.BeforeColUpdate
         Try
             SaveDBbutton.Enabled = True
         Catch ex As Exception
@@ -502,7 +501,7 @@ Public Class Print_AvvioProcedimento
         End Try
     End Sub
 
-    Private Sub C1TrueDBGrid1_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub C1TrueDBGrid1_MouseClick(sender As Object, e As MouseEventArgs) Handles C1TrueDBGrid1.MouseClick
         Try
             Aggiorna_Dati_Griglia()
         Catch ex As Exception
@@ -927,7 +926,7 @@ Public Class Print_AvvioProcedimento
         Try
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-            If ComboBox1.Text = "" Then MsgBox("Selezionare il report di stampa ...", MsgBoxStyle.Information, "Zaldenix Info") : Exit Sub
+            If ComboBox1.Text = "" Then Me.Cursor = System.Windows.Forms.Cursors.Default : MsgBox("Selezionare il report di stampa ...", MsgBoxStyle.Information, "Zaldenix Info") : Exit Sub
 
             My.Settings.ProjectREPORT = My.Settings.User_MYDOCUMENT_XMLREPORT_FOLDER & "\" & ComboBox1.Text
 
@@ -1314,6 +1313,7 @@ Public Class Print_AvvioProcedimento
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
         Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
             MessageBox.Show(ex.Message)

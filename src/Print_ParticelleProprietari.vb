@@ -522,13 +522,12 @@ Public Class Print_ParticelleProprietari
                 If ColumnFilterToolStripMenuItem.Checked = True Then
                     C1TrueDBGrid1.Columns(d).FilterDropdown = True
                     C1TrueDBGrid1.Columns(d).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
                 Else
                     C1TrueDBGrid1.Columns(d).FilterDropdown = False
                     C1TrueDBGrid1.Columns(d).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
                 End If
             Next
+            ColumnFilterToolStripMenuItem.Checked = Not ColumnFilterToolStripMenuItem.Checked
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim StackFrame As New System.Diagnostics.StackFrame
@@ -568,7 +567,7 @@ Public Class Print_ParticelleProprietari
         End Try
     End Sub
 
-    Private Sub C1TrueDBGrid1_BeforeColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs)
+    Private Sub C1TrueDBGrid1_BeforeColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs) Handles C1TrueDBGrid1.BeforeColUpdate
         Try
             SaveDBbutton.Enabled = True
         Catch ex As Exception
@@ -582,7 +581,7 @@ Public Class Print_ParticelleProprietari
         End Try
     End Sub
 
-    Private Sub C1TrueDBGrid1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub C1TrueDBGrid1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles C1TrueDBGrid1.MouseClick
 
         Try
             Aggiorna_Dati_Griglia()
@@ -1267,6 +1266,7 @@ Public Class Print_ParticelleProprietari
             Me.Cursor = Cursors.WaitCursor
 
             If ComboBox1.Text = "" Then
+                Me.Cursor = Cursors.Default
                 MsgBox("Selezionare il report di stampa ...", MsgBoxStyle.Information, "Zaldenix Info")
                 Exit Sub
             End If
@@ -1340,9 +1340,8 @@ Public Class Print_ParticelleProprietari
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Try
-            ' The list shows dates day first (dd/MM/yyyy), and CDate reads this text back with the
-            ' current culture.
-            Dim date_value = CDate(Me.ListBox1.Text)
+            ' The list shows dates day first (dd/MM/yyyy), and they are read back in that format.
+            Dim date_value = Date.ParseExact(Me.ListBox1.Text, "dd/MM/yyyy", Nothing)
             Dim DataRecord As String
             ' Reformatted month first because #...# date literals in this SQL are read as
             ' month/day/year. For example, a list entry 03/04/yyyy (day 3, month 4) becomes
