@@ -188,9 +188,9 @@ Public Class Print_ParticelleProprietari
             If BGA_dataset.Tables("TMP_TABLE").Rows.Count - 1 <> -1 Then
                 ListBox1.Items.Clear()
                 For Select_row = 0 To BGA_dataset.Tables("TMP_TABLE").Rows.Count - 1
-                    ' The value goes through text and back to a date, then is shown as dd/MM/yyyy.
-                    ' The date-clearing button parses this same text.
-                    Dim DataREC As DateTime = CDate(BGA_dataset.Tables("TMP_TABLE").Rows(Select_row).Item(0).ToString)
+                    ' The value (kept as day-first text) is read as a date, then is shown as
+                    ' dd/MM/yyyy. The date-clearing button parses this same text.
+                    Dim DataREC As DateTime = Date.Parse(BGA_dataset.Tables("TMP_TABLE").Rows(Select_row).Item(0).ToString, Globalization.CultureInfo.GetCultureInfo("it-IT"))
                     Dim DataREC_FORMAT = DataREC.ToString("dd/MM/yyyy")
                     Me.ListBox1.Items.Add(DataREC_FORMAT)
                 Next
@@ -1340,8 +1340,8 @@ Public Class Print_ParticelleProprietari
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Try
-            ' The list shows dates day first (dd/MM/yyyy), and they are read back in that format.
-            Dim date_value = Date.ParseExact(Me.ListBox1.Text, "dd/MM/yyyy", Nothing)
+            ' The list shows dates day first (dd/MM/yyyy), and they are read back day first.
+            Dim date_value = Date.Parse(Me.ListBox1.Text, Globalization.CultureInfo.GetCultureInfo("it-IT"))
             Dim DataRecord As String
             ' Reformatted month first because #...# date literals in this SQL are read as
             ' month/day/year. For example, a list entry 03/04/yyyy (day 3, month 4) becomes
