@@ -11,7 +11,7 @@
 Imports System.Drawing
 Imports System.Xml.Linq
 
-Namespace C1.Win.FlexReport
+Namespace Global.C1.Win.FlexReport
 
     Public Class C1FlexReport
         Inherits System.ComponentModel.Component

@@ -3,7 +3,7 @@
 ' C1FlexReport.vb) and shows its pages one under the other in a scrolling pane.
 Imports System.Windows.Forms
 
-Namespace C1.Win.FlexViewer
+Namespace Global.C1.Win.FlexViewer
 
     Public Class C1FlexViewer
         Inherits UserControl
