@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("RalreNo.Tests"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+5c7b713344b6ccc1ba8c0686cb1f39bf01a181d1"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+75fb5c452022b53da6d79f21d957004e033df01e"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("RalreNo.Tests"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("RalreNo.Tests"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
