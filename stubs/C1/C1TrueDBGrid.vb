@@ -68,6 +68,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Private _filterBusy As Boolean
         Private _rowDirty As Boolean
         Private _filterBar As Boolean
+        Private _inBeforeColUpdate As Boolean
+        Private _afterDelete As Boolean
 
         Public Event BeforeColUpdate As BeforeColUpdateEventHandler
         Public Event AfterColUpdate As ColEventHandler
@@ -189,10 +191,10 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _rowHeight
             End Get
             Set(value As Integer)
-                _rowHeight = Math.Max(3, value)
+                _rowHeight = value
                 View.RowTemplate.Height = ShownRowHeight()
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = ShownRowHeight()
+                    r.Height = View.RowTemplate.Height
                 Next
             End Set
         End Property
@@ -274,12 +276,25 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End If
             If _bs IsNot Nothing AndAlso _bs IsNot bs Then RemoveHandler _bs.ListChanged, AddressOf List_Changed
             If bs IsNot Nothing AndAlso _bs IsNot bs Then AddHandler bs.ListChanged, AddressOf List_Changed
+            If _bs IsNot Nothing AndAlso _bs IsNot bs Then RemoveHandler _bs.CurrencyManager.ListChanged, AddressOf List_Reset
+            If bs IsNot Nothing AndAlso _bs IsNot bs Then AddHandler bs.CurrencyManager.ListChanged, AddressOf List_Reset
             _bs = bs
             If Not holdFields OrElse _columns.Count = 0 OrElse _columns.AutoMade Then _columns.FromList(bs)
             View.DataSource = bs
             BuildViewColumns()
             ApplyFilter()
             RowHeight = _rowHeight
+        End Sub
+
+        ''' <summary>A new list in the BindingSource starts at its first row, as the grid does when
+        ''' bound again (heard before the rows view, which would keep the old row number, past the end of a
+        ''' shorter list).</summary>
+        Private Sub List_Reset(sender As Object, e As ListChangedEventArgs)
+            If e.ListChangedType <> ListChangedType.Reset AndAlso e.ListChangedType <> ListChangedType.PropertyDescriptorChanged Then Exit Sub
+            Dim cm As CurrencyManager = _bs.CurrencyManager
+            ' Mono keeps the old position over a new list; one past its end cannot even be left.
+            If cm.Position >= cm.Count Then GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, -1)
+            If cm.Position <> 0 Then _bs.Position = 0
         End Sub
 
         Private Shared Function HasProperty(bs As BindingSource, name As String) As Boolean
@@ -404,6 +419,10 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _bs.Position
             End Get
             Set(value As Integer)
+                ' Right after a Delete, a row past the end is the last row (the Delete-filtered loops).
+                Dim afterDelete As Boolean = _afterDelete
+                _afterDelete = False
+                If _bs IsNot Nothing AndAlso value = _bs.Count AndAlso value > 0 AndAlso Not afterDelete Then AddNewRow() : Exit Property
                 If _bs Is Nothing OrElse _bs.Count = 0 Then Exit Property
                 View.EndEdit()
                 Dim n As Integer = Math.Max(0, Math.Min(value, _bs.Count - 1))
@@ -475,7 +494,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Friend Sub SetValue(row As Integer, c As C1DataColumn, value As Object)
             If _bs Is Nothing OrElse row < 0 OrElse row >= _bs.Count Then Exit Sub
-            If View.IsCurrentCellInEditMode Then View.EndEdit()
+            ' Only an edit of this very cell ends first; the row's other cells are written while it goes on.
+            If View.IsCurrentCellInEditMode AndAlso View.CurrentCell.OwningColumn Is c.ViewColumn AndAlso row = _bs.Position Then View.EndEdit()
             Dim pd As PropertyDescriptor = FindProperty(c.DataField)
             If pd Is Nothing Then Throw New ArgumentException("No field " & c.DataField & " in the bound data")
             If value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso pd.PropertyType IsNot GetType(String)) Then value = DBNull.Value
@@ -508,6 +528,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If _bs Is Nothing OrElse _bs.Count = 0 OrElse _bs.Position < 0 Then Exit Sub
             View.CancelEdit()
             _bs.RemoveAt(_bs.Position)
+            _afterDelete = True
         End Sub
 
         Private _lastRow As Integer = -1
@@ -530,7 +551,14 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Dim old As Object = Nothing
             If e.RowIndex < RowCount Then old = GetBoundValue(e.RowIndex, e.ColumnIndex)
             Dim a As New BeforeColUpdateEventArgs(e.ColumnIndex, old)
-            RaiseEvent BeforeColUpdate(Me, a)
+            ' The handler may write other cells of the row; that starts no second BeforeColUpdate.
+            If _inBeforeColUpdate Then Exit Sub
+            _inBeforeColUpdate = True
+            Try
+                RaiseEvent BeforeColUpdate(Me, a)
+            Finally
+                _inBeforeColUpdate = False
+            End Try
             If a.Cancel Then
                 e.Cancel = True
                 View.CancelEdit()
@@ -552,6 +580,13 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Private Sub View_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles View.DataError
             MessageBox.Show(e.Exception.Message, "Grid", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             e.ThrowException = False
+        End Sub
+
+        Private Sub View_Leave(sender As Object, e As EventArgs) Handles View.Leave
+            ' Leaving the grid ends the update of a changed row too.
+            If Not _rowDirty Then Exit Sub
+            _rowDirty = False
+            RaiseEvent AfterUpdate(Me, EventArgs.Empty)
         End Sub
 #End Region
 
@@ -766,6 +801,16 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Next
             Return t.ToArray()
         End Function
+#End Region
+
+#Region "Added for ProDATI_ListaPPCC and ProDATI_Particelle (parc, issue 6)"
+        ''' <summary>Row = the number of rows (one past the last, where "Duplica record" moves):
+        ''' the add-new row, whose values set next make a new row of the list.</summary>
+        Private Sub AddNewRow()
+            View.EndEdit()
+            _bs.AddNew()
+            If _bs.Position <> _bs.Count - 1 Then _bs.Position = _bs.Count - 1
+        End Sub
 #End Region
 
     End Class
