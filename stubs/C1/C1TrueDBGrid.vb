@@ -1213,7 +1213,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Friend Sub New(pages As List(Of Image), info As PreviewInfo)
             Me.Pages = pages
-            Text = info.Caption & " - " & pages.Count & If(pages.Count = 1, " page", " pages")
+            Text = info.Caption
             If info.Size.Width > 0 AndAlso info.Size.Height > 0 Then
                 StartPosition = FormStartPosition.Manual
                 Location = info.Location
