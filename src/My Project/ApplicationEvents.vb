@@ -7,7 +7,8 @@ Namespace My
         End Sub
 
         'First start: each empty folder setting points at a folder that exists
-        '(the EULA, grid layouts and report definitions ship in AppData beside the program).
+        '(the EULA, grid layouts and report definitions ship in AppData beside the program);
+        'PdfSharp takes its fonts from the font files.
         Friend Shared Sub Cartelle_Predefinite()
             Dim AppData As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData")
             Dim Documenti As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
@@ -17,7 +18,7 @@ Namespace My
             If My.Settings.User_MYDOCUMENT_FOLDER = "" Then My.Settings.User_MYDOCUMENT_FOLDER = Documenti
             If My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = "" Then My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = Documenti
             System.IO.Directory.CreateDirectory(Documenti)
-            PdfSharp.Fonts.GlobalFontSettings.FontResolver = New CaratteriPDF
+            If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New CaratteriPDF
         End Sub
 
     End Class
