@@ -131,11 +131,12 @@ Public Class ProDATICADTests
 
     <Fact>
     Public Sub CADSuperfici_Export_data_writes_the_grid_rows()
-        Dialoghi.Avvia(DialogResult.OK)
         Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici")
         Progetto.Esegui("INSERT INTO ZALDENIX_DATI_CAD_PARTICELLE (NUMERO, SUPERFICIE) VALUES (?, ?)", "45", 10)
         f.Load_DataBASE("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE ")
         Dim Esportato = Path.Combine(Path.GetDirectoryName(Disegno), "Superfici.csv")
+        ' The Save dialog gets the file name (the dialog answerer, which would close it, is stopped).
+        CType(GetType(Dialoghi).GetField("_Timer1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Timer)?.Stop()
         Dim Risposta As New Timer With {.Interval = 200}
         AddHandler Risposta.Tick, Sub()
                                       For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Text = "Export data").ToList()

@@ -285,6 +285,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Dim cm As CurrencyManager = _bs.CurrencyManager
             ' Mono keeps the old position over a new list; one past its end cannot even be left.
             If cm.Position >= cm.Count Then GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, -1)
+            ' A grid that showed only its add-new row would add a row when moved to row 0: the position alone is set.
+            If cm.Count > 0 AndAlso View.NewRowIndex = 0 Then GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, 0) : Exit Sub
             If cm.Position <> 0 Then _bs.Position = 0
         End Sub
 
