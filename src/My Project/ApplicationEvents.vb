@@ -17,6 +17,10 @@ Namespace My
             If My.Settings.User_MYDOCUMENT_FOLDER = "" Then My.Settings.User_MYDOCUMENT_FOLDER = Documenti
             If My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = "" Then My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = Documenti
             System.IO.Directory.CreateDirectory(Documenti)
+            'Settings with a default of their own (AutoCAD stand-in) are set to it while empty: Mono writes a default never set as empty
+            For Each Nome As String In {"TORMEDOR_PRJ_CADVersion", "BGA_PRJ_CADVersion", "User_MYDOCUMENT_CAD_DRAWING"}
+                My.Settings(Nome) = If(Trim(My.Settings(Nome)) = "", My.Settings.Properties(Nome).DefaultValue, My.Settings(Nome))
+            Next
         End Sub
 
     End Class

@@ -20,6 +20,10 @@ Namespace Global.Autodesk.AutoCAD.Interop
         Friend Shared Function FinestraAperta() As Form
             If Finestra Is Nothing OrElse Finestra.IsDisposed Then
                 Finestra = New Form With {.StartPosition = FormStartPosition.Manual}
+                ' It closes with the program's main window (AutoCAD would be a program of its own).
+                Dim Principale As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.IsMdiContainer)
+                Dim Questa As Form = Finestra
+                If Principale IsNot Nothing Then AddHandler Principale.FormClosed, Sub(s, e) Questa.Close()
                 Finestra.Controls.Add(New TextBox With {.Name = "Disegno", .Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .WordWrap = False, .Dock = DockStyle.Fill, .Font = New Font(FontFamily.GenericMonospace, 9)})
                 Finestra.Controls.Add(New Label With {.Name = "Prompt", .Dock = DockStyle.Bottom, .Height = 20})
             End If
