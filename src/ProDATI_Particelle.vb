@@ -401,15 +401,16 @@ Public Class ProDATI_Particelle
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
             Dim i As Integer
+            Dim Attivo As Boolean = Me.ColumnFilterToolStripMenuItem.Checked
             For i = 0 To Me.C1TrueDBGrid1.Columns.Count - 1
-                If Me.ColumnFilterToolStripMenuItem.Checked = True Then
+                If Attivo = False Then
                     Me.C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     Me.C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    Me.ColumnFilterToolStripMenuItem.Checked = False
+                    Me.ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     Me.C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     Me.C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    Me.ColumnFilterToolStripMenuItem.Checked = True
+                    Me.ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
         Catch ex As Exception
@@ -731,7 +732,7 @@ Public Class ProDATI_Particelle
                 ' database at once. If the loop stops partway, the earlier deletions are already
                 ' saved.
                 For i As Integer = 0 To Me.C1TrueDBGrid1.Splits(0).Rows.Count - 1
-                    Me.C1TrueDBGrid1.Row = (i - 1)
+                    Me.C1TrueDBGrid1.Row = 0
                     Me.C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)
                 Next i
