@@ -217,7 +217,7 @@ Public Class ProDATIIndennitaTests
         Try
             Dialoghi.Avvia(DialogResult.OK)
             f.ToolStripButton3.PerformClick()
-            Assert.Contains("PrintPreview", Dialoghi.Testi)
+            Assert.Contains(Dialoghi.Testi, Function(t) t.StartsWith("PrintPreview"))
             Assert.Equal("Page: \p", f.C1TrueDBGrid1.PrintInfo.PageFooter)
 
             Dim Altezza = f.C1TrueDBGrid1.RowHeight

@@ -87,7 +87,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 .MultiSelect = False,
                 .RowHeadersWidth = 20,
                 .EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2}
-            View.RowTemplate.Height = _rowHeight
+            View.RowTemplate.Height = ShownRowHeight()
             FilterPanel = New Panel With {.Dock = DockStyle.Top, .Height = 22, .Visible = False}
             Controls.Add(View)
             Controls.Add(FilterPanel)
@@ -188,14 +188,19 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _rowHeight
             End Get
             Set(value As Integer)
-                ' Mono draws no text in a cell lower than the font's height and 5 points more.
-                _rowHeight = Math.Max(View.Font.Height + 5, value)
-                View.RowTemplate.Height = _rowHeight
+                _rowHeight = Math.Max(3, value)
+                View.RowTemplate.Height = ShownRowHeight()
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = _rowHeight
+                    r.Height = ShownRowHeight()
                 Next
             End Set
         End Property
+
+        ''' <summary>The height the rows view gives a row: the grid's row height, but never so low that Mono
+        ''' draws no text in the cells (it needs the font's height and 5 points more).</summary>
+        Private Function ShownRowHeight() As Integer
+            Return Math.Max(_rowHeight, View.Font.Height + 5)
+        End Function
 
         Public Property RecordSelectorWidth As Integer
             Get
