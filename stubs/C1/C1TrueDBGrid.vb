@@ -277,15 +277,16 @@ Namespace Global.C1.Win.C1TrueDBGrid
             RowHeight = _rowHeight
         End Sub
 
-        ''' <summary>A new list in the BindingSource starts at its first row, as the grid does when
-        ''' bound again (heard before the rows view, which would keep the old row number, past the end of a
-        ''' shorter list).</summary>
+        ''' <summary>A new list in the BindingSource shorter than the row the grid was on starts at its
+        ''' first row (heard before the rows view, which would keep the old row number, past the end of
+        ''' the list); a reset that leaves the row in the list keeps it.</summary>
         Private Sub List_Reset(sender As Object, e As ListChangedEventArgs)
             If e.ListChangedType <> ListChangedType.Reset AndAlso e.ListChangedType <> ListChangedType.PropertyDescriptorChanged Then Exit Sub
             Dim cm As CurrencyManager = _bs.CurrencyManager
             ' Mono keeps the old position over a new list; one past its end cannot even be left.
-            If cm.Position >= cm.Count Then GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, -1)
-            If cm.Position <> 0 Then _bs.Position = 0
+            If cm.Position < cm.Count Then Exit Sub
+            GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(cm, -1)
+            _bs.Position = 0
         End Sub
 
         Private Shared Function HasProperty(bs As BindingSource, name As String) As Boolean
