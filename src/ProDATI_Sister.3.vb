@@ -128,7 +128,7 @@ Partial Public Class ProDATI_Sister
         End Try
     End Sub
 
-    Private Sub ToolStripButton7_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripButton7_Click(sender As Object, e As EventArgs) Handles ToolStripButton6.Click
         Try
             Application.DoEvents()
             Cursor = Cursors.WaitCursor

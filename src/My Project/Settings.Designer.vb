@@ -424,6 +424,18 @@ Namespace My
                 Me("User_WEBAccount_Sister_PWD") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public Property User_WEBAccount_URL() As String
+            Get
+                Return CType(Me("User_WEBAccount_URL"),String)
+            End Get
+            Set
+                Me("User_WEBAccount_URL") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

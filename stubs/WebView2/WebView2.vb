@@ -77,12 +77,16 @@ Namespace Global.Microsoft.Web.WebView2.Core
 
         Public Async Function ExecuteScriptAsync(javaScript As String) As Task(Of String)
             If Pagina Is Nothing Then Return "null"
-            Dim Risultato As Object = Await Task.Run(Function() Pagina.ExecuteScript(javaScript))
+            ' As WebView2 does, the result is the script's value through JSON.stringify ("null" when
+            ' undefined or when the script fails).
+            Dim Json As String = "JSON.stringify(eval(" & System.Web.HttpUtility.JavaScriptStringEncode(javaScript, True) & "))"
+            Dim Risultato As Object = Nothing
+            Try
+                Risultato = Await Task.Run(Function() Pagina.ExecuteScript(Json))
+            Catch ex As Exception
+            End Try
             If Risultato Is Nothing Then Return "null"
-            If TypeOf Risultato Is String Then Return System.Web.HttpUtility.JavaScriptStringEncode(CStr(Risultato), True)
-            If TypeOf Risultato Is Boolean Then Return If(CBool(Risultato), "true", "false")
-            If IsNumeric(Risultato) Then Return Convert.ToDouble(Risultato).ToString(Globalization.CultureInfo.InvariantCulture)
-            Return System.Web.HttpUtility.JavaScriptStringEncode(Risultato.ToString(), True)
+            Return Risultato.ToString()
         End Function
 
         Friend Sub Sposta(Passo As Integer)
