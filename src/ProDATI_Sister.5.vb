@@ -76,7 +76,8 @@ Partial Public Class ProDATI_Sister
     ''' <summary>
     ''' Moves the open ProDATI_Indennita to the parcel of the current row here (comune, section,
     ''' sheet and number compared as text, case ignored, as its Ricerca_PC does) and shows that
-    ''' parcel and its owners there. Nothing happens when it is not open.
+    ''' parcel and its owners there. Nothing happens when it is not open, or already on that parcel
+    ''' (the owner chosen there stays current).
     ''' </summary>
     Public Sub Ricerca_PC_Indennita()
         Try
@@ -85,11 +86,15 @@ Partial Public Class ProDATI_Sister
                 If Application.OpenForms().Item(TOP).Name.ToString = "ProDATI_Indennita" Then TOP_Bool = True
             Next
             If TOP_Bool = False Then Exit Sub
-            For Ricerca_Riga As Integer = 0 To ProDATI_Indennita.C1TrueDBGrid1.Splits(0).Rows.Count - 1
-                If ProDATI_Indennita.C1TrueDBGrid1(Ricerca_Riga, "CODICE_AMMINISTRATIVO").ToString.ToUpper = TextBox1.Text.ToUpper And
-                   ProDATI_Indennita.C1TrueDBGrid1(Ricerca_Riga, "SEZIONE").ToString.ToUpper = TextBox4.Text.ToUpper And
-                   ProDATI_Indennita.C1TrueDBGrid1(Ricerca_Riga, "FOGLIO").ToString.ToUpper = TextBox2.Text.ToUpper And
-                   ProDATI_Indennita.C1TrueDBGrid1(Ricerca_Riga, "NUMERO").ToString.ToUpper = TextBox3.Text.ToUpper Then
+            Dim Stessa_PC = Function(Riga As Integer) _
+                ProDATI_Indennita.C1TrueDBGrid1(Riga, "CODICE_AMMINISTRATIVO").ToString.ToUpper = TextBox1.Text.ToUpper And
+                ProDATI_Indennita.C1TrueDBGrid1(Riga, "SEZIONE").ToString.ToUpper = TextBox4.Text.ToUpper And
+                ProDATI_Indennita.C1TrueDBGrid1(Riga, "FOGLIO").ToString.ToUpper = TextBox2.Text.ToUpper And
+                ProDATI_Indennita.C1TrueDBGrid1(Riga, "NUMERO").ToString.ToUpper = TextBox3.Text.ToUpper
+            Dim NR_RIGHE As Integer = ProDATI_Indennita.C1TrueDBGrid1.Splits(0).Rows.Count
+            If NR_RIGHE > 0 AndAlso Stessa_PC(ProDATI_Indennita.C1TrueDBGrid1.Row) Then Exit Sub
+            For Ricerca_Riga As Integer = 0 To NR_RIGHE - 1
+                If Stessa_PC(Ricerca_Riga) Then
                     ProDATI_Indennita.C1TrueDBGrid1.Row = Ricerca_Riga
                     ProDATI_Indennita.Aggiorna_Particelle_Intestati_Indirizzi()
                     Exit Sub
