@@ -226,4 +226,161 @@ Public Class ProDATISisterTests
         End Try
     End Sub
 
+    ' ---------------------------------------------------------------------------------------------
+    ' The rules
+    ' ---------------------------------------------------------------------------------------------
+
+    ''' <summary>The owner as Button17 (GLOBALE) writes it, from a list entry chosen here.</summary>
+    Private Shared Function Scrivi_intestato(f As RalreNo.ProDATI_Sister, Voce As String) As DataRow
+        f.ComboBox2.Text = Voce
+        f.Button19.PerformClick()
+        f.Button17.PerformClick()
+        Return Riga("SELECT * FROM ZALDENIX_DATI_PROPRIETARI WHERE CODICE_FISCALE = '" & Voce.Split({" - "}, StringSplitOptions.None)(1) & "'")
+    End Function
+
+    <Fact>
+    Public Sub Ditta_persona_nato_nata_sede_o_testo_intero_e_codici_cercati()
+        Progetto_di_prova()
+        Dim f = Apri()
+        Dim Campi = {"TIPO_SOGGETTO", "COGNOME_RAGIONESOCIALE", "NOME", "SESSO", "SEDE", "DATA_DI_NASCITA", "LUOGO_DI_NASCITA", "CODICE_DIRITTO", "QUOTA_NUMERATORE", "QUOTA_DENOMINATORE"}
+        Dim Testo = Function(o As DataRow) Campi.Select(Function(c) o(c).ToString()).ToArray()
+        Try
+            ' the surname keeps all but the last word; a comune found gives its code
+            Assert.Equal({"P", "DE SANTIS MARIA", "GRAZIA", "2", "", "03/04/1960", "F205", "1", "2", "3"},
+                         Testo(Scrivi_intestato(f, "DE SANTIS MARIA GRAZIA nata a MILANO (MI) il 03/04/1960 - DSNMGR - Proprieta' - 2/3")))
+            ' a firm: its seat, no name, sex or birth; a comune or a title not found stays as text
+            Assert.Equal({"G", "AGRICOLA VERDE SRL", "", "", "TORINO", "", "", "Nuda proprieta", "1", "1"},
+                         Testo(Scrivi_intestato(f, "AGRICOLA VERDE SRL con sede in TORINO (TO) - 01234567890 - Nuda proprieta - 1/1")))
+            ' no marker: the whole text is the surname of a person
+            Assert.Equal({"P", "COMUNE DI ROMA", "", "", "", "", "", "5", "1", "4"},
+                         Testo(Scrivi_intestato(f, "COMUNE DI ROMA - 02438750586 - Usufrutto - 1/4")))
+            ' a share without "/" leaves the share as it was
+            Assert.Equal({"1", "4"}, Testo(Scrivi_intestato(f, "COMUNE DI ROMA - 02438750586 - Usufrutto - 1")).Skip(8).ToArray())
+            Assert.Empty(Errori())
+        Finally
+            Chiudi()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Ogni_bottone_intestato_scrive_solo_il_suo_dato()
+        Progetto_di_prova()
+        Dim f = Apri()
+        Dim Rossi = Function() Riga("SELECT * FROM ZALDENIX_DATI_PROPRIETARI WHERE COGNOME_RAGIONESOCIALE = 'ROSSI'")
+        Try
+            Leggi_intestati(f)
+            f.Button21.PerformClick()
+            f.Button12.PerformClick()
+            Assert.Equal({"RSSMRA50B01H501X", "X", ""}, {Rossi()("CODICE_FISCALE").ToString(), Rossi()("CODICE_DIRITTO").ToString(), Rossi()("NOME").ToString()})
+            f.Button13.PerformClick()
+            Assert.Equal({"1", ""}, {Rossi()("CODICE_DIRITTO").ToString(), Rossi()("QUOTA_DENOMINATORE").ToString()})
+            f.Button14.PerformClick()
+            Assert.Equal({"1", "2", ""}, {Rossi()("QUOTA_NUMERATORE").ToString(), Rossi()("QUOTA_DENOMINATORE").ToString(), Rossi()("NOME").ToString()})
+            Assert.Empty(Errori())
+        Finally
+            Chiudi()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Nulla_scritto_senza_dati_letti_o_senza_gestione_indennita()
+        Progetto_di_prova()
+        Dim f = Apri()
+        Try
+            Dialoghi.Avvia(DialogResult.OK)
+            f.Button16.PerformClick()
+            f.Button17.PerformClick()
+            Assert.Equal({"Acquisire dati da SISTER per aggiornare db indennità ...", "Acquisire dati da SISTER per aggiornare db indennità ..."}, Dialoghi.Testi)
+            ' reading the parcel again shows the captions of the owners again
+            Leggi_intestati(f)
+            f.Button19.PerformClick()
+            Leggi_particella(f)
+            Assert.Equal({"Ditta", ""}, {f.Button11.Text, f.ComboBox2.Text})
+            f.Button11.PerformClick()
+            Assert.Equal("ROSSI", Riga("SELECT COGNOME_RAGIONESOCIALE FROM ZALDENIX_DATI_PROPRIETARI WHERE CODICE_FISCALE = 'X'")(0))
+            Assert.Equal("U", Riga("SELECT CLASSE FROM ZALDENIX_DATI_PARTICELLE WHERE IDENTIFICATIVO_IMMOBILE = '20'")(0))
+
+            RalreNo.My.Forms.ProDATI_Indennita.Close()
+            Dialoghi.Avvia(DialogResult.OK)
+            f.Button4.PerformClick()
+            Assert.Equal({"Aggiornamento dati non possibile se gestione indennità non attivo ..."}, Dialoghi.Testi)
+            Assert.Equal("U", Riga("SELECT CLASSE FROM ZALDENIX_DATI_PARTICELLE WHERE IDENTIFICATIVO_IMMOBILE = '20'")(0))
+            ' moving on the list alone is quiet
+            Tasto(f.C1TrueDBGrid1, Keys.Down)
+            Assert.Equal(1, Dialoghi.Testi.Count)
+        Finally
+            Chiudi()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Pagina_dal_setting_qualita_senza_codice_e_valori_vuoti_particella_non_in_lista()
+        Progetto_di_prova()
+        Dim Pagina = Path.Combine(Cartella, "Visura.html")
+        File.WriteAllText(Pagina, "<html><body><table><tr class=""rigascura""><td>H501</td><td></td><td>12</td><td>345</td><td>PASCOLO</td><td>1</td><td>0</td><td>5</td><td>10</td><td></td><td></td></tr></table><p>Intestati</p></body></html>")
+        RalreNo.My.Settings.User_WEBAccount_URL = New Uri(Pagina).AbsoluteUri
+        Dialoghi.Avvia(DialogResult.Yes)
+        RalreNo.My.Forms.MDIParent1.Show()
+        RalreNo.My.Forms.MDIParent1.ProDATI_IndennitaToolStripMenuItem.PerformClick()
+        Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES (3, 'H501', '', '13', '1')")
+        Dim f = Apri(False)
+        Try
+            Leggi_particella(f)
+            Assert.Equal({"PASCOLO", "", ""}, {f.Button3.Text, f.Button8.Text, f.Button9.Text})
+            f.Button16.PerformClick()
+            Dim p = Riga("SELECT * FROM ZALDENIX_DATI_PARTICELLE WHERE IDENTIFICATIVO_IMMOBILE = '20'")
+            Assert.Equal({"PASCOLO", "1", "0", "5", "10", "", ""}, {"QUALITA", "CLASSE", "SUP_ETTARI", "SUP_ARE", "SUP_CENTIARE", "REDDITO_DOMINICALE_EURO", "REDDITO_AGRARIO_EURO"}.Select(Function(c) p(c).ToString()).ToArray())
+            ' no owners' table: an empty list
+            f.Button2.PerformClick()
+            Attendi(Function() f.Cursor = Cursors.Default)
+            Assert.Equal(0, f.ComboBox2.Items.Count)
+            Assert.Empty(Errori())
+            ' a parcel that the compensation list does not hold (it was loaded before)
+            Dialoghi.Avvia(DialogResult.OK)
+            Clic(f.C1TrueDBGrid1, 2)
+            Assert.Equal({"Particella non presente nella lista della gestione indennità ..."}, Dialoghi.Testi)
+            Assert.Equal("345", RalreNo.My.Forms.ProDATI_Indennita.TextBox3.Text)
+        Finally
+            Chiudi()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Ricerca_F3_F4_View_All_Column_Filter_cella_negli_appunti_Exit()
+        Progetto_di_prova()
+        Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES (3, 'H501', 'A''B', '13', '1')")
+        Dim f = Apri()
+        Dim g = f.C1TrueDBGrid1
+        Try
+            g.Col = g.Columns.IndexOf(g.Columns("SEZIONE"))
+            Dialoghi.Avvia(DialogResult.Yes, "a'b")
+            Tasto(g, Keys.F3)
+            Assert.Equal({"1"}, Valori(g, "NUMERO"))
+            g.Col = g.Columns.IndexOf(g.Columns("NUMERO"))
+            Dialoghi.Avvia(DialogResult.Yes, "34*")
+            Tasto(g, Keys.F4)
+            Assert.Equal({"345", "346"}, Valori(g, "NUMERO"))
+            Assert.Equal("345", RalreNo.My.Forms.ProDATI_Indennita.TextBox3.Text)
+
+            f.ViewAllToolStripMenuItem.PerformClick()
+            Assert.Equal(3, g.Splits(0).Rows.Count)
+            f.ColumnFilterToolStripMenuItem.PerformClick()
+            Assert.All(g.Columns.Cast(Of C1DataColumn), Sub(c) Assert.True(c.FilterMultiSelect))
+            f.ColumnFilterToolStripMenuItem.PerformClick()
+            Assert.All(g.Columns.Cast(Of C1DataColumn), Sub(c) Assert.False(c.FilterMultiSelect))
+
+            g.Col = g.Columns.IndexOf(g.Columns("NUMERO"))
+            Clic(g, 1)
+            Assert.Equal("346", f.RibbonButton1.Text)
+            f.RibbonButton1.PerformClick()
+            Assert.Equal("346", Clipboard.GetText())
+            Assert.Empty(Errori())
+            f.ToolStripButton1.PerformClick()
+            Assert.False(f.Visible)
+            Assert.True(RalreNo.My.Forms.ProDATI_Indennita.Visible)
+        Finally
+            Chiudi()
+        End Try
+    End Sub
+
 End Class
