@@ -121,11 +121,22 @@ Namespace Global.Microsoft.Web.WebView2.Core
                 Storia.Add(Uri.AbsoluteUri)
                 Posizione = Storia.Count - 1
             End If
-            Vista.Testo.Text = Pagina.Body.TextContent.Replace(vbLf, vbCrLf)
+            Vista.Testo.Text = Testo(Pagina.Body)
             Vista.Collegamenti.Items.Clear()
             For Each a In Pagina.QuerySelectorAll("a[href]")
                 Vista.Collegamenti.Items.Add(New Collegamento(a.TextContent.Trim(), New Uri(Uri, a.GetAttribute("href")).AbsoluteUri, a.GetAttribute("target") = "_blank"))
             Next
+        End Function
+
+        ''' <summary>The page's text as shown: table cells apart, each row and block on its own line.</summary>
+        Private Shared Function Testo(Nodo As INode) As String
+            If Nodo.NodeType = NodeType.Text Then Return System.Text.RegularExpressions.Regex.Replace(Nodo.TextContent, "\s+", " ")
+            Dim Dentro As String = String.Concat(Nodo.ChildNodes.Select(Function(n) Testo(n))).Trim(" "c)
+            Select Case Nodo.NodeName
+                Case "TD", "TH" : Return Dentro & vbTab
+                Case "TR", "P", "DIV", "BR", "H1", "H2", "H3", "H4", "TABLE" : Return Dentro & vbCrLf
+                Case Else : Return Dentro
+            End Select
         End Function
     End Class
 
