@@ -12,10 +12,13 @@ Public Class ProDATISisterTests
     Private Cartella As String
 
     ''' <summary>
-    ''' A new project: list H501 fg 12 pc 345 and 346; their parcels 20 and 21; owners Rossi and
-    ''' Verdi of 20 (nothing else filled in); codes of qualities, rights and comuni.
+    ''' A new project (the start address left to the first start): list H501 fg 12 pc 345 and 346;
+    ''' their parcels 20 and 21; owners Rossi and Verdi of 20 (nothing else filled in); codes of
+    ''' qualities, rights and comuni.
     ''' </summary>
     Private Function Progetto_di_prova() As String
+        ' first start: an empty start address points at the page shipped beside the program
+        RalreNo.My.Settings.User_WEBAccount_URL = ""
         Cartella = Progetto.Nuovo()
         Dim Griglie = Path.Combine(Cartella, "XMLGRID")
         Directory.CreateDirectory(Griglie)
@@ -23,7 +26,6 @@ Public Class ProDATISisterTests
             File.Copy(f, Path.Combine(Griglie, Path.GetFileName(f)))
         Next
         RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER = Griglie
-        RalreNo.My.Settings.User_WEBAccount_URL = New Uri(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData", "Sister.html")).AbsoluteUri
         Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES (1, 'H501', '', '12', '345'), (2, 'H501', '', '12', '346')")
         Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, IDENTIFICATIVO_IMMOBILE, CLASSE, SUP_ARE) VALUES ('H501', '', '12', '345', '20', 'U', 99), ('H501', '', '12', '346', '21', '', 0)")
         Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (IDENTIFICATIVO_IMMOBILE, COGNOME_RAGIONESOCIALE, CODICE_FISCALE, CODICE_DIRITTO) VALUES ('20', 'ROSSI', 'X', 'X'), ('20', 'VERDI', 'Y', 'Y')")
@@ -114,6 +116,7 @@ Public Class ProDATISisterTests
             Assert.Same(RalreNo.My.Forms.MDIParent1, f.MdiParent)
             Assert.Equal({"345", "346"}, Valori(f.C1TrueDBGrid1, "NUMERO"))
             Assert.Equal("345", f.TextBox3.Text)
+            Assert.Equal(New Uri(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData", "Sister.html")), f.WebView21.Source)
             Assert.Contains("SEMINATIVO", f.WebView21.Testo.Text)
             Assert.StartsWith("MS Edge Version: AngleSharp", f.RibbonLabel3.Text)
 
