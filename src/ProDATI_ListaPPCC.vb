@@ -422,15 +422,16 @@ Public Class ProDATI_ListaPPCC
         '
         Try
             '
+            Dim Attivo As Boolean = ColumnFilterToolStripMenuItem.Checked
             For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Attivo = False Then
                     C1TrueDBGrid1.Columns(i).FilterDropdown = True
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(i).FilterDropdown = False
                     C1TrueDBGrid1.Columns(i).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
             '
@@ -663,7 +664,7 @@ Public Class ProDATI_ListaPPCC
             '
             ' In caso di base dati non vuota  
             '
-            If C1TrueDBGrid1.Splits(0).Rows.Count - 1 <> 0 Then
+            If C1TrueDBGrid1.Splits(0).Rows.Count - 1 <> -1 Then
                 MsgBox("Importazione possibile solo con base dati vuota ...", MsgBoxStyle.Exclamation, "Zaldenix Info")
                 Exit Sub
             End If
@@ -771,8 +772,8 @@ Public Class ProDATI_ListaPPCC
             Cursor = Cursors.WaitCursor
             '
             If myResult = DialogResult.Yes Then
-                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
-                    C1TrueDBGrid1.Row = i
+                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
+                    C1TrueDBGrid1.Row = 0
                     C1TrueDBGrid1.Delete()
                     Update_DataBASE()
                 Next
@@ -940,7 +941,7 @@ Public Class ProDATI_ListaPPCC
             ' Incrementa di uno il progressivo 
             '
             C1TrueDBGrid1.MoveLast()
-            Dim Progr As Integer = C1TrueDBGrid1.Columns("PROGRESSIVO_PROGETTO").Value
+            Dim Progr As Integer = TORMEDOR_dataset.Tables("ZALDENIX_LISTA_PROGETTO").Compute("Max(PROGRESSIVO_PROGETTO)", "")
             C1TrueDBGrid1.Row += 1
             C1TrueDBGrid1.Select()
             '
@@ -1072,7 +1073,7 @@ Public Class ProDATI_ListaPPCC
                 '
                 Cursor = Cursors.WaitCursor
                 '
-                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For i As Integer = 0 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
                     C1TrueDBGrid1.Row = i
                     C1TrueDBGrid1.Columns("PROGRESSIVO_PROGETTO").Value = myString.ToString
                     '

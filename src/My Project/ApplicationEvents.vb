@@ -19,6 +19,7 @@ Namespace My
             If My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = "" Then My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = Documenti
             If My.Settings.User_WEBAccount_URL = "" Then My.Settings.User_WEBAccount_URL = New System.Uri(System.IO.Path.Combine(AppData, "Sister.html")).AbsoluteUri
             System.IO.Directory.CreateDirectory(Documenti)
+            PdfSharp.Fonts.GlobalFontSettings.FontResolver = New CaratteriPDF
         End Sub
 
     End Class
