@@ -8,8 +8,16 @@ Imports RalreNo
 ''' (ROSSI MARIO on both parcels, ROSSI ANNA on the first, ditta D1 on 12/34) and their addresses.
 ''' </summary>
 Public Class PrintAvvioTests
+    Implements IDisposable
 
     Private Cartella As String
+    Private ReadOnly Griglie As String = RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER
+    Private ReadOnly Report As String = RalreNo.My.Settings.User_MYDOCUMENT_XMLREPORT_FOLDER
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        RalreNo.My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER = Griglie
+        RalreNo.My.Settings.User_MYDOCUMENT_XMLREPORT_FOLDER = Report
+    End Sub
 
     Private Sub Progetto_Con_Dati()
         Cartella = Progetto.Nuovo("Prova")
@@ -105,7 +113,6 @@ Public Class PrintAvvioTests
     <Fact>
     Public Sub Avvio_Stampa_Lista_Prop_writes_the_PDF_in_the_project_folder()
         Progetto_Con_Dati()
-        If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New CaratteriPDF
         Dim f = Avvio()
         f.Button1.PerformClick()
         Dialoghi.Avvia(DialogResult.OK)
@@ -337,10 +344,11 @@ Public Class PrintAvvioTests
         Dialoghi.Avvia(DialogResult.Cancel)
         Voce(f, "ExportDataToolStripMenuItem").PerformClick()
         Voce(f, "ToolStripButton3").PerformClick()
-        Assert.Equal({"Export data", "PrintPreview"}, Dialoghi.Testi)
+        Assert.Equal({"Export data", "PrintPreview - 1 page"}, Dialoghi.Testi)
         Assert.Equal("Zaldenix.Evo - Archivio Dati di progetto (" & Tabella(f) & ")", g.PrintInfo.PageHeader)
+        Dim Altezza = g.RowHeight
         Voce(f, "Zoom150").PerformClick()
-        Assert.Equal(26, g.RowHeight)
+        Assert.Equal(CType(Altezza * 1.5, Integer), g.RowHeight)
         Assert.False(CType(Voce(f, "Zoom100"), ToolStripMenuItem).Checked)
         Chiudi(f)
     End Sub

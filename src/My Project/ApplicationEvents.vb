@@ -17,7 +17,7 @@ Namespace My
             If My.Settings.User_MYDOCUMENT_FOLDER = "" Then My.Settings.User_MYDOCUMENT_FOLDER = Documenti
             If My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = "" Then My.Settings.User_MYDOCUMENT_DATABASE_FOLDER = Documenti
             System.IO.Directory.CreateDirectory(Documenti)
-            PdfSharp.Fonts.GlobalFontSettings.FontResolver = New CaratteriPDF
+            If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New CaratteriPDF
         End Sub
 
     End Class
