@@ -400,15 +400,16 @@ Public Class ProDATI_Porzioni
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
             Dim TORMEDOR_COLUMNS_Count As Int32 = C1TrueDBGrid1.Columns.Count - 1
+            Dim Filtro_Attivo As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For TORMEDOR_Col = 0 To TORMEDOR_COLUMNS_Count
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filtro_Attivo Then
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterDropdown = True
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterDropdown = False
                     C1TrueDBGrid1.Columns(TORMEDOR_Col).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
         Catch ex As Exception
@@ -650,8 +651,8 @@ Public Class ProDATI_Porzioni
                 ' The command runs on the XREF connection, so the unqualified source table is read
                 ' from the chosen file, while the bracketed path with the project folder and file
                 ' names sends the rows into the project database. The INSERT and SELECT lists pair
-                ' up by position, 13 entries each, so SUP_CLASSE feeds CLASSE and CENTIARE feeds
-                ' SUP_CENTIARE. Any column added to one list must go at the same place in the
+                ' up by position, 13 entries each, and the source names are those of 2000_DATI_PARTICELLE
+                ' (CLASSE, SUP_CENTIARE). Any column added to one list must go at the same place in the
                 ' other.
                 Dim TORMEDOR_Comand As String = "INSERT INTO [" + My.Settings.ProjectNAME_FOLDER + "\" + My.Settings.ProjectNAME_ACCDB + ";pwd=YOUR_DB_PASSWORD].ZALDENIX_DATI_PARTICELLE_PORZIONI " +
                                     "(DATA_ESTRAZIONEDATI_UTE, CODICE_AMMINISTRATIVO, SEZIONE, IDENTIFICATIVO_IMMOBILE, TIPO_IMMOBILE, PROGRESSIVO, TIPO_RECORD, IDENTIFICATIVO_PORZIONE, QUALITA, CLASSE, SUP_ETTARI, SUP_ARE, SUP_CENTIARE) " +
@@ -664,10 +665,10 @@ Public Class ProDATI_Porzioni
                                     "[2000_DATI_PARTICELLE_PORZIONI.TIPO_RECORD], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.IDENTIFICATIVO_PORZIONE], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.QUALITA], " +
-                                    " [2000_DATI_PARTICELLE_PORZIONI.SUP_CLASSE], " +
+                                    " [2000_DATI_PARTICELLE_PORZIONI.CLASSE], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.SUP_ETTARI], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.SUP_ARE], " +
-                                    "[2000_DATI_PARTICELLE_PORZIONI.CENTIARE]" +
+                                    "[2000_DATI_PARTICELLE_PORZIONI.SUP_CENTIARE]" +
                                     "FROM 2000_DATI_PARTICELLE_PORZIONI; "
 
                 Dim TORMEDOR_connectionStringDB = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
@@ -735,7 +736,7 @@ Public Class ProDATI_Porzioni
 
             Me.Cursor = Cursors.WaitCursor
             If TORMEDOR_Rispondi = Windows.Forms.DialogResult.Yes Then
-                For TORMEDOR_Row_numer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For TORMEDOR_Row_numer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = TORMEDOR_Row_numer
                     C1TrueDBGrid1.Delete()
                     Call SaveDBbutton_Click(sender, e)

@@ -188,11 +188,11 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _rowHeight
             End Get
             Set(value As Integer)
+                _rowHeight = value
                 ' Mono draws no text in a cell lower than the font's height and 5 points more.
-                _rowHeight = Math.Max(View.Font.Height + 5, value)
-                View.RowTemplate.Height = _rowHeight
+                View.RowTemplate.Height = Math.Max(View.Font.Height + 5, value)
                 For Each r As DataGridViewRow In View.Rows
-                    r.Height = _rowHeight
+                    r.Height = View.RowTemplate.Height
                 Next
             End Set
         End Property
@@ -373,6 +373,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _bs.Position
             End Get
             Set(value As Integer)
+                If _bs IsNot Nothing AndAlso value = _bs.Count AndAlso value > 0 Then AddNewRow() : Exit Property
                 If _bs Is Nothing OrElse _bs.Count = 0 Then Exit Property
                 View.EndEdit()
                 Dim n As Integer = Math.Max(0, Math.Min(value, _bs.Count - 1))
@@ -750,6 +751,16 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Next
             Return t.ToArray()
         End Function
+#End Region
+
+#Region "Added for ProDATI_ListaPPCC and ProDATI_Particelle (parc, issue 6)"
+        ''' <summary>Row = the number of rows (one past the last, where "Duplica record" moves):
+        ''' the add-new row, whose values set next make a new row of the list.</summary>
+        Private Sub AddNewRow()
+            View.EndEdit()
+            _bs.AddNew()
+            If _bs.Position <> _bs.Count - 1 Then _bs.Position = _bs.Count - 1
+        End Sub
 #End Region
 
     End Class
