@@ -234,7 +234,6 @@ Public Class ProDATIEditorsTests
         For Each v In {"Rossi", "Bianchi", "Rossetti", "Rossini"}
             Progetto.Esegui("INSERT INTO " & tabella & " (" & campo & ", " & Immobile & ") VALUES (?, '77')", v)
         Next
-        If tabella = "ZALDENIX_DATI_PROPRIETARI" Then Progetto.Esegui("UPDATE ZALDENIX_DATI_PROPRIETARI SET INVIO_DOC_1 = 0")
         Dim f = Apri(nome)
         Dim g = Griglia(f)
         Assert.Equal(4, g.Splits(0).Rows.Count)
