@@ -256,7 +256,7 @@ Public Class ProDATI_CADSuperfici
             Clipboard.SetText(oMsg)
         End Try
     End Sub
-    Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles C1TrueDBGrid1.KeyDown
         Try
             Dim QRY_STRING As String
             Dim CurrentValue As String
@@ -513,7 +513,7 @@ Public Class ProDATI_CADSuperfici
                                     ' For example, 12.3456 and 7.0004 add as 12.346 + 7.000 =
                                     ' 19.346.
                                     Area_Campo = Format(acadEntity1.Area, "0.000")
-                                    TextBox6.Text = Val(TextBox6.Text) + Val(Area_Campo)
+                                    TextBox6.Text = CDbl(TextBox6.Text) + CDbl(Area_Campo)
                                     If CheckBox1.Checked = True Then
                                         If RadioButton10.Checked = True Then
                                             acadEntity1.Color = AutoCAD.ACAD_COLOR.acYellow
@@ -569,9 +569,9 @@ Public Class ProDATI_CADSuperfici
                 If RadioButton1.Checked = True Then SuperficieOcc = CDbl(TextBox6.Text)
                 If RadioButton2.Checked = True Then SuperficieAss = CDbl(TextBox6.Text)
                 If RadioButton3.Checked = True Then SuperficieEspro1 = CDbl(TextBox6.Text)
-                If RadioButton4.Checked = True Then SuperficieEspro1 = CDbl(TextBox6.Text)
-                If RadioButton5.Checked = True Then SuperficieEspro2 = CDbl(TextBox6.Text)
-                If RadioButton6.Checked = True Then SuperficieEspro3 = CDbl(TextBox6.Text)
+                If RadioButton4.Checked = True Then SuperficieEspro2 = CDbl(TextBox6.Text)
+                If RadioButton5.Checked = True Then SuperficieEspro3 = CDbl(TextBox6.Text)
+                If RadioButton6.Checked = True Then SuperficieIndex = CDbl(TextBox6.Text)
                 Dim Sql_esegue_query As String
                 Sql_esegue_query = "INSERT INTO ZALDENIX_DATI_CAD_PARTICELLE ( DATA_ESTRAZIONEDATI_UTE, " &
                     "CODICE_AMMINISTRATIVO, " &
