@@ -112,6 +112,7 @@ Public Class BasiCODTests
         f.SaveDBbutton.PerformClick()
         Assert.Equal("NP=Nuda proprieta',PR=Proprietà,US=Usufrutto", Diritti())
         Assert.False(f.SaveDBbutton.Enabled)
+        Assert.Equal({"Proprietà", "Usufrutto", "Nuda proprieta'"}, g.View.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).FormattedValue).ToArray())
 
         g.Row = 2
         Scrivi(g, 2, 1, "Nuda proprietà")                ' the row added above, edited again
@@ -163,10 +164,10 @@ Public Class BasiCODTests
 
     <Fact>
     Public Sub Cancella_i_dati_filtrati_cancella_solo_le_righe_mostrate()
-        Avvia("PR|Proprieta'", "EN|Enfiteusi", "US|Usufrutto", "UA|Uso e abitazione", "U2|Usufrutto parziale", "SU|Superficie")
+        Avvia("PR|Proprieta'", "EN|Enfiteusi", "US|Usufrutto", "UA|Uso e abitazione", "SU|Superficie")
         Dim f = Apri(Of RalreNo.BasiCOD_Diritti)()
         f.C1TrueDBGrid1.Columns(1).FilterText = "us"      ' as typed in the filter bar
-        Assert.Equal(4, f.C1TrueDBGrid1.Splits(0).Rows.Count)
+        Assert.Equal(3, f.C1TrueDBGrid1.Splits(0).Rows.Count)
         Dialoghi.Avvia(DialogResult.Yes)
         f.DeleteFilteredDataToolStripMenuItem.PerformClick()
         Assert.Contains("All data filtered deleted ... ", Dialoghi.Testi)

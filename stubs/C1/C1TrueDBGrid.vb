@@ -55,7 +55,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Inherits UserControl
         Implements ISupportInitialize
 
-        Friend WithEvents View As DataGridView
+        Friend WithEvents View As GridView
         Private ReadOnly FilterPanel As Panel
         Private _bs As BindingSource
         Private _source As Object
@@ -67,7 +67,9 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Private _rowHeight As Integer = 17
         Private _filterBusy As Boolean
         Private _rowDirty As Boolean
+        Private _filterBar As Boolean
         Private _inBeforeColUpdate As Boolean
+        Private _afterDelete As Boolean
 
         Public Event BeforeColUpdate As BeforeColUpdateEventHandler
         Public Event AfterColUpdate As ColEventHandler
@@ -77,7 +79,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         Public Sub New()
             _columns = New C1DataColumnCollection(Me)
             _splits = New SplitCollection(Me)
-            View = New DataGridView With {
+            View = New GridView With {
                 .Dock = DockStyle.Fill,
                 .AutoGenerateColumns = False,
                 .AllowUserToOrderColumns = False,
@@ -87,7 +89,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 .MultiSelect = False,
                 .RowHeadersWidth = 20,
                 .EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2}
-            View.RowTemplate.Height = _rowHeight
+            View.RowTemplate.Height = ShownRowHeight()
             FilterPanel = New Panel With {.Dock = DockStyle.Top, .Height = 22, .Visible = False}
             Controls.Add(View)
             Controls.Add(FilterPanel)
@@ -148,9 +150,10 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Public Property FilterBar As Boolean
             Get
-                Return FilterPanel.Visible
+                Return _filterBar
             End Get
             Set(value As Boolean)
+                _filterBar = value
                 FilterPanel.Visible = value
                 LayoutFilterBar()
             End Set
@@ -189,13 +192,18 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End Get
             Set(value As Integer)
                 _rowHeight = value
-                ' Mono draws no text in a cell lower than the font's height and 5 points more.
-                View.RowTemplate.Height = Math.Max(View.Font.Height + 5, value)
+                View.RowTemplate.Height = ShownRowHeight()
                 For Each r As DataGridViewRow In View.Rows
                     r.Height = View.RowTemplate.Height
                 Next
             End Set
         End Property
+
+        ''' <summary>Mono's DataGridView leaves a cell blank when its text is taller than the row,
+        ''' so rows are at least as tall as their font needs.</summary>
+        Private Function ShownRowHeight() As Integer
+            Return Math.Max(_rowHeight, If(View.DefaultCellStyle.Font, View.Font).Height + 5)
+        End Function
 
         Public Property RecordSelectorWidth As Integer
             Get
@@ -220,6 +228,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
             View.ColumnHeadersDefaultCellStyle.Font = f
             FilterPanel.Font = f
             FilterPanel.Height = f.Height + 8
+            RowHeight = _rowHeight
             LayoutFilterBar()
         End Sub
 #End Region
@@ -321,8 +330,45 @@ Namespace Global.C1.Win.C1TrueDBGrid
             ElseIf e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _bs.Count - 1 AndAlso
                    TypeOf _bs(e.NewIndex) Is DataRowView AndAlso CType(_bs(e.NewIndex), DataRowView).IsNew Then
                 ' A row added through the list (the navigator's Add) becomes the current row.
-                If _bs.Position <> e.NewIndex AndAlso e.NewIndex < View.Rows.Count Then View.CurrentCell = View(Math.Max(0, Col), e.NewIndex)
+                Resync(e.NewIndex)
+            ElseIf e.ListChangedType = ListChangedType.ItemAdded OrElse e.ListChangedType = ListChangedType.ItemDeleted OrElse
+                   e.ListChangedType = ListChangedType.ItemMoved OrElse e.ListChangedType = ListChangedType.Reset Then
+                If View.Busy > 0 AndAlso View.IsHandleCreated Then
+                    ' The view itself changed the list (Esc on a new row): it is given the list
+                    ' again once it has finished.
+                    If Not _resyncPending Then
+                        _resyncPending = True
+                        View.BeginInvoke(New MethodInvoker(Sub()
+                                                               _resyncPending = False
+                                                               Resync(-1)
+                                                           End Sub))
+                    End If
+                Else
+                    Resync(-1)
+                End If
             End If
+        End Sub
+
+        Private _resyncing As Boolean
+        Private _resyncPending As Boolean
+
+        ''' <summary>Mono's DataGridView does not follow rows added or removed in its list (it shows
+        ''' rows twice or in the wrong place), so it is given the list again, on the same row.</summary>
+        Private Sub Resync(row As Integer)
+            If _resyncing OrElse View.DataSource Is Nothing Then Exit Sub
+            _resyncing = True
+            Try
+                Dim pos As Integer = If(row >= 0, row, _bs.Position)
+                Dim c As Integer = Col
+                View.DataSource = Nothing
+                View.DataSource = _bs
+                For Each r As DataGridViewRow In View.Rows
+                    r.Height = ShownRowHeight()
+                Next
+                If pos >= 0 AndAlso pos < View.Rows.Count AndAlso c >= 0 AndAlso c < View.Columns.Count Then View.CurrentCell = View(c, pos)
+            Finally
+                _resyncing = False
+            End Try
         End Sub
 
         ''' <summary>One view column per grid column, in the grid's order.</summary>
@@ -376,7 +422,10 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Return _bs.Position
             End Get
             Set(value As Integer)
-                If _bs IsNot Nothing AndAlso value = _bs.Count AndAlso value > 0 Then AddNewRow() : Exit Property
+                ' Right after a Delete, a row past the end is the last row (the Delete-filtered loops).
+                Dim afterDelete As Boolean = _afterDelete
+                _afterDelete = False
+                If _bs IsNot Nothing AndAlso value = _bs.Count AndAlso value > 0 AndAlso Not afterDelete Then AddNewRow() : Exit Property
                 If _bs Is Nothing OrElse _bs.Count = 0 Then Exit Property
                 View.EndEdit()
                 Dim n As Integer = Math.Max(0, Math.Min(value, _bs.Count - 1))
@@ -482,6 +531,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
             If _bs Is Nothing OrElse _bs.Count = 0 OrElse _bs.Position < 0 Then Exit Sub
             View.CancelEdit()
             _bs.RemoveAt(_bs.Position)
+            _afterDelete = True
         End Sub
 
         Private _lastRow As Integer = -1
@@ -616,7 +666,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         End Sub
 
         Private Sub LayoutFilterBar() Handles View.ColumnWidthChanged, View.Scroll, View.SizeChanged, View.RowHeadersWidthChanged
-            If Not FilterPanel.Visible Then Exit Sub
+            If Not _filterBar Then Exit Sub
             Dim x As Integer = View.RowHeadersWidth - View.HorizontalScrollingOffset
             For Each c As C1DataColumn In _columns
                 If c.FilterBox Is Nothing OrElse c.ViewColumn Is Nothing Then Continue For
@@ -1190,6 +1240,40 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End If
             MyBase.Dispose(disposing)
         End Sub
+    End Class
+
+    ''' <summary>The grid's DataGridView; Busy counts the messages and keys it is handling.</summary>
+    Friend Class GridView
+        Inherits DataGridView
+
+        Friend Busy As Integer
+
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            Busy += 1
+            Try
+                MyBase.WndProc(m)
+            Finally
+                Busy -= 1
+            End Try
+        End Sub
+
+        Public Overrides Function PreProcessMessage(ByRef msg As Message) As Boolean
+            Busy += 1
+            Try
+                Return MyBase.PreProcessMessage(msg)
+            Finally
+                Busy -= 1
+            End Try
+        End Function
+
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            Busy += 1
+            Try
+                Return MyBase.ProcessDialogKey(keyData)
+            Finally
+                Busy -= 1
+            End Try
+        End Function
     End Class
 
 End Namespace
