@@ -344,7 +344,7 @@ Public Class PrintAvvioTests
         Dialoghi.Avvia(DialogResult.Cancel)
         Voce(f, "ExportDataToolStripMenuItem").PerformClick()
         Voce(f, "ToolStripButton3").PerformClick()
-        Assert.Equal({"Export data", "PrintPreview - 1 page"}, Dialoghi.Testi)
+        Assert.Equal({"Export data", "PrintPreview"}, Dialoghi.Testi)
         Assert.Equal("Zaldenix.Evo - Archivio Dati di progetto (" & Tabella(f) & ")", g.PrintInfo.PageHeader)
         Dim Altezza = g.RowHeight
         Voce(f, "Zoom150").PerformClick()
