@@ -1116,7 +1116,6 @@ Namespace Global.C1.Win.C1TrueDBGrid
             Return If(text, "").Replace("\p", page.ToString())
         End Function
 
-        ''' <summary>The document that prints the rows.</summary>
         ''' <summary>The pages drawn as images (A4 at 100 dots per inch, one-inch margins, unless
         ''' PageSettings gives another page): Mono's own print preview needs an installed printer.</summary>
         Friend Function RenderPages() As List(Of Image)
