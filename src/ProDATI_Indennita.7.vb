@@ -206,10 +206,10 @@ Partial Public Class ProDATI_Indennita
 
                 Dim inputVal As Date = DateTime.MinValue
 
-                ' The typed text is converted to Date under the current culture. Text that is
-                ' empty, as when the box is cancelled, or that cannot be read as a date throws.
+                ' The typed text is read as dd/MM/yyyy, the format the box offers. Text that is
+                ' empty, as when the box is cancelled, or that cannot be read as such a date throws.
                 ' The Catch then reports it and no row is updated.
-                inputVal = InputBox("Inserire la nuova data di convocazione: ", "Zaldenix Info", otherDefault)
+                inputVal = Date.ParseExact(InputBox("Inserire la nuova data di convocazione: ", "Zaldenix Info", otherDefault), "dd/MM/yyyy", Nothing)
 
                 ' There is no WHERE clause, so every row of ZALDENIX_DATI_PARTICELLE gets the same
                 ' date.

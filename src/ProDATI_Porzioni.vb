@@ -651,8 +651,8 @@ Public Class ProDATI_Porzioni
                 ' The command runs on the XREF connection, so the unqualified source table is read
                 ' from the chosen file, while the bracketed path with the project folder and file
                 ' names sends the rows into the project database. The INSERT and SELECT lists pair
-                ' up by position, 13 entries each, and the source names are those of 2000_DATI_PARTICELLE
-                ' (CLASSE, SUP_CENTIARE). Any column added to one list must go at the same place in the
+                ' up by position, 13 entries each, so SUP_CLASSE feeds CLASSE and CENTIARE feeds
+                ' SUP_CENTIARE. Any column added to one list must go at the same place in the
                 ' other.
                 Dim TORMEDOR_Comand As String = "INSERT INTO [" + My.Settings.ProjectNAME_FOLDER + "\" + My.Settings.ProjectNAME_ACCDB + ";pwd=YOUR_DB_PASSWORD].ZALDENIX_DATI_PARTICELLE_PORZIONI " +
                                     "(DATA_ESTRAZIONEDATI_UTE, CODICE_AMMINISTRATIVO, SEZIONE, IDENTIFICATIVO_IMMOBILE, TIPO_IMMOBILE, PROGRESSIVO, TIPO_RECORD, IDENTIFICATIVO_PORZIONE, QUALITA, CLASSE, SUP_ETTARI, SUP_ARE, SUP_CENTIARE) " +
@@ -665,10 +665,10 @@ Public Class ProDATI_Porzioni
                                     "[2000_DATI_PARTICELLE_PORZIONI.TIPO_RECORD], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.IDENTIFICATIVO_PORZIONE], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.QUALITA], " +
-                                    " [2000_DATI_PARTICELLE_PORZIONI.CLASSE], " +
+                                    " [2000_DATI_PARTICELLE_PORZIONI.SUP_CLASSE], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.SUP_ETTARI], " +
                                     "[2000_DATI_PARTICELLE_PORZIONI.SUP_ARE], " +
-                                    "[2000_DATI_PARTICELLE_PORZIONI.SUP_CENTIARE]" +
+                                    "[2000_DATI_PARTICELLE_PORZIONI.CENTIARE]" +
                                     "FROM 2000_DATI_PARTICELLE_PORZIONI; "
 
                 Dim TORMEDOR_connectionStringDB = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)

@@ -334,10 +334,9 @@ Public Class ProDATIIndennitaTests
             f.CancellaConvocazioniToolStripMenuItem.PerformClick()
             Assert.Equal(0L, Dato("SELECT COUNT(*) FROM ZALDENIX_DATI_PARTICELLE WHERE DATA_CONVOCAZIONE IS NOT NULL OR ORA_CONVOCAZIONE IS NOT NULL OR TECNICO_CONVOCAZIONE IS NOT NULL"))
 
-            Dim Giorno = New Date(2027, 5, 20)
-            Dialoghi.Avvia(DialogResult.Yes, Giorno.ToShortDateString())
+            Dialoghi.Avvia(DialogResult.Yes, "05/03/2026")
             f.InsDateDiConvocazioneToolStripMenuItem.PerformClick()
-            Assert.Equal({"20/05/2027"}, Colonna("SELECT DISTINCT DATA_CONVOCAZIONE FROM ZALDENIX_DATI_PARTICELLE").Select(Function(d) d.Replace(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DateSeparator, "/")).ToArray())
+            Assert.Equal({"05/03/2026"}, Colonna("SELECT DISTINCT DATA_CONVOCAZIONE FROM ZALDENIX_DATI_PARTICELLE"))
             Assert.Empty(Errori())
         Finally
             Chiudi()
