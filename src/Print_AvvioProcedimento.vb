@@ -427,9 +427,10 @@ Public Class Print_AvvioProcedimento
     Private Sub ColumnFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
 
+            Dim Filter_ON As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For ContaCols As Integer = 0 To Me.C1TrueDBGrid1.Columns.Count - 1
 
-                If ColumnFilterToolStripMenuItem.Checked Then
+                If Filter_ON Then
                     Me.C1TrueDBGrid1.Columns(ContaCols).FilterDropdown = True
                     Me.C1TrueDBGrid1.Columns(ContaCols).FilterMultiSelect = True
                 Else
@@ -437,7 +438,7 @@ Public Class Print_AvvioProcedimento
                     Me.C1TrueDBGrid1.Columns(ContaCols).FilterMultiSelect = False
                 End If
             Next
-            ColumnFilterToolStripMenuItem.Checked = Not ColumnFilterToolStripMenuItem.Checked
+            ColumnFilterToolStripMenuItem.Checked = Filter_ON
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Dim st As New StackTrace(New StackFrame(True))
@@ -932,6 +933,8 @@ Public Class Print_AvvioProcedimento
 
             Me.Update_DataBASE()
 
+            ' A report window left open is closed, so the new one loads the chosen report over the current rows.
+            Print_AvvioProcedimento_RPT.Close()
             Print_AvvioProcedimento_RPT.Show()
 
             Me.Cursor = System.Windows.Forms.Cursors.Default

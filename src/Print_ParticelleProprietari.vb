@@ -518,8 +518,9 @@ Public Class Print_ParticelleProprietari
 
     Private Sub ColumnFilterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
+            Dim Filter_ON As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For d = 0 To C1TrueDBGrid1.Columns.Count - 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If Filter_ON Then
                     C1TrueDBGrid1.Columns(d).FilterDropdown = True
                     C1TrueDBGrid1.Columns(d).FilterMultiSelect = True
                 Else
@@ -527,7 +528,7 @@ Public Class Print_ParticelleProprietari
                     C1TrueDBGrid1.Columns(d).FilterMultiSelect = False
                 End If
             Next
-            ColumnFilterToolStripMenuItem.Checked = Not ColumnFilterToolStripMenuItem.Checked
+            ColumnFilterToolStripMenuItem.Checked = Filter_ON
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim StackFrame As New System.Diagnostics.StackFrame
@@ -1279,6 +1280,8 @@ Public Class Print_ParticelleProprietari
             Update_DataBASE()
 
             ' APRE MODULO STAMPA
+            ' A report window left open is closed, so the new one loads the chosen report over the current rows.
+            Print_ParticelleProprietari_RPT.Close()
             Print_ParticelleProprietari_RPT.Show()
 
             Me.Cursor = Cursors.Default

@@ -136,6 +136,10 @@ Public Class PrintAvvioTests
         Assert.Equal("AvvioProc_01", r.C1FlexReport1.ReportName)
         Assert.Equal(2, CType(r.C1FlexReport1.DataSource.Recordset, DataTable).Rows.Count)
         Assert.Equal(1, r.C1FlexReport1.PageCount)
+        ' A second press after a row is deleted in the form shows the table's current rows.
+        f.C1TrueDBGrid1.Delete()
+        f.Button4.PerformClick()
+        Assert.Equal(1, CType(RalreNo.My.Forms.Print_AvvioProcedimento_RPT.C1FlexReport1.DataSource.Recordset, DataTable).Rows.Count)
         Chiudi(f)
     End Sub
 
@@ -239,6 +243,10 @@ Public Class PrintAvvioTests
         Assert.Equal("Report_01", r.C1FlexReport1.ReportName)
         Assert.Equal(3, CType(r.C1FlexReport1.DataSource.Recordset, DataTable).Rows.Count)
         Assert.Equal(1, r.C1FlexReport1.PageCount)
+        ' A second press after a row is deleted in the form shows the table's current rows.
+        f.C1TrueDBGrid1.Delete()
+        f.Button4.PerformClick()
+        Assert.Equal(2, CType(RalreNo.My.Forms.Print_ParticelleProprietari_RPT.C1FlexReport1.DataSource.Recordset, DataTable).Rows.Count)
         Chiudi(f)
     End Sub
 
@@ -314,7 +322,7 @@ Public Class PrintAvvioTests
     Public Sub Column_Filter_turns_the_drop_downs_of_all_columns_together(Nome As String)
         Dim f = Costruita(Nome)
         Dim g = Griglia(f)
-        For Each Volta In {False, True}
+        For Each Volta In {True, False}
             Voce(f, "ColumnFilterToolStripMenuItem").PerformClick()
             Assert.All(g.Columns.Cast(Of C1.Win.C1TrueDBGrid.C1DataColumn), Sub(c) Assert.Equal(Volta, c.FilterDropdown))
         Next
