@@ -314,8 +314,9 @@ Partial Public Class Print_Ordinanza
 
     ''' <summary>
     ''' Scrive il decreto in WORD dalle righe della griglia per il tipo di indennità scelto
-    ''' (RadioButton1-6): completo, con tutti i dati di ogni particella, o compatto, una riga per
-    ''' particella; con CheckBox1 anche le indennità parziali. Il file va nella cartella di progetto.
+    ''' (RadioButton1-6), con gli intestati di ogni particella: completo, con tutti i dati di ogni
+    ''' particella, o compatto, una riga per particella; con CheckBox1 anche le indennità parziali.
+    ''' Il file va nella cartella di progetto.
     ''' </summary>
     Private Sub Decreto_WORD(ByVal Completo As Boolean)
         Try
@@ -340,13 +341,31 @@ Partial Public Class Print_Ordinanza
             Testo.TypeParagraph()
 
             Dim Totale As Double = 0
+            ' The owners of each parcel are read from PRINT_DATI_PROPRIETARI, which Crea tabella dati rebuilds.
+            Dim DB_strConn As New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            DB_strConn.Open()
             For Each Riga As DataRow In BGA_dataset.Tables("PRINT_DATI_ORDINANZA").Rows
+                ' Only parcels with cadastral data and with the chosen indemnity (surface or amount) go into the decree.
+                If Riga("IDENTIFICATIVO_IMMOBILE").ToString = "" OrElse (Val(Riga(G & "SUPERFICIE").ToString) = 0 AndAlso Val(Riga(G & "TOTINDENNITA").ToString) = 0) Then Continue For
+                Dim MDB_ds As New DataSet
+                Dim MDB_da As New OleDb.OleDbDataAdapter("SELECT * FROM PRINT_DATI_PROPRIETARI WHERE IDENTIFICATIVO_IMMOBILE = ? ", DB_strConn)
+                MDB_da.SelectCommand.Parameters.AddWithValue("@IDENTIFICATIVO_IMMOBILE", Riga("IDENTIFICATIVO_IMMOBILE").ToString)
+                MDB_da.Fill(MDB_ds, "PRINT_DATI_PROPRIETARI")
+                Dim Proprietari As DataRowCollection = MDB_ds.Tables("PRINT_DATI_PROPRIETARI").Rows
+                Dim Nomi As New List(Of String)
+                For Each Prop As DataRow In Proprietari
+                    Nomi.Add(Trim(Prop("COGNOME_RAGIONESOCIALE").ToString & " " & Prop("NOME").ToString))
+                Next
                 Dim Particella As String = "Comune: " & Riga("COMUNE").ToString & " Sez.: " & Riga("SEZIONE").ToString & " Fg.: " & Riga("FOGLIO").ToString & " Pc.: " & Riga("NUMERO").ToString
                 Dim Parziali As String = "Indennità: € " & Riga(G & "INDENNITA").ToString & " - Maggiorazioni: " & Riga(G & "MAGGIORAZIONIPERC").ToString & " %"
                 Totale += Val(Riga(G & "TOTINDENNITA").ToString)
                 If Completo Then
                     Testo.TypeText("Ditta n. " & Riga("ID_DITTA").ToString & " - Prog. " & Riga("PROGRESSIVO_PROGETTO").ToString)
                     Testo.TypeParagraph()
+                    For i As Integer = 0 To Nomi.Count - 1
+                        Testo.TypeText(Nomi(i) & " - C.F.: " & Proprietari(i)("CODICE_FISCALE").ToString & " - " & Proprietari(i)("TITOLO_DIRITTO").ToString & " " & Proprietari(i)("QUOTA_NUMERATORE").ToString & "/" & Proprietari(i)("QUOTA_DENOMINATORE").ToString)
+                        Testo.TypeParagraph()
+                    Next
                     Testo.TypeText(Particella)
                     Testo.TypeParagraph()
                     Testo.TypeText("Qualità: " & Riga("QUALITA_DESCRIZIONE").ToString & " Classe: " & Riga("CLASSE").ToString & " - Sup. catastale: ha " & Riga("SUP_ETTARI").ToString & " a " & Riga("SUP_ARE").ToString & " ca " & Riga("SUP_CENTIARE").ToString)
@@ -361,10 +380,11 @@ Partial Public Class Print_Ordinanza
                     Testo.TypeParagraph()
                     Testo.TypeParagraph()
                 Else
-                    Testo.TypeText("Ditta n. " & Riga("ID_DITTA").ToString & " - " & Particella & " - mq " & Riga(G & "SUPERFICIE").ToString & If(CheckBox1.Checked, " - " & Parziali, "") & " - Totale: € " & Riga(G & "TOTINDENNITA").ToString)
+                    Testo.TypeText("Ditta n. " & Riga("ID_DITTA").ToString & " (" & String.Join(", ", Nomi) & ") - " & Particella & " - mq " & Riga(G & "SUPERFICIE").ToString & If(CheckBox1.Checked, " - " & Parziali, "") & " - Totale: € " & Riga(G & "TOTINDENNITA").ToString)
                     Testo.TypeParagraph()
                 End If
             Next
+            DB_strConn.Close()
             Testo.TypeParagraph()
             Testo.TypeText("Totale indennità: € " & Totale.ToString("0.00"))
             Testo.TypeParagraph()

@@ -11,7 +11,7 @@ Public Class PrintOrdinanzaTests
             Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES (?, 'H501', '', ?, ?)", p(0), p(1), p(2))
             Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, IDENTIFICATIVO_IMMOBILE, ESPROPRIARE_SUPERFICIE, ESPROPRIARE_INDENNITAEUROMQ, ESPROPRIARE_INDENNITA, ESPROPRIARE_TOTINDENNITA, DATA_CONVOCAZIONE, TECNICO_CONVOCAZIONE) VALUES ('H501', '', ?, ?, ?, ?, ?, ?, ?, '20/01/2027', 'Verdi')", p(1), p(2), p(3), p(4), p(5), p(4) * p(5), p(4) * p(5))
         Next
-        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (IDENTIFICATIVO_IMMOBILE, COGNOME_RAGIONESOCIALE, ID_DITTA) VALUES (1001, 'ROSSI', '7'), (1001, 'BIANCHI', '7'), (1002, 'NERI', '8')")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PROPRIETARI (IDENTIFICATIVO_IMMOBILE, COGNOME_RAGIONESOCIALE, NOME, CODICE_FISCALE, ID_DITTA) VALUES (1001, 'ROSSI', 'MARIO', 'RSSMRA60', '7'), (1001, 'BIANCHI', NULL, NULL, '7'), (1002, 'NERI', NULL, NULL, '8')")
         Dim Finestra = RalreNo.My.Forms.Print_Ordinanza
         RalreNo.My.Forms.MDIParent1.Show()
         RalreNo.My.Forms.MDIParent1.Print_OrdinanzaToolStripMenuItem.PerformClick()
@@ -46,6 +46,9 @@ Public Class PrintOrdinanzaTests
     <Fact>
     Public Sub Decreto_WORD_completo_e_compatto_per_il_tipo_scelto()
         Dim Finestra = Apri_Con_Dati()
+        ' A listed parcel without cadastral data, and one without an expropriation: neither is in the decree.
+        Progetto.Esegui("INSERT INTO ZALDENIX_LISTA_PROGETTO (PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO) VALUES (3, 'H501', '', '12', '9'), (4, 'H501', '', '12', '5')")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE (CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, IDENTIFICATIVO_IMMOBILE, ASSERVIRE_SUPERFICIE) VALUES ('H501', '', '12', '5', 1005, 30)")
         Finestra.Button1.PerformClick()
         Finestra.RadioButton3.Checked = True
         Finestra.CheckBox1.Checked = False
@@ -55,6 +58,9 @@ Public Class PrintOrdinanzaTests
         Dim Completo = File.ReadAllText(Path.Combine(RalreNo.My.Settings.ProjectNAME_FOLDER, "Prova - Decreto completo (Espropriazione).docx"))
         Assert.Contains("DECRETO DI ESPROPRIAZIONE", Completo)
         Assert.Contains("Fg.: 10 Pc.: 100", Completo)
+        Assert.Contains("ROSSI MARIO - C.F.: RSSMRA60", Completo)
+        Assert.DoesNotContain("Prog. 3", Completo)
+        Assert.DoesNotContain("Pc.: 5", Completo)
         Assert.Contains("Indennità totale: € 1250", Completo)
         Assert.DoesNotContain("Maggiorazioni", Completo)
         Assert.Contains("Totale indennità: € 1450.00", Completo.Replace(",", "."))
@@ -65,6 +71,7 @@ Public Class PrintOrdinanzaTests
         Dim Particelle = Compatto.Where(Function(l) l.StartsWith("Ditta n.")).ToList()
         Assert.Equal(2, Particelle.Count)
         Assert.Contains("Maggiorazioni", Particelle(0))
+        Assert.Contains("NERI", Particelle(1))
         Finestra.Close()
     End Sub
 
