@@ -217,6 +217,29 @@ Public Class ProDATICADTests
         End Try
     End Sub
 
+    ' "Another polygon?" Yes: the second pass takes the polylines picked for it, not the first picks again.
+    <Fact>
+    Public Sub CADSuperfici_another_polygon_takes_the_picks_made_for_it()
+        Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici", "*TEXT;1;2;1;256;45", "*POLYLINE;OCC;125.4567;256", "*POLYLINE;OCC;74.25;256", "POLYLINE;OCC;999;256", "POINT;5;6")
+        ' At the second polygon prompt of the AutoCAD window the user picks only the 999 polyline, then answers No.
+        Dim Autocad As New Autodesk.AutoCAD.Interop.AcadApplication With {.Visible = True}
+        Dim Riga = Application.OpenForms.Cast(Of Form).First(Function(w) w.Text.StartsWith("AutoCAD")).Controls("Prompt")
+        Dim Passi = 0
+        AddHandler Riga.TextChanged, Sub()
+                                         If Not Riga.Text.StartsWith("Selezionare l'entit") Then Exit Sub
+                                         Passi += 1
+                                         Riga.Text = ""
+                                         If Passi < 2 Then Exit Sub
+                                         File.WriteAllLines(Disegno, File.ReadAllLines(Disegno).Select(Function(l) If(l.Contains("POLYLINE"), If(l.Contains("999"), "*", "") & l.TrimStart("*"c), l)))
+                                         Dialoghi.Risposta = DialogResult.No
+                                     End Sub
+        Dialoghi.Avvia(DialogResult.Yes)
+        f.Button1.PerformClick()
+        Assert.Equal(2, Passi)
+        Assert.Equal(1198.707, CDbl(Progetto.Leggi("SELECT OCCUPARE_SUPERFICIE FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows(0)(0)), 3)
+        Chiudi(f)
+    End Sub
+
     ' Each CAD version setting value starts the matching AutoCAD; any other value stops the pick
     ' with an error and writes nothing.
     <Theory>

@@ -3,8 +3,9 @@
 ' ProDATI_CAD and ProDATI_CADSuperfici. The drawing is the plain text file that
 ' My.Settings.User_MYDOCUMENT_CAD_DRAWING names (a name without a folder is taken in
 ' User_MYDOCUMENT_FOLDER); a missing file is created with the header below and no entities.
-' SelectOnScreen selects the entities marked picked, GetPoint returns the file's POINT, and every
-' change the panels make (colour, "%%U" underline, added text) is written back to the file.
+' SelectOnScreen selects the entities marked picked in the file when it is called, GetPoint returns
+' the file's POINT, and every change the panels make (colour, "%%U" underline, added text) is
+' written back to the file.
 Imports System.Globalization
 Imports System.IO
 
@@ -36,12 +37,15 @@ Namespace Global.AutoCAD
 
         Friend Sub New()
             FileDisegno = Path.Combine(Global.RalreNo.My.Settings.User_MYDOCUMENT_FOLDER, Global.RalreNo.My.Settings.User_MYDOCUMENT_CAD_DRAWING)
-            If Not File.Exists(FileDisegno) Then
-                Righe.AddRange(Intestazione)
-                File.WriteAllLines(FileDisegno, Righe)
-            Else
-                Righe.AddRange(File.ReadAllLines(FileDisegno))
-            End If
+            If Not File.Exists(FileDisegno) Then File.WriteAllLines(FileDisegno, Intestazione)
+            Leggi()
+        End Sub
+
+        ' The drawing's lines and entities as the file holds them now (the user may have changed the picks).
+        Friend Sub Leggi()
+            Righe.Clear()
+            Entita.Clear()
+            Righe.AddRange(File.ReadAllLines(FileDisegno))
             For i As Integer = 0 To Righe.Count - 1
                 Dim Campi() As String = Righe(i).TrimStart("*"c).Split(";"c)
                 Dim e As AcadEntity = Nothing
@@ -169,8 +173,9 @@ Namespace Global.AutoCAD
             End Get
         End Property
 
-        ' The user's pick on screen is the set of entities marked "*" in the drawing file.
+        ' The user's pick on screen is the set of entities marked "*" in the drawing file when it is called.
         Public Sub SelectOnScreen()
+            Disegno.Leggi()
             Scelte.AddRange(Disegno.Entita.Where(Function(e) e.Scelta))
         End Sub
 
