@@ -125,7 +125,7 @@ Partial Class ProDATI_Sister
         Me.BindingNavigator1.MovePreviousItem = Me.BindingNavigatorMovePreviousItem
         Me.BindingNavigator1.Name = "BindingNavigator1"
         Me.BindingNavigator1.PositionItem = Me.BindingNavigatorPositionItem
-        Me.BindingNavigator1.Size = New System.Drawing.Size(1200, 25)
+        Me.BindingNavigator1.Size = New System.Drawing.Size(1100, 25)
         Me.BindingNavigator1.TabIndex = 0
         Me.BindingNavigator1.Text = "BindingNavigator1"
         '
@@ -310,12 +310,12 @@ Partial Class ProDATI_Sister
         'C1StatusBar1
         '
         Me.C1StatusBar1.LeftPaneItems.Add(Me.RibbonLabel3)
-        Me.C1StatusBar1.Location = New System.Drawing.Point(0, 738)
+        Me.C1StatusBar1.Location = New System.Drawing.Point(0, 618)
         Me.C1StatusBar1.Name = "C1StatusBar1"
         Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonButton1)
         Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonLabel1)
         Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonLabel2)
-        Me.C1StatusBar1.Size = New System.Drawing.Size(1200, 22)
+        Me.C1StatusBar1.Size = New System.Drawing.Size(1100, 22)
         '
         'RibbonLabel3
         '
@@ -344,16 +344,16 @@ Partial Class ProDATI_Sister
         Me.C1SplitContainer1.Name = "C1SplitContainer1"
         Me.C1SplitContainer1.Panels.Add(Me.C1SplitterPanel6)
         Me.C1SplitContainer1.Panels.Add(Me.C1SplitterPanel1)
-        Me.C1SplitContainer1.Size = New System.Drawing.Size(1200, 713)
+        Me.C1SplitContainer1.Size = New System.Drawing.Size(1100, 593)
         Me.C1SplitContainer1.TabIndex = 1
         '
         'C1SplitterPanel6
         '
         Me.C1SplitterPanel6.Controls.Add(Me.C1SplitContainer2)
-        Me.C1SplitterPanel6.Height = 585
+        Me.C1SplitterPanel6.Height = 465
         Me.C1SplitterPanel6.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel6.Name = "C1SplitterPanel6"
-        Me.C1SplitterPanel6.Size = New System.Drawing.Size(1200, 585)
+        Me.C1SplitterPanel6.Size = New System.Drawing.Size(1100, 465)
         Me.C1SplitterPanel6.TabIndex = 0
         Me.C1SplitterPanel6.Text = "Lista ppcc di progetto - SISTER"
         '
@@ -364,7 +364,7 @@ Partial Class ProDATI_Sister
         Me.C1SplitContainer2.Name = "C1SplitContainer2"
         Me.C1SplitContainer2.Panels.Add(Me.C1SplitterPanel2)
         Me.C1SplitContainer2.Panels.Add(Me.C1SplitterPanel3)
-        Me.C1SplitContainer2.Size = New System.Drawing.Size(1200, 564)
+        Me.C1SplitContainer2.Size = New System.Drawing.Size(1100, 444)
         Me.C1SplitContainer2.TabIndex = 0
         '
         'C1SplitterPanel2
@@ -377,11 +377,12 @@ Partial Class ProDATI_Sister
         Me.C1SplitterPanel2.Controls.Add(Me.TextBox2)
         Me.C1SplitterPanel2.Controls.Add(Me.Label3)
         Me.C1SplitterPanel2.Controls.Add(Me.TextBox3)
-        Me.C1SplitterPanel2.Height = 180
+        Me.C1SplitterPanel2.Height = 140
         Me.C1SplitterPanel2.KeepRelativeSize = True
+        Me.C1SplitterPanel2.MinHeight = 150
         Me.C1SplitterPanel2.Location = New System.Drawing.Point(0, 0)
         Me.C1SplitterPanel2.Name = "C1SplitterPanel2"
-        Me.C1SplitterPanel2.Size = New System.Drawing.Size(1200, 180)
+        Me.C1SplitterPanel2.Size = New System.Drawing.Size(1100, 140)
         Me.C1SplitterPanel2.SizeRatio = 20.0R
         Me.C1SplitterPanel2.TabIndex = 0
         Me.C1SplitterPanel2.Text = "Lista ppcc di progetto"
@@ -467,16 +468,16 @@ Partial Class ProDATI_Sister
         Me.C1TrueDBGrid1.PreviewInfo.Size = New System.Drawing.Size(0, 0)
         Me.C1TrueDBGrid1.PreviewInfo.ZoomFactor = 75.0R
         Me.C1TrueDBGrid1.RowHeight = 17
-        Me.C1TrueDBGrid1.Size = New System.Drawing.Size(1200, 127)
+        Me.C1TrueDBGrid1.Size = New System.Drawing.Size(1100, 87)
         Me.C1TrueDBGrid1.TabIndex = 0
         '
         'C1SplitterPanel3
         '
         Me.C1SplitterPanel3.Controls.Add(Me.WebView21)
-        Me.C1SplitterPanel3.Height = 380
-        Me.C1SplitterPanel3.Location = New System.Drawing.Point(0, 184)
+        Me.C1SplitterPanel3.Height = 300
+        Me.C1SplitterPanel3.Location = New System.Drawing.Point(0, 144)
         Me.C1SplitterPanel3.Name = "C1SplitterPanel3"
-        Me.C1SplitterPanel3.Size = New System.Drawing.Size(1200, 380)
+        Me.C1SplitterPanel3.Size = New System.Drawing.Size(1100, 300)
         Me.C1SplitterPanel3.SizeRatio = 80.0R
         Me.C1SplitterPanel3.TabIndex = 1
         Me.C1SplitterPanel3.Text = "SISTER - Agenzia delle Entrate"
@@ -486,7 +487,7 @@ Partial Class ProDATI_Sister
         Me.WebView21.Dock = System.Windows.Forms.DockStyle.Fill
         Me.WebView21.Location = New System.Drawing.Point(0, 21)
         Me.WebView21.Name = "WebView21"
-        Me.WebView21.Size = New System.Drawing.Size(1200, 359)
+        Me.WebView21.Size = New System.Drawing.Size(1100, 279)
         Me.WebView21.Source = New System.Uri(My.Settings.User_WEBAccount_URL, System.UriKind.Absolute)
         Me.WebView21.TabIndex = 0
         '
@@ -527,9 +528,9 @@ Partial Class ProDATI_Sister
         Me.C1SplitterPanel1.Controls.Add(Me.TextBox13)
         Me.C1SplitterPanel1.Controls.Add(Me.TextBox15)
         Me.C1SplitterPanel1.Height = 124
-        Me.C1SplitterPanel1.Location = New System.Drawing.Point(0, 589)
+        Me.C1SplitterPanel1.Location = New System.Drawing.Point(0, 469)
         Me.C1SplitterPanel1.Name = "C1SplitterPanel1"
-        Me.C1SplitterPanel1.Size = New System.Drawing.Size(1200, 124)
+        Me.C1SplitterPanel1.Size = New System.Drawing.Size(1100, 124)
         Me.C1SplitterPanel1.TabIndex = 1
         Me.C1SplitterPanel1.Text = "Dati SISTER per gestione indennità"
         '
@@ -637,12 +638,12 @@ Partial Class ProDATI_Sister
         Me.ComboBox2.FormattingEnabled = True
         Me.ComboBox2.Location = New System.Drawing.Point(107, 55)
         Me.ComboBox2.Name = "ComboBox2"
-        Me.ComboBox2.Size = New System.Drawing.Size(230, 21)
+        Me.ComboBox2.Size = New System.Drawing.Size(105, 21)
         Me.ComboBox2.TabIndex = 11
         '
         'Button19
         '
-        Me.Button19.Location = New System.Drawing.Point(340, 54)
+        Me.Button19.Location = New System.Drawing.Point(215, 54)
         Me.Button19.Name = "Button19"
         Me.Button19.Size = New System.Drawing.Size(60, 23)
         Me.Button19.TabIndex = 12
@@ -651,7 +652,7 @@ Partial Class ProDATI_Sister
         '
         'Button21
         '
-        Me.Button21.Location = New System.Drawing.Point(403, 54)
+        Me.Button21.Location = New System.Drawing.Point(278, 54)
         Me.Button21.Name = "Button21"
         Me.Button21.Size = New System.Drawing.Size(60, 23)
         Me.Button21.TabIndex = 13
@@ -660,7 +661,7 @@ Partial Class ProDATI_Sister
         '
         'Button22
         '
-        Me.Button22.Location = New System.Drawing.Point(466, 54)
+        Me.Button22.Location = New System.Drawing.Point(341, 54)
         Me.Button22.Name = "Button22"
         Me.Button22.Size = New System.Drawing.Size(65, 23)
         Me.Button22.TabIndex = 14
@@ -669,43 +670,43 @@ Partial Class ProDATI_Sister
         '
         'Button11
         '
-        Me.Button11.Location = New System.Drawing.Point(537, 54)
+        Me.Button11.Location = New System.Drawing.Point(412, 54)
         Me.Button11.Name = "Button11"
-        Me.Button11.Size = New System.Drawing.Size(250, 23)
+        Me.Button11.Size = New System.Drawing.Size(225, 23)
         Me.Button11.TabIndex = 15
         Me.Button11.Text = "Ditta"
         Me.Button11.UseVisualStyleBackColor = True
         '
         'Button12
         '
-        Me.Button12.Location = New System.Drawing.Point(790, 54)
+        Me.Button12.Location = New System.Drawing.Point(640, 54)
         Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(120, 23)
+        Me.Button12.Size = New System.Drawing.Size(110, 23)
         Me.Button12.TabIndex = 16
         Me.Button12.Text = "Codice Fiscale"
         Me.Button12.UseVisualStyleBackColor = True
         '
         'Button13
         '
-        Me.Button13.Location = New System.Drawing.Point(913, 54)
+        Me.Button13.Location = New System.Drawing.Point(753, 54)
         Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(80, 23)
+        Me.Button13.Size = New System.Drawing.Size(65, 23)
         Me.Button13.TabIndex = 17
         Me.Button13.Text = "Titolarità"
         Me.Button13.UseVisualStyleBackColor = True
         '
         'Button14
         '
-        Me.Button14.Location = New System.Drawing.Point(996, 54)
+        Me.Button14.Location = New System.Drawing.Point(821, 54)
         Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(50, 23)
+        Me.Button14.Size = New System.Drawing.Size(37, 23)
         Me.Button14.TabIndex = 18
         Me.Button14.Text = "Quota"
         Me.Button14.UseVisualStyleBackColor = True
         '
         'Button17
         '
-        Me.Button17.Location = New System.Drawing.Point(1049, 54)
+        Me.Button17.Location = New System.Drawing.Point(861, 54)
         Me.Button17.Name = "Button17"
         Me.Button17.Size = New System.Drawing.Size(65, 23)
         Me.Button17.TabIndex = 19
@@ -714,7 +715,7 @@ Partial Class ProDATI_Sister
         '
         'Button20
         '
-        Me.Button20.Location = New System.Drawing.Point(1117, 54)
+        Me.Button20.Location = New System.Drawing.Point(929, 54)
         Me.Button20.Name = "Button20"
         Me.Button20.Size = New System.Drawing.Size(80, 23)
         Me.Button20.TabIndex = 20
@@ -744,7 +745,7 @@ Partial Class ProDATI_Sister
         'ComboBox1
         '
         Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(1100, 26)
+        Me.ComboBox1.Location = New System.Drawing.Point(740, 83)
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.Size = New System.Drawing.Size(90, 21)
         Me.ComboBox1.TabIndex = 23
@@ -834,7 +835,7 @@ Partial Class ProDATI_Sister
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1200, 760)
+        Me.ClientSize = New System.Drawing.Size(1100, 640)
         Me.Controls.Add(Me.C1SplitContainer1)
         Me.Controls.Add(Me.C1StatusBar1)
         Me.Controls.Add(Me.BindingNavigator1)
@@ -842,6 +843,7 @@ Partial Class ProDATI_Sister
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "ProDATI_Sister"
         Me.Text = "Dati di Progetto - SISTER"
+        Me.Dock = System.Windows.Forms.DockStyle.Fill
         CType(Me.BindingNavigator1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.BindingNavigator1.ResumeLayout(False)
         Me.BindingNavigator1.PerformLayout()

@@ -114,6 +114,9 @@ Public Class ProDATISisterTests
         Dim Ind = RalreNo.My.Forms.ProDATI_Indennita
         Try
             Assert.Same(RalreNo.My.Forms.MDIParent1, f.MdiParent)
+            ' The window, with the owner buttons at the right of its button strip, fits the main window's inner area.
+            Assert.True(RalreNo.My.Forms.MDIParent1.Controls.OfType(Of MdiClient)().First().ClientRectangle.Contains(f.Bounds))
+            Assert.InRange(f.Button20.Right, 0, f.C1SplitterPanel1.Width)
             Assert.Equal({"345", "346"}, Valori(f.C1TrueDBGrid1, "NUMERO"))
             Assert.Equal("345", f.TextBox3.Text)
             Assert.Equal(New Uri(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData", "Sister.html")), f.WebView21.Source)
