@@ -162,6 +162,26 @@ Public Class ProDATICADTests
         Chiudi(f)
     End Sub
 
+    ' Elimina on the last row takes it away and adds no blank row (issue 17).
+    <Fact>
+    Public Sub CADSuperfici_Elimina_on_the_last_row_saves_no_blank_row()
+        Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici")
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_CAD_PARTICELLE (NUMERO, SUPERFICIE) VALUES (?, ?)", "45", 10)
+        f.Load_DataBASE("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE ")
+        Dim g = f.C1TrueDBGrid1
+        f.BindingNavigatorAddNewItem.PerformClick()
+        g.Columns("NUMERO").Value = "777"
+        g.Columns("SUPERFICIE").Value = "5.5"
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal(2, Progetto.Leggi("SELECT * FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows.Count)
+        g.Row = 1
+        f.BindingNavigatorDeleteItem.PerformClick()
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal({"45"}, Progetto.Leggi("SELECT NUMERO FROM ZALDENIX_DATI_CAD_PARTICELLE").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Assert.Equal(1, g.Splits(0).Rows.Count)
+        Chiudi(f)
+    End Sub
+
     <Fact>
     Public Sub CADSuperfici_F3_and_F4_search()
         Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici")

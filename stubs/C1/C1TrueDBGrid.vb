@@ -1273,6 +1273,15 @@ Namespace Global.C1.Win.C1TrueDBGrid
                 Busy -= 1
             End Try
         End Function
+
+        ''' <summary>Mono adds a row whenever the current cell lands on the add-new row, also when it
+        ''' moves there because the list lost the current row (Elimina on the last row): while the
+        ''' rows shown are out of step with the list, no row is added.</summary>
+        Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
+            Dim bs As BindingSource = TryCast(DataSource, BindingSource)
+            If bs IsNot Nothing AndAlso Rows.Count - 1 <> bs.Count Then Exit Sub
+            MyBase.OnUserAddedRow(e)
+        End Sub
     End Class
 
 End Namespace
