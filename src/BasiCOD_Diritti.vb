@@ -40,6 +40,7 @@ Public Class BasiCOD_Diritti
             ' again by itself when Update runs.
             TORMEDOR_connection.Close()
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default
             Dim st As New StackFrame
             Dim currentMethod As System.Reflection.MethodBase = st.GetMethod()
@@ -619,9 +620,13 @@ Public Class BasiCOD_Diritti
                 ' 2000_CODICI_DIRITTI from that file, and its INSERT writes only CODICE and TITOLO
                 ' into the project database named in the bracketed path built from
                 ' ProjectNAME_FOLDER and ProjectNAME_ACCDB.
-                Dim TORMEDOR_connection As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF) : TORMEDOR_connection.Open()
-                Dim TORMEDOR_command As OleDbCommand = New OleDbCommand(TORMEDOR_Clear_table, TORMEDOR_connection)
-                TORMEDOR_command.ExecuteNonQuery() : TORMEDOR_connection.Close()
+                Using TORMEDOR_connection As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
+                    TORMEDOR_connection.Open()
+                    Using TORMEDOR_command As OleDbCommand = New OleDbCommand(TORMEDOR_Clear_table, TORMEDOR_connection)
+                        TORMEDOR_command.ExecuteNonQuery()
+                    End Using
+                    TORMEDOR_connection.Close()
+                End Using
                 'Aggiornamento dei dati
                 Dim TORMEDOR_QRY_required As String = "SELECT * FROM 2000_CODICI_DIRITTI "
                 ' The insert bypasses the dataset, so the table is reloaded to show the imported
@@ -679,7 +684,7 @@ Public Class BasiCOD_Diritti
             Me.Cursor = Cursors.WaitCursor
             If TORMEDOR_MSGBOX = System.Windows.Forms.DialogResult.Yes Then
                 Dim I As Integer
-                For I = -1 To Me.C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For I = Me.C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     Me.C1TrueDBGrid1.Row = I
                     Me.C1TrueDBGrid1.Delete()
                     ' Each row is written to the database right after it is deleted. If an error

@@ -7,6 +7,7 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbCommand
+        Implements IDisposable
 
         Public Property CommandText As String
         Public Property Connection As OleDbConnection
@@ -33,6 +34,10 @@ Namespace Global.System.Data.OleDb
             Next
             Return c
         End Function
+
+        ' Each run makes and releases its own SQLite command, so a command holds nothing to release.
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
 
     End Class
 

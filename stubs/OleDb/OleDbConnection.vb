@@ -6,6 +6,7 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
+        Implements IDisposable
 
         Public Property ConnectionString As String
         Friend Sqlite As SqliteConnection
@@ -40,6 +41,10 @@ Namespace Global.System.Data.OleDb
         Public Sub Close()
             If Sqlite IsNot Nothing Then Sqlite.Dispose()
             Sqlite = Nothing
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
         End Sub
 
     End Class
