@@ -220,9 +220,6 @@ Public Class Login
     Private Sub User_KeyDown(sender As Object, e As KeyEventArgs) Handles User.KeyDown
         If e.Control = True And e.KeyCode = Keys.F1 Then
             User.Text = "info@vendor.example"
-            Pass.Text = "<ADMIN_PASSWORD>"
-            My.Settings.User_NAME = "info@vendor.example"
-            My.Settings.User_PASS = "<ADMIN_PASSWORD>"
             OK_Click(sender, e)
         End If
     End Sub
@@ -232,7 +229,6 @@ Public Class Login
         If My.Computer.Name = "DEV-PC.example" Or My.Computer.Name = "DEV-LAPTOP.example" Then
 
             User.Text = "info@vendor.example"
-            Pass.Text = "<ADMIN_PASSWORD>"
 
         End If
 
@@ -242,7 +238,6 @@ Public Class Login
     Private Sub Panel1_DoubleClick(sender As Object, e As EventArgs) Handles Panel1.DoubleClick
 
         User.Text = "info@vendor.example"
-        Pass.Text = "<ADMIN_PASSWORD>"
 
     End Sub
 

@@ -26,6 +26,12 @@ Public Class LoginTests
         f.OK.PerformClick()
         Application.DoEvents()
         Assert.Contains("User name o password errati ...", Dialoghi.Testi)
+        ' Ctrl+F1 in the user field gives the administrator's name, not the password
+        f.Pass.Text = ""
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.User, {New KeyEventArgs(Keys.Control Or Keys.F1)})
+        Application.DoEvents()
+        Assert.False(f.IsDisposed)
+        Assert.Equal(2, Dialoghi.Testi.Where(Function(t) t = "User name o password errati ...").Count())
         f.Pass.Text = "<ADMIN_PASSWORD>"
         f.OK.PerformClick()
         Assert.True(f.IsDisposed)
