@@ -46,14 +46,15 @@ Public Class Print_Indennita
     ''' </summary>
     Private Sub MakeDoc1(ByVal doc As C1PrintDocument)
 
+        ' VB names ignore case, so this local hides the class field TORMEDOR_connection. The
+        ' Close at the end acts on this local.
+        Dim TORMEDOR_Connection As OleDbConnection = Nothing
+
         Try
 
             Dim sStr As String
             Dim sStrTEMP As String
             Dim TORMEDOR_COMMANDO As OleDbCommand
-            ' VB names ignore case, so this local hides the class field TORMEDOR_connection. The
-            ' Close at the end acts on this local.
-            Dim TORMEDOR_Connection As OleDbConnection
             Dim TORMEDOR_Connection_TEMP As OleDbConnection
             Dim TORMEDOR_DS As DataSet
             Dim TORMEDOR_DS_TEMP As DataSet
@@ -254,6 +255,7 @@ Public Class Print_Indennita
                     ' IDENTIFICATIVO_IMMOBILE keeps 0 and queries owners for "0".
                     TORMEDOR_DA.SelectCommand.Parameters.AddWithValue("@IDENTIFICATIVO_IMMOBILE", IdImmobile.ToString)
                     TORMEDOR_DA.Fill(TORMEDOR_DS_TEMP, "TMP_TABLE_PROP")
+                    TORMEDOR_Connection_TEMP.Close()
 
                     'definisco la tabella 
                     Dim t1 As RenderTable
@@ -539,6 +541,7 @@ Public Class Print_Indennita
 
             'Cattura l'errore nella variabile ex
             '-----------------------------------
+            If TORMEDOR_Connection IsNot Nothing Then TORMEDOR_Connection.Close()
             Me.Cursor = Cursors.Default
 
             ' A StackFrame made with no arguments describes the method it is created in, so the
@@ -568,10 +571,11 @@ Public Class Print_Indennita
     ''' </summary>
     Sub Aggiorna_Tabelle_Stampa()
 
+        Dim connTORMEDOR_PROJ As OleDbConnection = Nothing
+
         Try
 
             Dim sStr1 As String
-            Dim connTORMEDOR_PROJ As OleDbConnection
             Dim cmdTORMEDOR_PROJ As OleDbCommand
 
             'svuota la tabella print_dati_particella
@@ -789,6 +793,7 @@ Public Class Print_Indennita
 
             'Cattura l'errore nella variabile ex
             '-----------------------------------
+            If connTORMEDOR_PROJ IsNot Nothing Then connTORMEDOR_PROJ.Close()
             Me.Cursor = Cursors.Default
 
             ' As in MakeDoc1, the frame describes this method, so the message names
