@@ -39,6 +39,7 @@ Public Class Print_IndennitaIndirizzi
     ''' by Aggiorna_Tabelle_Stampa and the project file under My.Settings.ProjectNAME_FOLDER.
     ''' </summary>
     Private Sub MakeDoc1(ByVal doc As C1PrintDocument)
+        Dim TORMEDOR_connection As OleDbConnection = Nothing
         Try
             Application.DoEvents()
 
@@ -53,7 +54,6 @@ Public Class Print_IndennitaIndirizzi
             doc.PageLayout.PageSettings.BottomMargin = New Unit("10mm")
 
             ''--CARICO DATI PROGETTO
-            Dim TORMEDOR_connection As OleDbConnection
             Dim TORMEDOR_dataadapter As OleDbDataAdapter
             Dim TORMEDOR_dataset As DataSet
             Dim TORMEDOR_builder As OleDbCommandBuilder
@@ -240,10 +240,13 @@ NEXT_IND:
                     ' The parameter carries no wildcard, so LIKE matches only rows whose
                     ' identifier text equals the Double's ToString, e.g. 12345 becomes "12345".
                     TORMEDOR_dataadapter_PROP.SelectCommand.Parameters.AddWithValue("IDENTIFICATIVO_IMMOBILE", TORMEDOR_indirizzo.ToString)
-                    TORMEDOR_dataadapter_PROP.Fill(TORMEDOR_dataset_PROP, "TMP_TABLE_PROP")
-                    ' A new owner connection is opened and closed on every pass, including each
-                    ' repeat of the same card.
-                    TORMEDOR_connection_PROP.Close()
+                    Try
+                        TORMEDOR_dataadapter_PROP.Fill(TORMEDOR_dataset_PROP, "TMP_TABLE_PROP")
+                    Finally
+                        ' A new owner connection is opened and closed on every pass, including each
+                        ' repeat of the same card.
+                        TORMEDOR_connection_PROP.Close()
+                    End Try
 
                     ''--DEFINISCO LA TABELLA DEI PROPRIETARI
                     Dim TORMEDOR_RenderTable_PROP As New C1.C1Preview.RenderTable(doc)
@@ -490,6 +493,7 @@ NEXT_IND:
             ' ends the whole build, but cards added before the error stay in the document. Clear
             ' followed by SetText replaces the user's clipboard content with the message.
             Me.Cursor = Cursors.Default
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
 
             Dim st As New Diagnostics.StackFrame()
             Dim sf As System.Reflection.MethodBase = st.GetMethod()
@@ -512,10 +516,11 @@ NEXT_IND:
         ' previous run. Every statement uses its own connection and there is no transaction. If
         ' one statement fails, the later ones are skipped and the tables keep whatever state was
         ' reached, and MakeDoc1 still runs on them.
+        Dim cn As OleDbConnection = Nothing
         Try
             ''--CANCELLO DATI PRECEDENTI
             Dim sqlcmd As String = "DELETE PRINT_DATI_PARTICELLE.* FROM PRINT_DATI_PARTICELLE;"
-            Dim cn As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+            cn = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             cn.Open()
             Dim cmd As New OleDbCommand(sqlcmd, cn)
             cmd.ExecuteNonQuery()
@@ -739,6 +744,7 @@ NEXT_IND:
             ' Same report as in MakeDoc1, with sf.Name giving Aggiorna_Tabelle_Stampa. The
             ' statements after the failing one do not run.
             Me.Cursor = Cursors.Default
+            If cn IsNot Nothing Then cn.Close()
 
             Dim st As New Diagnostics.StackFrame()
             Dim sf As System.Reflection.MethodBase = st.GetMethod()
