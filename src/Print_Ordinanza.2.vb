@@ -59,6 +59,7 @@ Partial Public Class Print_Ordinanza
         Catch ex As Exception
             ' The cursor is reset first, since the failure can come after a WaitCursor was set.
             Me.Cursor = Cursors.Default
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             ' A StackFrame created inside the catch names the method that caught the error;
             ' together with Me.Name it tells the user which handler failed. The text is never
             ' empty, which Clipboard.SetText requires.
@@ -379,15 +380,16 @@ Partial Public Class Print_Ordinanza
 
     Private Sub ColumnFilterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColumnFilterToolStripMenuItem.Click
         Try
+            Dim bga_filter_on As Boolean = Not ColumnFilterToolStripMenuItem.Checked
             For bga_counter As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1 Step 1
-                If ColumnFilterToolStripMenuItem.Checked = True Then
+                If bga_filter_on = True Then
                     C1TrueDBGrid1.Columns(bga_counter).FilterDropdown = True
                     C1TrueDBGrid1.Columns(bga_counter).FilterMultiSelect = True
-                    ColumnFilterToolStripMenuItem.Checked = False
+                    ColumnFilterToolStripMenuItem.Checked = True
                 Else
                     C1TrueDBGrid1.Columns(bga_counter).FilterDropdown = False
                     C1TrueDBGrid1.Columns(bga_counter).FilterMultiSelect = False
-                    ColumnFilterToolStripMenuItem.Checked = True
+                    ColumnFilterToolStripMenuItem.Checked = False
                 End If
             Next
 

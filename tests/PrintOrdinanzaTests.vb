@@ -31,6 +31,10 @@ Public Class PrintOrdinanzaTests
         Assert.Equal(1250.0, CDbl(Righe.Rows(0)("ESPROPRIARE_TOTINDENNITA")))
         Assert.Equal(0.0, CDbl(Righe.Rows(1)("OCCUPARE_INDENNITA")))
         Assert.Equal(2, Finestra.C1TrueDBGrid1.Splits(0).Rows.Count)
+        ' Column Filter: one click gives every column its drop-down and checks the item
+        Finestra.ColumnFilterToolStripMenuItem.PerformClick()
+        Assert.True(Finestra.ColumnFilterToolStripMenuItem.Checked)
+        Assert.All(Finestra.C1TrueDBGrid1.Columns.Cast(Of C1.Win.C1TrueDBGrid.C1DataColumn), Sub(c) Assert.True(c.FilterDropdown))
 
         ' Inser. dati di convoc.: each row gets its parcel's convocation
         Finestra.Button4.PerformClick()
