@@ -60,7 +60,7 @@ Partial Public Class Print_Ordinanza
                 '
                 ' DELETE ALL FILTERED DATA
                 '
-                For ij = -1 To Me.C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For ij = Me.C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     ' Delete acts on the current row, so Row is set first. Each pass then saves at
                     ' once through SaveDBbutton_Click, writing that deletion before the next row
                     ' is selected.
@@ -69,6 +69,10 @@ Partial Public Class Print_Ordinanza
                     Me.C1TrueDBGrid1.Delete()
                     ' save data ... 
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("PRINT_DATI_ORDINANZA").GetChanges()) Then
+                        Me.Cursor = System.Windows.Forms.Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 '
                 'friend .. update grid rows ...
