@@ -14,6 +14,7 @@ Partial Public Class Print_Ordinanza
         ' connection with no transaction, so each step is committed as soon as it runs. An
         ' exception stops the sequence and leaves the earlier steps in place, for example with the
         ' print tables emptied and not yet refilled.
+        Dim Conn_Access1 As OleDb.OleDbConnection = Nothing
         Try
 
             Dim Stringa_sql As String
@@ -25,7 +26,7 @@ Partial Public Class Print_Ordinanza
             ' The particle print table is emptied first because the insert below appends every
             ' matching row; without the delete, rows from the previous run would be printed again
             ' next to the new ones.
-            Dim Conn_Access1 As OleDb.OleDbConnection = New OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+            Conn_Access1 = New OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             Conn_Access1.Open()
             Dim Comando_insert1 As OleDb.OleDbCommand = New OleDb.OleDbCommand(Stringa_sql, Conn_Access1)
             Comando_insert1.ExecuteNonQuery()
@@ -271,6 +272,8 @@ Partial Public Class Print_Ordinanza
             ' first so the clipboard holds only this text.
             Clipboard.Clear()
             Clipboard.SetText(message)
+        Finally
+            If Conn_Access1 IsNot Nothing Then Conn_Access1.Dispose()
         End Try
     End Sub
 #End Region
