@@ -28,16 +28,19 @@ Public Class ProDATI_CAD
             '************************************
             'IMPOSTA IL DATASET CHE VIENE PASSATO AL CONTROLLO DB GRID
             TORMEDOR_connection.Open()
-            TORMEDOR_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
             '************************************
-            TORMEDOR_dataadapter = New OleDb.OleDbDataAdapter(QRY, TORMEDOR_connection)
+            Dim new_dataadapter As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(QRY, TORMEDOR_connection)
             ' The command builder derives INSERT, UPDATE and DELETE from the SELECT of this
             ' adapter. Saving therefore works only while the query reads the single table
             ' ZALDENIX_DATI_PARTICELLE with its key column.
-            TORMEDOR_builder = New OleDb.OleDbCommandBuilder(TORMEDOR_dataadapter)
+            Dim new_builder As OleDb.OleDbCommandBuilder = New OleDb.OleDbCommandBuilder(new_dataadapter)
             ' This table name must match DataMember, SetDataBinding and every Update call in this
             ' class.
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "ZALDENIX_DATI_PARTICELLE")
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PARTICELLE")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             '************************************
             BindingSource1.DataSource = TORMEDOR_dataset
             BindingSource1.DataMember = "ZALDENIX_DATI_PARTICELLE"
@@ -55,6 +58,7 @@ Public Class ProDATI_CAD
             Dim st As StackFrame = New StackFrame()
             Dim sf As System.Reflection.MethodBase = st.GetMethod()
             Dim errore As String = ex.Message & vbCrLf & "(" & Me.Name & " - " & sf.Name & ")"
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             MsgBox(errore, MsgBoxStyle.Critical, "RalreNo  error information ...")
             Clipboard.Clear() : Clipboard.SetText(errore)
         End Try
@@ -178,6 +182,7 @@ Public Class ProDATI_CAD
     ''' working area.
     ''' </summary>
     Private Sub ProDATI_CAD_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim oleConn As OleDbConnection = Nothing
         Try
             '************************************
             Application.DoEvents() : Me.Cursor = Cursors.WaitCursor
@@ -200,7 +205,6 @@ Public Class ProDATI_CAD
             '******************************************************
             '******************************************************
             Dim strSql As String
-            Dim oleConn As OleDbConnection
             Dim DTdins As DataSet
             '******************************************************
             'COMBO CONTRIBUENTE TECNICO DI RIFERIMENTO
@@ -293,6 +297,7 @@ Public Class ProDATI_CAD
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            If oleConn IsNot Nothing Then oleConn.Close()
             'VISUALIZZA MESSAGGIO ERRORE
             Dim st As StackFrame = New StackFrame()
             Dim sf As System.Reflection.MethodBase = st.GetMethod()
@@ -307,11 +312,11 @@ Public Class ProDATI_CAD
     ''' too.
     ''' </summary>
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
+        Dim oleConn As OleDbConnection = Nothing
         Try
             Application.DoEvents() : Me.Cursor = Cursors.WaitCursor
             '******************************************************
             Dim strSql As String
-            Dim oleConn As OleDbConnection
             Dim DTdins As DataSet
             '******************************************************
             'COMBO COMUNE
@@ -340,6 +345,7 @@ Public Class ProDATI_CAD
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            If oleConn IsNot Nothing Then oleConn.Close()
             'VISUALIZZA MESSAGGIO ERRORE
             Dim st As StackFrame = New StackFrame()
             Dim sf As System.Reflection.MethodBase = st.GetMethod()
@@ -580,7 +586,7 @@ Public Class ProDATI_CAD
             AppActivate(MyAcad.Caption)
             '*************************************************************************
             'Delete any object(s) from the previous Selection Sets: 
-            For i As Integer = 0 To MyDwg.SelectionSets.Count - 1
+            For i As Integer = MyDwg.SelectionSets.Count - 1 To 0 Step -1
                 ' Existing selection sets are deleted before the new set is added below, because
                 ' Add fails when a set with the same name is already in the drawing.
                 MyDwg.SelectionSets.Item(i).Delete()
