@@ -61,6 +61,7 @@ Public Class ProDATI_Deduzioni
         Catch ex As Exception
 
             Cursor = Cursors.Default
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
 
             Dim st As New System.Diagnostics.StackFrame
             Dim mb As System.Reflection.MethodBase = st.GetMethod
@@ -685,10 +686,13 @@ Public Class ProDATI_Deduzioni
                     "FROM 2000_DATI_PARTICELLE_DEDUZIONI; "
 
                 Dim BGA_connection_db = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn_XREF)
-                BGA_connection_db.Open()
-                Dim command = New OleDb.OleDbCommand(BGA_INSERT_DATA, BGA_connection_db)
-                command.ExecuteNonQuery()
-                BGA_connection_db.Close()
+                Try
+                    BGA_connection_db.Open()
+                    Dim command = New OleDb.OleDbCommand(BGA_INSERT_DATA, BGA_connection_db)
+                    command.ExecuteNonQuery()
+                Finally
+                    BGA_connection_db.Close()
+                End Try
 
 
                 Dim BGA_QRY_STRING As String
