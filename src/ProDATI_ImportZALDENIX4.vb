@@ -69,6 +69,7 @@ Public Class ProDATI_ImportZALDENIX4
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             ' Created without arguments, the StackFrame belongs to the current method, so the
             ' message names the method that caught the error.
             Dim sf As New StackFrame
@@ -373,14 +374,25 @@ Public Class ProDATI_ImportZALDENIX4
         'inserisco i dati del progetto cloud generato e il progetto sorgente
         Dim TORMEDOR_connection As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
 
-        ' This method has no Try. A missing or locked source file, a wrong password or a failing
-        ' insert leaves the wait cursor set and skips the grid reload below.
-        TORMEDOR_connection.Open()
+        ' A missing or locked source file, a wrong password or a failing insert is reported
+        ' here, and the grid reload below still runs.
+        Try
+            TORMEDOR_connection.Open()
 
-        Dim INSERT_command As New OleDbCommand(INSERT_STRING, TORMEDOR_connection)
-        INSERT_command.ExecuteNonQuery()
+            Dim INSERT_command As New OleDbCommand(INSERT_STRING, TORMEDOR_connection)
+            INSERT_command.ExecuteNonQuery()
 
-        TORMEDOR_connection.Close()
+        Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            Dim sf As New StackFrame
+            Dim CurrentMethod As System.Reflection.MethodBase = sf.GetMethod()
+            Dim MsgBoxMessage As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & CurrentMethod.Name & ")"
+            MsgBox(MsgBoxMessage, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(MsgBoxMessage)
+        Finally
+            TORMEDOR_connection.Close()
+        End Try
 
         'carico la griglia con il db di progetto cloud appena creato per avere
         'il feedback 
@@ -500,6 +512,7 @@ Public Class ProDATI_ImportZALDENIX4
     ''' method: columns handled before it stay changed, and those after it keep their nulls.
     ''' </summary>
     Private Sub ClearNullCell_PROPRIETARI()
+        Dim TORMEDOR_connection As OleDbConnection = Nothing
         Try
 
             'PROP 56
@@ -521,7 +534,7 @@ Public Class ProDATI_ImportZALDENIX4
             UPDATE_STRING = "UPDATE ZALDENIX_DATI_PROPRIETARI SET ZALDENIX_DATI_PROPRIETARI.OCCUPARE_MAGGIORAZIONIPERC = '0' " _
                           & "WHERE (((ZALDENIX_DATI_PROPRIETARI.OCCUPARE_MAGGIORAZIONIPERC) Is Null));"
 
-            Dim TORMEDOR_connection As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+            TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
             Dim UPDATE_command As New OleDbCommand(UPDATE_STRING, TORMEDOR_connection)
             UPDATE_command.ExecuteNonQuery()
@@ -603,6 +616,7 @@ Public Class ProDATI_ImportZALDENIX4
             Cursor = Cursors.Default
 
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default
             Dim sf As New StackFrame
             Dim CurrentMethod As System.Reflection.MethodBase = sf.GetMethod()
@@ -621,6 +635,7 @@ Public Class ProDATI_ImportZALDENIX4
     ''' columns keep their nulls.
     ''' </summary>
     Private Sub ClearNullCell_PARTICELLE()
+        Dim TORMEDOR_connection As OleDbConnection = Nothing
         Try
             Cursor = Cursors.WaitCursor
 
@@ -630,7 +645,7 @@ Public Class ProDATI_ImportZALDENIX4
             UPDATE_STRING = "UPDATE ZALDENIX_DATI_PARTICELLE SET ZALDENIX_DATI_PARTICELLE.REDDITO_DOMINICALE_EURO = '0' " _
                           & "WHERE (((ZALDENIX_DATI_PARTICELLE.REDDITO_DOMINICALE_EURO) Is Null));"
 
-            Dim TORMEDOR_connection As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+            TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
             Dim UPDATE_command As New OleDbCommand(UPDATE_STRING, TORMEDOR_connection)
             UPDATE_command.ExecuteNonQuery()
@@ -1104,6 +1119,7 @@ Public Class ProDATI_ImportZALDENIX4
             Cursor = Cursors.Default
 
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default
             Dim sf As New StackFrame
             Dim CurrentMethod As System.Reflection.MethodBase = sf.GetMethod()

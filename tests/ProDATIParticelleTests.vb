@@ -497,7 +497,7 @@ Public Class ProDATIParticelleTests
 
     <Fact>
     Public Sub ImportZALDENIX4_shows_the_chosen_table_and_Delete_data_project_empties_it()
-        Avvia()
+        Dim Cartella = Avvia()
         Righe({1, "A001", "", "5", "3"}, {2, "A001", "", "5", "4"})
         Progetto.Esegui("INSERT INTO ZALDENIX_TECNICI (TECNICO, ENTE) VALUES ('ROSSI', 'COMUNE')")
         Dim f = Importa()
@@ -508,6 +508,14 @@ Public Class ProDATIParticelleTests
         Assert.Empty(Valori("SELECT TECNICO FROM ZALDENIX_TECNICI"))
         Assert.Equal(0, f.C1TrueDBGrid1.Splits(0).Rows.Count)
         Assert.Equal(2, Valori("SELECT NUMERO FROM ZALDENIX_LISTA_PROGETTO").Count)
+        ' a source project without its database: the error is shown and the form goes on
+        File.WriteAllText(Path.Combine(Cartella, "VUOTO.ilt"), "")
+        Dialoghi.Avvia(DialogResult.OK, Path.Combine(Cartella, "VUOTO.ilt"))
+        f.Button1.PerformClick()
+        f.Button2.PerformClick()
+        Assert.Contains(Dialoghi.Testi, Function(t) t.Contains("(ProDATI_ImportZALDENIX4 - Button2_Click)"))
+        Assert.Equal(Cursors.Default, f.Cursor)
+        Assert.Equal(0, f.C1TrueDBGrid1.Splits(0).Rows.Count)
         Chiudi(f)
     End Sub
 
