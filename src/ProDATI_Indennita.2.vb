@@ -48,6 +48,7 @@ Partial Public Class ProDATI_Indennita
         Catch ex As Exception
             ' Reset here because a caller may have set the wait cursor before the failing load.
             Cursor = Cursors.Default
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             ' A StackFrame built with no arguments describes the current method, so the message
             ' names this Sub.
             Dim sf As New StackFrame
@@ -87,6 +88,7 @@ Partial Public Class ProDATI_Indennita
             BGA_connection_PARTICELLE.Close()
 
         Catch ex As Exception
+            If BGA_connection_PARTICELLE IsNot Nothing Then BGA_connection_PARTICELLE.Close()
             Cursor = Cursors.Default
             Dim sf As New StackFrame
             Dim msg As String
@@ -122,6 +124,7 @@ Partial Public Class ProDATI_Indennita
             BGA_connection_PROPRIETARI.Close()
 
         Catch ex As Exception
+            If BGA_connection_PROPRIETARI IsNot Nothing Then BGA_connection_PROPRIETARI.Close()
             Cursor = Cursors.Default
             Dim sf As New StackFrame
             Dim msg As String
@@ -157,6 +160,7 @@ Partial Public Class ProDATI_Indennita
             BGA_connection_INDIRIZZI.Close()
 
         Catch ex As Exception
+            If BGA_connection_INDIRIZZI IsNot Nothing Then BGA_connection_INDIRIZZI.Close()
             Cursor = Cursors.Default
             Dim sf As New StackFrame
             Dim msg As String
@@ -184,7 +188,7 @@ Partial Public Class ProDATI_Indennita
             Ricerca_Riga = 0
             Cursor = Cursors.WaitCursor
             '-------------------------------------------------------------------------------------------------------------------------------------------
-            Do Until Ricerca_Riga = NR_RIGHE
+            Do Until Ricerca_Riga > NR_RIGHE
                 '---------------------------------------------------------------------------------------------------------------------------------------
                 C1TrueDBGrid1.Row = Ricerca_Riga
                 PC_COMUNE = C1TrueDBGrid1(Ricerca_Riga, "CODICE_AMMINISTRATIVO").ToString()
@@ -207,8 +211,9 @@ Partial Public Class ProDATI_Indennita
                 Ricerca_Riga = Ricerca_Riga + 1
                 '---------------------------------------------------------------------------------------------------------------------------------------
             Loop
+            Cursor = Cursors.Default
             '-------------------------------------------------------------------------------------------------------------------------------------------
-            If (Not Ricerca_Riga = -1) Then
+            If (Ricerca_Riga <= NR_RIGHE) Then
                 Return Ricerca_Riga
             Else
                 Return -1
