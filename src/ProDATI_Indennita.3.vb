@@ -16,6 +16,7 @@ Partial Public Class ProDATI_Indennita
     ''' rethrown, so the caller carries on the same way whether or not the updates succeeded.
     ''' </summary>
     Private Sub Aggiorna_Campi_Nulli_PARTICELLE()
+        Dim myConn As OleDbConnection = Nothing
         Try
 
             Me.Cursor = Cursors.WaitCursor
@@ -26,14 +27,14 @@ Partial Public Class ProDATI_Indennita
             ' rest, because the rows already set to 0 no longer match Is Null.
             Dim myQuery As String = "UPDATE ZALDENIX_DATI_PARTICELLE SET ZALDENIX_DATI_PARTICELLE.REDDITO_DOMINICALE_EURO = '0' " _
                                   & "WHERE (((ZALDENIX_DATI_PARTICELLE.REDDITO_DOMINICALE_EURO) Is Null));"
-            Dim myConn As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+            myConn = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             myConn.Open()
             Dim myCmd As New OleDbCommand(myQuery, myConn)
             ' The count of affected rows is ignored. A column with no NULLs updates zero rows, and
             ' that is not an error.
             myCmd.ExecuteNonQuery()
-            ' Close is reached only when ExecuteNonQuery returns. On an exception, control goes
-            ' straight to the Catch with this connection still open.
+            ' Close is reached only when ExecuteNonQuery returns. On an exception, the Catch
+            ' disposes this connection.
             myConn.Close()
 
             ' When adding a column, the SET and the WHERE must name the same column. Otherwise one
@@ -447,6 +448,7 @@ Partial Public Class ProDATI_Indennita
             ' The Try has no Finally, so the wait cursor set at the top is reset here as well as
             ' at the end of the Try. Any new exit path needs the same reset.
             Me.Cursor = Cursors.Default
+            If myConn IsNot Nothing Then myConn.Dispose()
 
             ' A StackFrame built with no arguments describes the method that creates it, so the
             ' reported name is this method's own, Aggiorna_Campi_Nulli_PARTICELLE.
@@ -474,6 +476,7 @@ Partial Public Class ProDATI_Indennita
     ''' applied. Errors are shown and copied, not rethrown.
     ''' </summary>
     Private Sub Aggiorna_Campi_Nulli_PROPRIETARI()
+        Dim myConn As OleDbConnection = Nothing
         Try
 
             Me.Cursor = Cursors.WaitCursor
@@ -483,7 +486,7 @@ Partial Public Class ProDATI_Indennita
             ' the method twice gives the same result as running it once.
             Dim myQuery As String = "UPDATE ZALDENIX_DATI_PROPRIETARI SET ZALDENIX_DATI_PROPRIETARI.OCCUPARE_MAGGIORAZIONIPERC = '0' " _
             & "WHERE (((ZALDENIX_DATI_PROPRIETARI.OCCUPARE_MAGGIORAZIONIPERC) Is Null));"
-            Dim myConn As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+            myConn = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             myConn.Open()
             Dim myCmd As New OleDbCommand(myQuery, myConn)
             myCmd.ExecuteNonQuery()
@@ -553,6 +556,7 @@ Partial Public Class ProDATI_Indennita
         Catch ex As Exception
             ' There is no Finally, so the cursor is reset here as well as at the end of the Try.
             Me.Cursor = Cursors.Default
+            If myConn IsNot Nothing Then myConn.Dispose()
 
             ' A StackFrame built with no arguments gives this method's own name,
             ' Aggiorna_Campi_Nulli_PROPRIETARI.
