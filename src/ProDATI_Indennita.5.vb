@@ -260,12 +260,13 @@ Partial Public Class ProDATI_Indennita
             ' LIKE, so a parcel with no section would otherwise never be found as existing.
             Sql_Append_TMP = "UPDATE ZALDENIX_DATI_PARTICELLE SET ZALDENIX_DATI_PARTICELLE.SEZIONE = '' WHERE (((ZALDENIX_DATI_PARTICELLE.SEZIONE) Is Null));"
 
-            Dim oleconn As New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
-            oleconn.Open()
-            Dim olecmd As New OleDb.OleDbCommand(Sql_Append_TMP, oleconn)
+            Using oleconn As New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+                oleconn.Open()
+                Dim olecmd As New OleDb.OleDbCommand(Sql_Append_TMP, oleconn)
 
-            olecmd.ExecuteNonQuery()
-            oleconn.Close()
+                olecmd.ExecuteNonQuery()
+                oleconn.Close()
+            End Using
 
             ' The splitter is divided four fifths to one fifth: a 500-pixel container gives 400
             ' and 100.
@@ -307,7 +308,7 @@ Partial Public Class ProDATI_Indennita
         Dim MaxFolio As Double
         Dim MM As Integer
         Dim Sql_Append_TMP As String
-        Dim oleconn As OleDb.OleDbConnection
+        Dim oleconn As OleDb.OleDbConnection = Nothing
         Dim dstemp As DataSet
         Dim da As OleDb.OleDbDataAdapter
 
@@ -422,6 +423,10 @@ Partial Public Class ProDATI_Indennita
             Clipboard.Clear()
             Clipboard.SetText(errorMessage)
 
+        Finally
+
+            If oleconn IsNot Nothing Then oleconn.Close()
+
         End Try
 
     End Sub
@@ -429,7 +434,7 @@ Partial Public Class ProDATI_Indennita
     Public Sub CreaIntestatoToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreaIntestatoToolStripMenuItem.Click
 
         Dim Sql_Append_TMP As String
-        Dim oleconn As OleDb.OleDbConnection
+        Dim oleconn As OleDb.OleDbConnection = Nothing
 
         Try
 
@@ -480,6 +485,10 @@ Partial Public Class ProDATI_Indennita
             Clipboard.Clear()
             Clipboard.SetText(errorMessage)
 
+        Finally
+
+            If oleconn IsNot Nothing Then oleconn.Close()
+
         End Try
 
     End Sub
@@ -487,7 +496,7 @@ Partial Public Class ProDATI_Indennita
     Private Sub CreaIndirizzoIntestatoToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreaIndirizzoIntestatoToolStripMenuItem.Click
 
         Dim Sql_Append_TMP As String
-        Dim oleconn As OleDb.OleDbConnection
+        Dim oleconn As OleDb.OleDbConnection = Nothing
 
         Try
 
@@ -554,6 +563,10 @@ Partial Public Class ProDATI_Indennita
             MsgBox(errorMessage, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(errorMessage)
+
+        Finally
+
+            If oleconn IsNot Nothing Then oleconn.Close()
 
         End Try
 
