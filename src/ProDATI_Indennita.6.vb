@@ -38,17 +38,21 @@ Partial Public Class ProDATI_Indennita
             ' no longer matches, and its section is left unchanged.
             If (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "OCCUPARE_LUNGHEZZA") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "OCCUPARE_LARGHEZZA") Then
                 ' Double.Parse converts with the current culture, so the decimal separator follows
-                ' the user's regional settings. A blank or non-numeric length, width or rate
-                ' throws here and goes straight to the handler below.
-                C1TrueDBGrid2.Columns("OCCUPARE_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_LARGHEZZA").Value)
-                ' This reads back the area just written above, and the total on the next line
-                ' reads back this compensation. These three lines must keep their order, or they
-                ' compute from the previous values.
-                C1TrueDBGrid2.Columns("OCCUPARE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_INDENNITAEUROMQ").Value)
-                ' Total = compensation + compensation / 100 × surcharge. Example: length 20 and
-                ' width 5 give area 100. At 3.5 per square metre the compensation is 350. A 10
-                ' percent surcharge adds 35, for a total of 385.
-                C1TrueDBGrid2.Columns("OCCUPARE_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_MAGGIORAZIONIPERC").Value))
+                ' the user's regional settings. A non-numeric length, width or rate throws here
+                ' and goes straight to the handler below; a step whose inputs are blank is skipped.
+                If C1TrueDBGrid2.Columns("OCCUPARE_LUNGHEZZA").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("OCCUPARE_LARGHEZZA").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("OCCUPARE_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_LARGHEZZA").Value)
+                End If
+                If C1TrueDBGrid2.Columns("OCCUPARE_SUPERFICIE").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("OCCUPARE_INDENNITAEUROMQ").Value.ToString() <> Nothing Then
+                    ' This reads back the area just written above, and the total on the next line
+                    ' reads back this compensation. These three lines must keep their order, or they
+                    ' compute from the previous values.
+                    C1TrueDBGrid2.Columns("OCCUPARE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_INDENNITAEUROMQ").Value)
+                    ' Total = compensation + compensation / 100 × surcharge. Example: length 20 and
+                    ' width 5 give area 100. At 3.5 per square metre the compensation is 350. A 10
+                    ' percent surcharge adds 35, for a total of 385.
+                    C1TrueDBGrid2.Columns("OCCUPARE_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("OCCUPARE_MAGGIORAZIONIPERC").Value))
+                End If
 
             ElseIf (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "OCCUPARE_SUPERFICIE") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "OCCUPARE_INDENNITAEUROMQ") Then
                 ' Entered through the area or the rate, the area is taken as it stands and is not
@@ -68,9 +72,13 @@ Partial Public Class ProDATI_Indennita
                 ' Easement uses the same chain as temporary occupation. Each section writes only
                 ' its own columns, so an edit here leaves the other sections' derived values as
                 ' they are.
-                C1TrueDBGrid2.Columns("ASSERVIRE_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_LARGHEZZA").Value)
-                C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITAEUROMQ").Value)
-                C1TrueDBGrid2.Columns("ASSERVIRE_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_MAGGIORAZIONIPERC").Value))
+                If C1TrueDBGrid2.Columns("ASSERVIRE_LUNGHEZZA").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("ASSERVIRE_LARGHEZZA").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("ASSERVIRE_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_LARGHEZZA").Value)
+                End If
+                If C1TrueDBGrid2.Columns("ASSERVIRE_SUPERFICIE").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITAEUROMQ").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITAEUROMQ").Value)
+                    C1TrueDBGrid2.Columns("ASSERVIRE_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_MAGGIORAZIONIPERC").Value))
+                End If
 
             ElseIf (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "ASSERVIRE_SUPERFICIE") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "ASSERVIRE_INDENNITAEUROMQ") Then
                 C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("ASSERVIRE_INDENNITAEUROMQ").Value)
@@ -83,9 +91,13 @@ Partial Public Class ProDATI_Indennita
             End If
             '***************************************************************************************************************************************************
             If (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "ESPROPRIARE_LUNGHEZZA") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "ESPROPRIARE_LARGHEZZA") Then
-                C1TrueDBGrid2.Columns("ESPROPRIARE_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_LARGHEZZA").Value)
-                C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITAEUROMQ").Value)
-                C1TrueDBGrid2.Columns("ESPROPRIARE_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_MAGGIORAZIONIPERC").Value))
+                If C1TrueDBGrid2.Columns("ESPROPRIARE_LUNGHEZZA").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("ESPROPRIARE_LARGHEZZA").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("ESPROPRIARE_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_LARGHEZZA").Value)
+                End If
+                If C1TrueDBGrid2.Columns("ESPROPRIARE_SUPERFICIE").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITAEUROMQ").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITAEUROMQ").Value)
+                    C1TrueDBGrid2.Columns("ESPROPRIARE_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_MAGGIORAZIONIPERC").Value))
+                End If
 
             ElseIf (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "ESPROPRIARE_SUPERFICIE") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "ESPROPRIARE_INDENNITAEUROMQ") Then
                 C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("ESPROPRIARE_INDENNITAEUROMQ").Value)
@@ -98,9 +110,13 @@ Partial Public Class ProDATI_Indennita
             End If
             '*****************************************************************************************************************************************************
             If (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA1_LUNGHEZZA") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA1_LARGHEZZA") Then
-                C1TrueDBGrid2.Columns("IND_EXTRA1_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_LARGHEZZA").Value)
-                C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITAEUROMQ").Value)
-                C1TrueDBGrid2.Columns("IND_EXTRA1_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_MAGGIORAZIONIPERC").Value))
+                If C1TrueDBGrid2.Columns("IND_EXTRA1_LUNGHEZZA").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("IND_EXTRA1_LARGHEZZA").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("IND_EXTRA1_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_LARGHEZZA").Value)
+                End If
+                If C1TrueDBGrid2.Columns("IND_EXTRA1_SUPERFICIE").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITAEUROMQ").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITAEUROMQ").Value)
+                    C1TrueDBGrid2.Columns("IND_EXTRA1_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_MAGGIORAZIONIPERC").Value))
+                End If
 
             ElseIf (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA1_SUPERFICIE") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA1_INDENNITAEUROMQ") Then
                 C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA1_INDENNITAEUROMQ").Value)
@@ -114,9 +130,13 @@ Partial Public Class ProDATI_Indennita
             '****************************************************************************************************************************************************
 
             If (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA2_LUNGHEZZA") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA2_LARGHEZZA") Then
-                C1TrueDBGrid2.Columns("IND_EXTRA2_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_LARGHEZZA").Value)
-                C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITAEUROMQ").Value)
-                C1TrueDBGrid2.Columns("IND_EXTRA2_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_MAGGIORAZIONIPERC").Value))
+                If C1TrueDBGrid2.Columns("IND_EXTRA2_LUNGHEZZA").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("IND_EXTRA2_LARGHEZZA").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("IND_EXTRA2_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_LARGHEZZA").Value)
+                End If
+                If C1TrueDBGrid2.Columns("IND_EXTRA2_SUPERFICIE").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITAEUROMQ").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITAEUROMQ").Value)
+                    C1TrueDBGrid2.Columns("IND_EXTRA2_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_MAGGIORAZIONIPERC").Value))
+                End If
 
             ElseIf (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA2_SUPERFICIE") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA2_INDENNITAEUROMQ") Then
                 C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA2_INDENNITAEUROMQ").Value)
@@ -129,9 +149,13 @@ Partial Public Class ProDATI_Indennita
             '****************************************************************************************************************************************************
 
             If (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA3_LUNGHEZZA") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA3_LARGHEZZA") Then
-                C1TrueDBGrid2.Columns("IND_EXTRA3_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_LARGHEZZA").Value)
-                C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITAEUROMQ").Value)
-                C1TrueDBGrid2.Columns("IND_EXTRA3_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_MAGGIORAZIONIPERC").Value))
+                If C1TrueDBGrid2.Columns("IND_EXTRA3_LUNGHEZZA").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("IND_EXTRA3_LARGHEZZA").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("IND_EXTRA3_SUPERFICIE").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_LUNGHEZZA").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_LARGHEZZA").Value)
+                End If
+                If C1TrueDBGrid2.Columns("IND_EXTRA3_SUPERFICIE").Value.ToString() <> Nothing AndAlso C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITAEUROMQ").Value.ToString() <> Nothing Then
+                    C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITAEUROMQ").Value)
+                    C1TrueDBGrid2.Columns("IND_EXTRA3_TOTINDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITA").Value) + ((Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITA").Value) / 100) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_MAGGIORAZIONIPERC").Value))
+                End If
 
             ElseIf (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA3_SUPERFICIE") Or (C1TrueDBGrid2.Columns(C1TrueDBGrid2.Col).DataField.ToString() = "IND_EXTRA3_INDENNITAEUROMQ") Then
                 C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITA").Value = Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_SUPERFICIE").Value) * Double.Parse(C1TrueDBGrid2.Columns("IND_EXTRA3_INDENNITAEUROMQ").Value)

@@ -459,6 +459,25 @@ Public Class ProDATIIndennitaTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Ricalcolo_su_importi_vuoti_attende_i_dati_che_mancano()
+        Progetto_di_prova()
+        Progetto.Esegui("UPDATE ZALDENIX_DATI_PARTICELLE SET OCCUPARE_LARGHEZZA = NULL, OCCUPARE_SUPERFICIE = NULL, OCCUPARE_INDENNITAEUROMQ = NULL, ASSERVIRE_LARGHEZZA = NULL, ASSERVIRE_INDENNITAEUROMQ = NULL")
+        Dim f = Apri()
+        Try
+            Dim g = f.C1TrueDBGrid2
+            Scrivi(g, "OCCUPARE_LUNGHEZZA", "20")
+            Scrivi(g, "ASSERVIRE_LUNGHEZZA", "3")
+            Scrivi(g, "OCCUPARE_LARGHEZZA", "5")
+            Assert.Equal(100.0, CDbl(g.Columns("OCCUPARE_SUPERFICIE").Value))
+            Scrivi(g, "OCCUPARE_INDENNITAEUROMQ", "3")
+            Assert.Equal(300.0, CDbl(g.Columns("OCCUPARE_TOTINDENNITA").Value))
+            Assert.Empty(Errori())
+        Finally
+            Chiudi()
+        End Try
+    End Sub
+
     ' A new parcel takes the highest identifier + 1 as a number (11 + 1, not "9" + 1).
     <Fact>
     Public Sub Nuova_particella_prende_il_massimo_numerico_piu_uno()
