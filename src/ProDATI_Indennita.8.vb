@@ -141,47 +141,50 @@ Partial Public Class ProDATI_Indennita
                 ' their value.
                 st = "Select * FROM ZALDENIX_DATI_PROPRIETARI WHERE (((ZALDENIX_DATI_PROPRIETARI.ID_DITTA)<>'')) ORDER BY ZALDENIX_DATI_PROPRIETARI.ID_DITTA; "
                 Dim ol8 As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn) : ol8.Open()
-                Dim ds8 As New DataSet
-                Dim da8 As New OleDbDataAdapter(st, ol8)
-                ' The command builder generates the UPDATE that da8.Update runs. This needs the
-                ' selected table to return a primary key or unique column.
-                Dim cb8 As New OleDbCommandBuilder(da8)
-                da8.Fill(ds8, "TMP_TABLE")
-                'eseguo l'aggiornamento se solo esiste almeno una record
-                If (ds8.Tables("TMP_TABLE").Rows.Count - 1) <> -1 Then
+                Try
+                    Dim ds8 As New DataSet
+                    Dim da8 As New OleDbDataAdapter(st, ol8)
+                    ' The command builder generates the UPDATE that da8.Update runs. This needs the
+                    ' selected table to return a primary key or unique column.
+                    Dim cb8 As New OleDbCommandBuilder(da8)
+                    da8.Fill(ds8, "TMP_TABLE")
+                    'eseguo l'aggiornamento se solo esiste almeno una record
+                    If (ds8.Tables("TMP_TABLE").Rows.Count - 1) <> -1 Then
 
-                    st = Nothing
-                    'memorizzo il primo valore
-                    st = ds8.Tables("TMP_TABLE").Rows(0)("ID_DITTA").ToString
+                        st = Nothing
+                        'memorizzo il primo valore
+                        st = ds8.Tables("TMP_TABLE").Rows(0)("ID_DITTA").ToString
 
-                    Ciclo9 = 0
-                    While Ciclo9 <> ds8.Tables("TMP_TABLE").Rows.Count
-                        ' VB reads this as (st = value) = False, so the counter only increases
-                        ' when the key differs from the previous row's key.
-                        If st = ds8.Tables("TMP_TABLE").Rows(Ciclo9)("ID_DITTA").ToString = False Then
+                        Ciclo9 = 0
+                        While Ciclo9 <> ds8.Tables("TMP_TABLE").Rows.Count
+                            ' VB reads this as (st = value) = False, so the counter only increases
+                            ' when the key differs from the previous row's key.
+                            If st = ds8.Tables("TMP_TABLE").Rows(Ciclo9)("ID_DITTA").ToString = False Then
 
-                            'il codice della particella è cambiato
-                            incremento = incremento + 1
+                                'il codice della particella è cambiato
+                                incremento = incremento + 1
 
-                        End If
-                        ' The previous key is taken from the original value before it is
-                        ' overwritten below. Comparing against the new "DITTA" text would make
-                        ' every row look changed.
-                        st = ds8.Tables("TMP_TABLE").Rows(Ciclo9)("ID_DITTA").ToString
+                            End If
+                            ' The previous key is taken from the original value before it is
+                            ' overwritten below. Comparing against the new "DITTA" text would make
+                            ' every row look changed.
+                            st = ds8.Tables("TMP_TABLE").Rows(Ciclo9)("ID_DITTA").ToString
 
-                        ds8.Tables("TMP_TABLE").Rows(Ciclo9)("ID_DITTA") = "DITTA" & incremento.ToString
+                            ds8.Tables("TMP_TABLE").Rows(Ciclo9)("ID_DITTA") = "DITTA" & incremento.ToString
 
-                        ' Update runs after each row, so the rows renumbered so far are already
-                        ' written if a later row fails.
-                        da8.Update(ds8, "TMP_TABLE")
-                        Ciclo9 = Ciclo9 + 1
+                            ' Update runs after each row, so the rows renumbered so far are already
+                            ' written if a later row fails.
+                            da8.Update(ds8, "TMP_TABLE")
+                            Ciclo9 = Ciclo9 + 1
 
-                    End While
+                        End While
 
-                End If
+                    End If
 
-                'chiudo la connessione
-                ol8.Close()
+                Finally
+                    'chiudo la connessione
+                    ol8.Close()
+                End Try
 
                 Me.Cursor = Cursors.Default
                 MsgBox("Aggiornamento dati eseguito ...", MsgBoxStyle.Information, "Zaldenix Info")
@@ -657,15 +660,18 @@ Partial Public Class ProDATI_Indennita
 
             'apro la connessione
             Dim ol1 As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn) : ol1.Open()
+            Try
 
-            Dim ocmd1 As New OleDb.OleDbCommand
+                Dim ocmd1 As New OleDb.OleDbCommand
 
-            'eseguo l'aggiornamento del campo che deriva dal singolo record
-            ocmd1 = New OleDb.OleDbCommand(st, ol1)
-            ocmd1.ExecuteNonQuery()
+                'eseguo l'aggiornamento del campo che deriva dal singolo record
+                ocmd1 = New OleDb.OleDbCommand(st, ol1)
+                ocmd1.ExecuteNonQuery()
 
-            'chiudo la connessione
-            ol1.Close()
+            Finally
+                'chiudo la connessione
+                ol1.Close()
+            End Try
 
             Aggiorna_Particelle_Intestati_Indirizzi()
 
