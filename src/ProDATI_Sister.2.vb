@@ -58,12 +58,12 @@ Partial Public Class ProDATI_Sister
                 ' for " il ". In the example below they give 13, 17, 19 and 24. The -2 in the
                 ' birthplace length drops the " (".
                 Dim INIZIO_Nato As Integer = Dato_SISTER_Denu.IndexOf(" nato a ", 0) + 8
-                ' IndexOf searches from the start, so the first " (" and the first ")" in the
-                ' whole text are taken as the province brackets. Without " (", INIZIO_Prov becomes
-                ' 1, the birthplace length goes negative and Substring throws. Without " il ",
+                ' The province brackets are searched from the birthplace on, so a bracket in the
+                ' name is passed over. Without " (", INIZIO_Prov becomes 1, the birthplace length
+                ' goes negative and Substring throws. Without " il ",
                 ' INIZIO_Data becomes 3 and Data takes the text from the fourth character on.
-                Dim INIZIO_Prov As Integer = Dato_SISTER_Denu.IndexOf(" (", 0) + 2
-                Dim FINE_Data As Integer = Dato_SISTER_Denu.IndexOf(")", 0)
+                Dim INIZIO_Prov As Integer = Dato_SISTER_Denu.IndexOf(" (", INIZIO_Nato) + 2
+                Dim FINE_Data As Integer = Dato_SISTER_Denu.IndexOf(")", INIZIO_Prov)
                 Dim INIZIO_Data As Integer = Dato_SISTER_Denu.IndexOf(" il ", 0) + 4
                 Dato_SISTER_Nato = Dato_SISTER_Denu.Substring(INIZIO_Nato, INIZIO_Prov - INIZIO_Nato - 2)
                 Dato_SISTER_Data = Dato_SISTER_Denu.Substring(INIZIO_Data)
@@ -80,8 +80,8 @@ Partial Public Class ProDATI_Sister
                 Dato_SISTER_Cogn = Dato_SISTER_Denu.Substring(0, Dato_SISTER_Denu.IndexOf(" nata a "))
                 Dato_SISTER_Nome = Dato_SISTER_Cogn.Split(" "c).Last
                 Dim INIZIO_Nato As Integer = Dato_SISTER_Denu.IndexOf(" nata a ", 0) + 8
-                Dim INIZIO_Prov As Integer = Dato_SISTER_Denu.IndexOf(" (", 0) + 2
-                Dim FINE_Data As Integer = Dato_SISTER_Denu.IndexOf(")", 0)
+                Dim INIZIO_Prov As Integer = Dato_SISTER_Denu.IndexOf(" (", INIZIO_Nato) + 2
+                Dim FINE_Data As Integer = Dato_SISTER_Denu.IndexOf(")", INIZIO_Prov)
                 Dim INIZIO_Data As Integer = Dato_SISTER_Denu.IndexOf(" il ", 0) + 4
                 Dato_SISTER_Nato = Dato_SISTER_Denu.Substring(INIZIO_Nato, INIZIO_Prov - INIZIO_Nato - 2)
                 Dato_SISTER_Data = Dato_SISTER_Denu.Substring(INIZIO_Data)
@@ -95,8 +95,8 @@ Partial Public Class ProDATI_Sister
                 ' 13 is the length of " con sede in ". Entities get type "G" with empty Nome and
                 ' Sess, while Data and Nato stay Nothing.
                 Dim INIZIO_Sede As Integer = Dato_SISTER_Denu.IndexOf(" con sede in ", 0) + 13
-                Dim INIZIO_Prov As Integer = Dato_SISTER_Denu.IndexOf(" (", 0) + 2
-                Dim FINE_Data As Integer = Dato_SISTER_Denu.IndexOf(")", 0)
+                Dim INIZIO_Prov As Integer = Dato_SISTER_Denu.IndexOf(" (", INIZIO_Sede) + 2
+                Dim FINE_Data As Integer = Dato_SISTER_Denu.IndexOf(")", INIZIO_Prov)
                 Dato_SISTER_Sede = Dato_SISTER_Denu.Substring(INIZIO_Sede, INIZIO_Prov - INIZIO_Sede - 2)
                 Dim Datav_SISTER_Prov As String = Dato_SISTER_Denu.Substring(INIZIO_Prov, FINE_Data - INIZIO_Prov)
                 Dato_SISTER_Nome = ""
@@ -131,7 +131,11 @@ Partial Public Class ProDATI_Sister
             Cn_Sql_DwSQL.Open()
             Dim Ds_dwsql As New DataSet()
             Dim Da_Dw_SQL As New OleDb.OleDbDataAdapter(Dw_SQL, Cn_Sql_DwSQL)
-            Da_Dw_SQL.Fill(Ds_dwsql, "2000_CODICI_DIRITTI")
+            Try
+                Da_Dw_SQL.Fill(Ds_dwsql, "2000_CODICI_DIRITTI")
+            Finally
+                Cn_Sql_DwSQL.Close()
+            End Try
             If Ds_dwsql.Tables("2000_CODICI_DIRITTI").Rows.Count - 1 <> -1 Then
                 ' Each row overwrites the value, so with several matches the CODICE of the last
                 ' row returned is used.
@@ -523,11 +527,9 @@ Partial Public Class ProDATI_Sister
             ' Split cuts on the whole " - " sequence. "A - B - C - 1/2" gives ditta "A", tax code
             ' "B", title "C" and share "1/2". A part that itself contains " - " shifts the rest.
             Split_Array = Split(Me.ComboBox2.Text, " - ")
-            ' Two or more parts pass this check, but four are read. With two or three, reading the
-            ' missing index throws and the Catch reports it after the earlier captions have
-            ' already changed. Text without " - " leaves the captions as they are, and parts
-            ' beyond the fourth are ignored.
-            If Split_Array.Count - 1 > 0 Then
+            ' Four or more parts pass this check, and four are read. Text with fewer parts leaves
+            ' the captions as they are, and parts beyond the fourth are ignored.
+            If Split_Array.Count - 1 > 2 Then
                 Me.Button11.Text = Split_Array(0)
                 Me.Button12.Text = Split_Array(1)
                 Me.Button13.Text = Split_Array(2)

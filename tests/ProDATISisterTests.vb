@@ -257,6 +257,11 @@ Public Class ProDATISisterTests
             ' a firm: its seat, no name, sex or birth; a comune or a title not found stays as text
             Assert.Equal({"G", "AGRICOLA VERDE SRL", "", "", "TORINO", "", "", "Nuda proprieta", "1", "1"},
                          Testo(Scrivi_intestato(f, "AGRICOLA VERDE SRL con sede in TORINO (TO) - 01234567890 - Nuda proprieta - 1/1")))
+            ' a bracket in the name is not taken for the province's
+            Assert.Equal({"G", "AGRICOLA (EX VERDE) SRL", "", "", "TORINO", "", "", "Nuda proprieta", "1", "1"},
+                         Testo(Scrivi_intestato(f, "AGRICOLA (EX VERDE) SRL con sede in TORINO (TO) - 01234567891 - Nuda proprieta - 1/1")))
+            Assert.Equal({"P", "ROSSI (DETTO)", "MARIO", "1", "", "01/02/1950", "H501", "5", "1", "4"},
+                         Testo(Scrivi_intestato(f, "ROSSI (DETTO) MARIO nato a ROMA (RM) il 01/02/1950 - RSSDTT - Usufrutto - 1/4")))
             ' no marker: the whole text is the surname of a person
             Assert.Equal({"P", "COMUNE DI ROMA", "", "", "", "", "", "5", "1", "4"},
                          Testo(Scrivi_intestato(f, "COMUNE DI ROMA - 02438750586 - Usufrutto - 1/4")))
