@@ -154,7 +154,7 @@ Partial Public Class ProDATI_Sister
             ' part and leaves the buttons unchanged.
             Dim DataValue() As String = Split(ComboBox2.Text, " - ")
             Dim Dimensione As Integer = DataValue.Count - 1
-            If Dimensione > 0 Then
+            If Dimensione >= 3 Then
                 Button11.Text = DataValue(0)
                 Button12.Text = DataValue(1)
                 Button13.Text = DataValue(2)
