@@ -52,6 +52,7 @@ Public Sub Load_DataBASE(ByVal QRY_STRING As String)
   ' again.
   TORMEDOR_connection.Close()
  Catch ex As Exception
+  If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
   Me.Cursor = Cursors.Default
   ' A StackFrame built with no arguments describes the method that creates it, so the message
   ' names the failing method. The text is also put on the clipboard so the user can paste it.
@@ -566,10 +567,13 @@ Private Sub ImportFromXREFToolStripMenuItem_Click(ByVal sender As System.Object,
                      & " FROM 2000_DATI_PARTICELLE_RISERVE; "
    Dim connection_XREF As New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
    connection_XREF.Open()
-   Dim CMD As System.Data.OleDb.OleDbCommand
-   CMD = New System.Data.OleDb.OleDbCommand(QRY, connection_XREF)
-   CMD.ExecuteNonQuery()
-   connection_XREF.Close()
+   Try
+    Dim CMD As System.Data.OleDb.OleDbCommand
+    CMD = New System.Data.OleDb.OleDbCommand(QRY, connection_XREF)
+    CMD.ExecuteNonQuery()
+   Finally
+    connection_XREF.Close()
+   End Try
    Dim QRY_SEL As String = "SELECT * FROM ZALDENIX_DATI_PARTICELLE_RISERVE "
    ' Reloads so the grid shows the inserted rows.
    Load_DataBASE(QRY_SEL)
