@@ -690,7 +690,7 @@ Public Class BasiCOD_CategorieColtivatori
                 ' Each pass deletes one row and writes it to the database at once through
                 ' SaveDBbutton_Click, so rows removed before an error stay deleted even though the
                 ' loop stops.
-                For n As Integer = -1 To (C1TrueDBGrid1.Splits(0).Rows.Count - 1) - 1 Step 1
+                For n As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = n
                     C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)

@@ -1033,7 +1033,7 @@ Public Class BasiCOD_Comuni
             Me.Cursor = Cursors.WaitCursor
             If response = DialogResult.Yes Then
                 '-----------------------------------------------------------------------------------------------
-                For I As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For I As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = I
                     C1TrueDBGrid1.Delete()
                     ' SaveDBbutton_Click catches its own errors. A row that fails to save shows a

@@ -778,7 +778,7 @@ Public Class BasiCOD_NoteTerreni
             If NewRowDlgResult = DialogResult.Yes Then
 
                 Dim i As Integer
-                For i = -1 To Me.C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For i = Me.C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     Me.C1TrueDBGrid1.Row = i
                     Me.C1TrueDBGrid1.Delete()
                     ' Each deletion is written to the database at once through the Save handler,

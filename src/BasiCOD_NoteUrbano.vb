@@ -684,10 +684,10 @@ Public Class BasiCOD_NoteUrbano
             '... cancella tutte le righe filtrate ...
             Dim i As Integer
             If Risposta = DialogResult.Yes Then
-                ' The end bound is read once, so the loop runs Rows.Count times: with 3 rows, i is
-                ' -1, 0 and 1. Each pass saves straight away, so rows are removed from the
+                ' The rows are taken from the last one up, so a deletion never shifts a row still to
+                ' be deleted. Each pass saves straight away, so rows are removed from the
                 ' database one at a time.
-                For i = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2 Step 1
+                For i = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = (i)
                     C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)

@@ -873,7 +873,7 @@ Public Class BasiCOD_Provincia
 
             If R2 = System.Windows.Forms.DialogResult.Yes Then
 
-                For n = 0 To Me.C1TrueDBGrid1.Splits(0).Rows.Count - 1
+                For n = Me.C1TrueDBGrid1.Splits(0).Rows.Count To 1 Step -1
                     Me.C1TrueDBGrid1.Row = n - 1
                     Me.C1TrueDBGrid1.Delete()
                     ' Each deletion is written to the database at once, so rows deleted before an

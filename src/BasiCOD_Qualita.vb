@@ -658,10 +658,10 @@ Public Class BasiCOD_Qualita
             Dim BGA_PREAVVISO As DialogResult = MessageBox.Show("Do you want to delete all filtered data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             Me.Cursor = Cursors.WaitCursor
             If BGA_PREAVVISO = System.Windows.Forms.DialogResult.Yes Then
-                ' The loop runs Rows.Count times. For example, 3 rows give Row values -1, 0 and 1.
-                ' Each pass deletes and saves at once, so every deletion is written before the
-                ' next.
-                For BGA_Delete_ROW_Cycle As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                ' The loop runs Rows.Count times, from the last row up. For example, 3 rows give Row
+                ' values 2, 1 and 0. Each pass deletes and saves at once, so every deletion is
+                ' written before the next.
+                For BGA_Delete_ROW_Cycle As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = BGA_Delete_ROW_Cycle
                     C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)

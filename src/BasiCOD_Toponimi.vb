@@ -669,9 +669,9 @@ Public Class BasiCOD_Toponimi
             Me.Cursor = Cursors.WaitCursor
             If Msg_Result = Windows.Forms.DialogResult.Yes Then
                 ' The For bounds are evaluated once before the first pass, so deleting rows inside
-                ' the loop does not shorten it. With 3 filtered rows, i takes -1, 0 and 1, which
+                ' the loop does not shorten it. With 3 filtered rows, i takes 2, 1 and 0, which
                 ' is three passes and three Delete calls.
-                For i As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For i As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = i
                     C1TrueDBGrid1.Delete()
                     ' Each deleted row is written to the database before the next one is removed,

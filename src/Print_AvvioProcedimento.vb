@@ -575,7 +575,7 @@ Public Class Print_AvvioProcedimento
 
             If result = Windows.Forms.DialogResult.Yes Then
 
-                For a As Integer = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For a As Integer = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     ' Quindi premo il tasto delete per eliminare
                     Me.C1TrueDBGrid1.Row = a
                     Me.C1TrueDBGrid1.Delete()

@@ -656,7 +656,7 @@ Public Class Print_ParticelleProprietari
 
 
                 ' ELIMINAZIONE RECORDS 
-                For newrow = -1 To C1TrueDBGrid1.Splits(0).Rows.Count - 2
+                For newrow = C1TrueDBGrid1.Splits(0).Rows.Count - 1 To 0 Step -1
                     C1TrueDBGrid1.Row = newrow
                     C1TrueDBGrid1.Delete()
                     ' SaveDBbutton_Click also disables the Save button on every pass.

@@ -415,7 +415,7 @@ Public Class ProDATI_CADSuperfici
             Dim ContSet As Integer
             ' All existing selection sets are deleted so that "ZALDENIXSelectionSet" can be added
             ' again without clashing with a set of the same name.
-            For ContSet = 0 To acadDoc.SelectionSets.Count - 1
+            For ContSet = acadDoc.SelectionSets.Count - 1 To 0 Step -1
                 acadDoc.SelectionSets.Item(ContSet).Delete()
             Next ContSet
 
