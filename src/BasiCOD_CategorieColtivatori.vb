@@ -694,6 +694,10 @@ Public Class BasiCOD_CategorieColtivatori
                     C1TrueDBGrid1.Row = n
                     C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(TORMEDOR_dataset.Tables("ZALDENIX_CATEGORIE_COLTIVATORI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next n
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

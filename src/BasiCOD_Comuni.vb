@@ -1037,9 +1037,13 @@ Public Class BasiCOD_Comuni
                     C1TrueDBGrid1.Row = I
                     C1TrueDBGrid1.Delete()
                     ' SaveDBbutton_Click catches its own errors. A row that fails to save shows a
-                    ' message box and the loop moves on to the next row. Each delete that saves is
+                    ' message box and the loop stops there. Each delete that saves is
                     ' written to the database immediately.
                     Call SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("2000_CODICI_COMUNI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Call Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

@@ -690,6 +690,10 @@ Public Class BasiCOD_Diritti
                     ' Each row is written to the database right after it is deleted. If an error
                     ' stops the loop, the rows already handled stay deleted.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(TORMEDOR_dataset.Tables("2000_CODICI_DIRITTI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

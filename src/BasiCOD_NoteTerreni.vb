@@ -784,6 +784,10 @@ Public Class BasiCOD_NoteTerreni
                     ' Each deletion is written to the database at once through the Save handler,
                     ' which also disables Save.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(TORMEDOR_dataset.Tables("2000_CODICI_NOTE_TERRENI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next i
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

@@ -691,6 +691,10 @@ Public Class BasiCOD_NoteUrbano
                     C1TrueDBGrid1.Row = (i)
                     C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(TORMEDOR_dataset.Tables("2000_CODICI_NOTE_URBANO").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

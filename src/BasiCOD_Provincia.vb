@@ -879,6 +879,10 @@ Public Class BasiCOD_Provincia
                     ' Each deletion is written to the database at once, so rows deleted before an
                     ' error stay deleted.
                     Call SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("2000_CODICI_PROVINCIA").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
 
                 Call Aggiorna_Dati_Griglia()

@@ -665,6 +665,10 @@ Public Class BasiCOD_Qualita
                     C1TrueDBGrid1.Row = BGA_Delete_ROW_Cycle
                     C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("2000_CODICI_QUALITA").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

@@ -692,6 +692,10 @@ Public Class BasiCOD_Riserve
                     C1TrueDBGrid1.Row = i
                     C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(TORMEDOR_dataset.Tables("2000_CODICI_RISERVE").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next i
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

@@ -677,6 +677,10 @@ Public Class BasiCOD_Toponimi
                     ' Each deleted row is written to the database before the next one is removed,
                     ' because the save handler runs on every pass.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(TORMEDOR_dataset.Tables("2000_CODICI_TOPONIMI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

@@ -581,6 +581,10 @@ Public Class Print_AvvioProcedimento
                     Me.C1TrueDBGrid1.Delete()
                     ' Each deletion is written to the database at once, not batched.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("PRINT_DATI_AVVIO_PROCEDIMENTO").GetChanges()) Then
+                        Me.Cursor = System.Windows.Forms.Cursors.Default
+                        Exit Sub
+                    End If
                 Next
 
                 Aggiorna_Dati_Griglia()

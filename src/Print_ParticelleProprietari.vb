@@ -661,6 +661,10 @@ Public Class Print_ParticelleProprietari
                     C1TrueDBGrid1.Delete()
                     ' SaveDBbutton_Click also disables the Save button on every pass.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("PRINT_DATI_PARTICELLE_PROPRIETARI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
 
                 ' UPDATE DATAGRID BINDING 

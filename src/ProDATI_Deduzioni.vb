@@ -764,6 +764,10 @@ Public Class ProDATI_Deduzioni
                     ' Each deletion is written to the database at once by calling the Save
                     ' handler.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("ZALDENIX_DATI_PARTICELLE_DEDUZIONI").GetChanges()) Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 Cursor = Cursors.Default

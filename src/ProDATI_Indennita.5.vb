@@ -73,9 +73,13 @@ Partial Public Class ProDATI_Indennita
                     C1TrueDBGrid1.Row = i
                     C1TrueDBGrid1.Delete()
                     ' Each deletion is saved at once through the save handler. That handler
-                    ' catches its own errors, so a failed save shows a message and the loop goes
-                    ' on with the next row.
+                    ' catches its own errors, so a failed save shows a message and the loop stops
+                    ' at that row.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("ZALDENIX_LISTA_PROGETTO").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
 
                 Aggiorna_Dati_Griglia()

@@ -863,6 +863,10 @@ Public Class ProDATI_Indirizzi
                     ' Each deletion is written to the database immediately rather than in one
                     ' batch at the end.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("ZALDENIX_DATI_INDIRIZZI").GetChanges()) Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
 
                 Next
 

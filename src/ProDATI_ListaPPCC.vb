@@ -776,6 +776,10 @@ Public Class ProDATI_ListaPPCC
                     C1TrueDBGrid1.Row = 0
                     C1TrueDBGrid1.Delete()
                     Update_DataBASE()
+                    If Not IsNothing(TORMEDOR_dataset.Tables("ZALDENIX_LISTA_PROGETTO").GetChanges()) Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 '

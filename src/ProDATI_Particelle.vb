@@ -735,6 +735,10 @@ Public Class ProDATI_Particelle
                     Me.C1TrueDBGrid1.Row = 0
                     Me.C1TrueDBGrid1.Delete()
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("ZALDENIX_DATI_PARTICELLE").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next i
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

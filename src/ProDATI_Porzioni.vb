@@ -740,6 +740,10 @@ Public Class ProDATI_Porzioni
                     C1TrueDBGrid1.Row = TORMEDOR_Row_numer
                     C1TrueDBGrid1.Delete()
                     Call SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(TORMEDOR_dataset.Tables("ZALDENIX_DATI_PARTICELLE_PORZIONI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

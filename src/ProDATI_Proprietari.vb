@@ -699,6 +699,10 @@ Public Class ProDATI_Proprietari
           C1TrueDBGrid1.Row = i
           C1TrueDBGrid1.Delete()
           SaveDBbutton_Click(sender, e)
+          If Not IsNothing(TORMEDOR_dataset.Tables("ZALDENIX_DATI_PROPRIETARI").GetChanges()) Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+          End If
         Next
         Aggiorna_Dati_Griglia()
         Me.Cursor = Cursors.Default

@@ -609,6 +609,10 @@ Public Class ProDATI_ProprietariRA
                     ' Each deletion is written to the database at once, not in one batch at the
                     ' end.
                     SaveDBbutton_Click(sender, e)
+                    If Not IsNothing(BGA_dataset.Tables("ZALDENIX_DATI_PROPRIETARI").GetChanges()) Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                 Next
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default

@@ -626,6 +626,10 @@ Private Sub DeleteFilteredDataToolStripMenuItem_Click(ByVal sender As System.Obj
     C1TrueDBGrid1.Delete()
     ' Each deletion is written at once through the Save handler.
     SaveDBbutton_Click(sender, e)
+    If Not IsNothing(TORMEDOR_dataset.Tables("ZALDENIX_DATI_PARTICELLE_RISERVE").GetChanges()) Then
+     Me.Cursor = Cursors.Default
+     Exit Sub
+    End If
    Next
    Aggiorna_Dati_Griglia()
    Me.Cursor = Cursors.Default
