@@ -58,6 +58,7 @@ Public Class BasiCOD_CategorieColtivatori
             '------------------------
             TORMEDOR_connection.Close()
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default                                             'Cursore Default
             ' A StackFrame created without arguments describes the current method, so sr.Name is
             ' the name of the routine that failed. The message is also copied to the clipboard.

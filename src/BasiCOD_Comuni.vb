@@ -81,6 +81,7 @@ Public Class BasiCOD_Comuni
             ' itself and closes it again.
             BGA_connection.Close()
         Catch ex As System.Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             '---------------------------------------------------------------------------------------
             Me.Cursor = Cursors.Default
             ' A StackFrame created with no arguments describes the method that creates it, so the

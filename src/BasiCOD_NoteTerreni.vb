@@ -60,6 +60,7 @@ Public Class BasiCOD_NoteTerreni
             TORMEDOR_connection.Close()
 
         Catch ex As System.Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default
             ' StackFrame(0) is this method's own frame, so the message names the form and the
             ' method that failed. The same text is put on the clipboard for reporting.

@@ -47,6 +47,7 @@ Public Class BasiCOD_NoteUrbano
             ' here does not stop later saves.
             TORMEDOR_connection.Close()
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default
             Dim sf As StackFrame = New StackFrame()
             Dim currentMethodName As String = sf.GetMethod.Name

@@ -61,6 +61,7 @@ Public Class BasiCOD_Provincia
             BGA_connection.Close()
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Dim st As New StackFrame
             Dim sf As System.Reflection.MethodBase = st.GetMethod
             Me.Cursor = Cursors.Default

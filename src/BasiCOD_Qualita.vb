@@ -52,6 +52,7 @@ Public Class BasiCOD_Qualita
             BGA_connection.Close()
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Me.Cursor = Cursors.Default
             Dim st As New StackFrame
             ' Adds the form and method name to the error message. New StackFrame refers to the

@@ -41,6 +41,7 @@ Public Class BasiCOD_Riserve
             ' when saving.
             TORMEDOR_connection.Close()
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default
             ' A StackFrame built with no arguments describes the current method, so the message
             ' names the form and this handler. The text is also put on the clipboard so the user

@@ -47,6 +47,7 @@ Public Class BasiCOD_Toponimi
             C1TrueDBGrid1.SetDataBinding(BindingSource1, "2000_CODICI_TOPONIMI", True)
             TORMEDOR_connection.Close()
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             ' The message names the form and the method whose catch ran, and the same text is put
             ' on the clipboard so it can be pasted.
             Dim ErrorText As String

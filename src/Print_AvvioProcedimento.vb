@@ -59,6 +59,7 @@ Public Class Print_AvvioProcedimento
             BGA_connection.Close()
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Dim st As New StackTrace(New StackFrame(True))
             Dim sf As StackFrame = st.GetFrame(0)

@@ -66,6 +66,7 @@ Public Class Print_ParticelleProprietari
             ' closes it again when done.
             BGA_connection.Close()
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Me.Cursor = Cursors.Default
             ' A StackFrame created with no arguments describes the method containing this catch,
             ' so the message names where the failure happened. The text is also copied to the

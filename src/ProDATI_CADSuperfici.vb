@@ -52,6 +52,7 @@ Public Class ProDATI_CADSuperfici
             BGA_connection.Close()
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
             ' A StackFrame built with no arguments describes the current method, so the message
             ' names where the error happened. The same text is copied to the clipboard for

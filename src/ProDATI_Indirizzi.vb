@@ -83,6 +83,7 @@ Public Class ProDATI_Indirizzi
             Exit Sub
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
 
             ' Callers set the wait cursor before calling, so it is reset here before the error box
             ' appears.

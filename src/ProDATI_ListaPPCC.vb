@@ -58,6 +58,7 @@ Public Class ProDATI_ListaPPCC
             Clipboard.SetText(QRY_STRING)
             '
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             '
             Cursor = Cursors.Default
             '

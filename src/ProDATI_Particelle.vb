@@ -68,6 +68,7 @@ Public Class ProDATI_Particelle
             BGA_connection.Close()
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
 
             Me.Cursor = Cursors.Default
             ' New StackFrame() describes this method's own frame, so the message names the method

@@ -60,6 +60,7 @@ Public Class ProDATI_Porzioni
             TORMEDOR_connection.Close()
 
         Catch ex As Exception
+            If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
             Me.Cursor = Cursors.Default
             ' A StackFrame built without arguments describes the method that creates it, so the
             ' message names the failing handler. The same text goes to the clipboard so it can be

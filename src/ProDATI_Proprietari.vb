@@ -55,6 +55,7 @@ Public Class ProDATI_Proprietari
       'chiudo il database 
       TORMEDOR_connection.Close()
     Catch ex As Exception
+      If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
       Me.Cursor = Cursors.Default
       Dim SF As New StackFrame()
       ' The error text joins the message with the form and method name. StackFrame() with no

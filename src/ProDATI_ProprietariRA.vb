@@ -62,6 +62,7 @@ Public Class ProDATI_ProprietariRA
             BGA_connection.Close()
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Me.Cursor = Cursors.Default
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod

@@ -43,6 +43,7 @@ Partial Public Class ProDATI_Sister
             C1TrueDBGrid1.Splits(0).DisplayColumns("NUMERO").Locked = True
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Cursor = Cursors.Default
             Dim sf As New StackFrame
             Dim msg As String

@@ -83,6 +83,7 @@ Public Class ProDATI_Tecnici
             BGA_connection.Close()
 
         Catch ex As Exception
+            If BGA_connection IsNot Nothing Then BGA_connection.Close()
             Me.Cursor = Cursors.Default
             Dim mb As System.Reflection.MethodBase = New StackFrame().GetMethod()
             Dim ls_msg As String = ex.Message + vbCrLf + "(" & Me.Name & " - " & mb.Name & ")"
