@@ -627,13 +627,16 @@ Public Class BasiCOD_CategorieColtivatori
                 ' connessione al database di riferimento
                 TORMEDOR_connection_xref = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
                 TORMEDOR_connection_xref.Open()
-                ' The command runs on the connection to the chosen file, so the SELECT reads that
-                ' file's table. The bracketed path in the INSERT sends the rows into the project
-                ' database named by ProjectNAME_FOLDER and ProjectNAME_ACCDB. Only CODICE and
-                ' TITOLO are copied.
-                TORMEDOR_connection_comando_sql = New OleDbCommand(SQL_comando_database, TORMEDOR_connection_xref)
-                TORMEDOR_connection_comando_sql.ExecuteNonQuery()
-                TORMEDOR_connection_xref.Close()
+                Try
+                    ' The command runs on the connection to the chosen file, so the SELECT reads that
+                    ' file's table. The bracketed path in the INSERT sends the rows into the project
+                    ' database named by ProjectNAME_FOLDER and ProjectNAME_ACCDB. Only CODICE and
+                    ' TITOLO are copied.
+                    TORMEDOR_connection_comando_sql = New OleDbCommand(SQL_comando_database, TORMEDOR_connection_xref)
+                    TORMEDOR_connection_comando_sql.ExecuteNonQuery()
+                Finally
+                    TORMEDOR_connection_xref.Close()
+                End Try
 
                 ' carica il database appena caricato
                 Dim SQL_interrogazione_database As String = "SELECT * FROM ZALDENIX_CATEGORIE_COLTIVATORI "

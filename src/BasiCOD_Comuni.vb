@@ -950,13 +950,16 @@ Public Class BasiCOD_Comuni
                 '------------------------------------------------------------------------
                 Dim CNN As New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn_XREF)
                 CNN.Open()
-                Dim cmd1 As New OleDb.OleDbCommand(Str_QRY, CNN)
-                Dim rec As Integer
-                ' ExecuteNonQuery returns the number of rows inserted. The rows go straight into
-                ' the project database and bypass the dataset, so the reload below is what makes
-                ' them appear in the grid.
-                rec = cmd1.ExecuteNonQuery
-                CNN.Close()
+                Try
+                    Dim cmd1 As New OleDb.OleDbCommand(Str_QRY, CNN)
+                    Dim rec As Integer
+                    ' ExecuteNonQuery returns the number of rows inserted. The rows go straight into
+                    ' the project database and bypass the dataset, so the reload below is what makes
+                    ' them appear in the grid.
+                    rec = cmd1.ExecuteNonQuery
+                Finally
+                    CNN.Close()
+                End Try
                 '------------------------------------------------------------------------
                 Str_QRY = "SELECT * FROM 2000_CODICI_COMUNI "
                 Call Load_DataBASE(Str_QRY)

@@ -707,9 +707,12 @@ Public Class BasiCOD_NoteTerreni
                 ' connection field is not touched by the import.
                 Dim TORMEDOR_connection As OleDbConnection = New OleDbConnection(strCONN)
                 TORMEDOR_connection.Open()
-                TORMEDOR_cmd = New OleDbCommand(strQUERY, TORMEDOR_connection)
-                TORMEDOR_cmd.ExecuteNonQuery()
-                TORMEDOR_connection.Close()
+                Try
+                    TORMEDOR_cmd = New OleDbCommand(strQUERY, TORMEDOR_connection)
+                    TORMEDOR_cmd.ExecuteNonQuery()
+                Finally
+                    TORMEDOR_connection.Close()
+                End Try
                 '----------------------------------------------------------------------
                 Dim QRY As String = "SELECT * FROM 2000_CODICI_NOTE_TERRENI "
                 ' The table is reloaded from the project database so the grid shows the imported

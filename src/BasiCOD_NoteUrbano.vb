@@ -629,9 +629,12 @@ Public Class BasiCOD_NoteUrbano
                              "SELECT [2000_CODICI_NOTE_URBANO.NOTA], [2000_CODICI_NOTE_URBANO.DESCRIZIONE] FROM 2000_CODICI_NOTE_URBANO; "
                 Dim Conn As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
                 Conn.Open()
-                Dim Comando As New OleDbCommand(QRY_STRING, Conn)
-                Comando.ExecuteNonQuery()
-                Conn.Close()
+                Try
+                    Dim Comando As New OleDbCommand(QRY_STRING, Conn)
+                    Comando.ExecuteNonQuery()
+                Finally
+                    Conn.Close()
+                End Try
                 QRY_STRING = "SELECT * FROM 2000_CODICI_NOTE_URBANO "
                 Load_DataBASE(QRY_STRING)
                 Aggiorna_Dati_Griglia()

@@ -785,12 +785,14 @@ Public Class BasiCOD_Provincia
                 Dim BGA_connection_db As OleDbConnection = New OleDbConnection(My.Settings.BGA_PRJ_strConn_XREF)
                 BGA_connection_db.Open()
 
-                ' Do Work
-                Dim com As OleDbCommand = New OleDbCommand(SQL_String, BGA_connection_db)
-                com.ExecuteNonQuery()
-
-                ' Close connection to JetEngine
-                BGA_connection_db.Close()
+                Try
+                    ' Do Work
+                    Dim com As OleDbCommand = New OleDbCommand(SQL_String, BGA_connection_db)
+                    com.ExecuteNonQuery()
+                Finally
+                    ' Close connection to JetEngine
+                    BGA_connection_db.Close()
+                End Try
 
                 ' Reloads so the grid shows the rows just inserted.
                 STR1 = "SELECT * FROM 2000_CODICI_PROVINCIA "

@@ -598,9 +598,12 @@ Public Class BasiCOD_Qualita
                 'Open Connection and create command ----------------------------------------------------------------------------------------------------
                 Dim connection As New OleDbConnection(My.Settings.BGA_PRJ_strConn_XREF)
                 connection.Open()
-                Dim command As New OleDbCommand(SQL, connection)
-                command.ExecuteNonQuery()
-                connection.Close()
+                Try
+                    Dim command As New OleDbCommand(SQL, connection)
+                    command.ExecuteNonQuery()
+                Finally
+                    connection.Close()
+                End Try
                 ' Sets to '0' the value columns that the import has just left null. It runs before
                 ' the reload so the grid never shows those nulls.
                 ClearToolStripMenuItem_Click(sender, e)

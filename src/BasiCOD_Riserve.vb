@@ -629,9 +629,12 @@ Public Class BasiCOD_Riserve
                 ' database.
                 db_connection = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
                 db_connection.Open()
-                Dim db_comand As New OleDb.OleDbCommand(qry_string, db_connection)
-                db_comand.ExecuteNonQuery()
-                db_connection.Close()
+                Try
+                    Dim db_comand As New OleDb.OleDbCommand(qry_string, db_connection)
+                    db_comand.ExecuteNonQuery()
+                Finally
+                    db_connection.Close()
+                End Try
 
                 ' Reloads so the grid shows the imported rows.
                 qry_string = "SELECT * FROM 2000_CODICI_RISERVE "

@@ -614,9 +614,12 @@ Public Class BasiCOD_Toponimi
                 "FROM 2000_CODICI_TOPONIMI; "
                 Dim DB_Connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
                 DB_Connection.Open()
-                Dim cmd As OleDbCommand = New OleDbCommand(query, DB_Connection)
-                cmd.ExecuteNonQuery()
-                DB_Connection.Close()
+                Try
+                    Dim cmd As OleDbCommand = New OleDbCommand(query, DB_Connection)
+                    cmd.ExecuteNonQuery()
+                Finally
+                    DB_Connection.Close()
+                End Try
 
                 Dim Sql As String
                 Sql = "SELECT * FROM 2000_CODICI_TOPONIMI "

@@ -787,9 +787,12 @@ Public Class ProDATI_Indirizzi
                 Dim importSQL As String = "INSERT INTO [" & My.Settings.ProjectNAME_FOLDER & "\" & My.Settings.ProjectNAME_ACCDB & ";pwd=YOUR_DB_PASSWORD].ZALDENIX_DATI_INDIRIZZI (DATA_ESTRAZIONEDATI, CODICE_FISCALE, COGNOMENOME_RAGIONESOCIALE, DATA_DI_NASCITA, LUOGO_DI_NASCITA, PROVINCIA_DI_NASCITA, COMUNE_DI_RESIDENZA, LOCALITA_DI_RESIDENZA, PROVINCIA_DI_RESIDENZA, INDIRIZZO_DI_RESIDENZA, CIVICO_DI_RESIDENZA, CAP_RESIDENZA ) SELECT '" & DataODIERNA & "', [2000_DATI_INDIRIZZI.CODICE_FISCALE], [2000_DATI_INDIRIZZI.COGNOMENOME_RAGIONESOCIALE], [2000_DATI_INDIRIZZI.DATA_DI_NASCITA], [2000_DATI_INDIRIZZI.LUOGO_DI_NASCITA], [2000_DATI_INDIRIZZI.PROVINCIA_DI_NASCITA], [2000_DATI_INDIRIZZI.COMUNE_DI_RESIDENZA], [2000_DATI_INDIRIZZI.LOCALITA_DI_RESIDENZA], [2000_DATI_INDIRIZZI.PROVINCIA_DI_RESIDENZA],  [2000_DATI_INDIRIZZI.INDIRIZZO_DI_RESIDENZA], [2000_DATI_INDIRIZZI.CIVICO_DI_RESIDENZA], [2000_DATI_INDIRIZZI.CAP_RESIDENZA] FROM 2000_DATI_INDIRIZZI; "
                 Dim importConnection As OleDbConnection = New OleDbConnection(My.Settings.BGA_PRJ_strConn_XREF)
                 importConnection.Open()
-                Dim import As OleDbCommand = New OleDbCommand(importSQL, importConnection)
-                import.ExecuteNonQuery()
-                importConnection.Close()
+                Try
+                    Dim import As OleDbCommand = New OleDbCommand(importSQL, importConnection)
+                    import.ExecuteNonQuery()
+                Finally
+                    importConnection.Close()
+                End Try
 
                 Dim selectSQL As String = "SELECT * FROM ZALDENIX_DATI_INDIRIZZI "
                 ' The INSERT wrote directly to the database file, so the table is reloaded to show

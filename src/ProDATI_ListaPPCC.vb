@@ -697,9 +697,12 @@ Public Class ProDATI_ListaPPCC
                 Dim Exp1 As String = "INSERT INTO [" & My.Settings.ProjectNAME_FOLDER & "\" & My.Settings.ProjectNAME_ACCDB & ";pwd=YOUR_DB_PASSWORD].ZALDENIX_LISTA_PROGETTO ( PROGRESSIVO_PROGETTO, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, ELABORATA ) SELECT [2000_LISTA_PROGETTO].PROGRESSIVO_PROGETTO, [2000_LISTA_PROGETTO].CODICE_AMMINISTRATIVO, [2000_LISTA_PROGETTO].SEZIONE, [2000_LISTA_PROGETTO].FOGLIO, [2000_LISTA_PROGETTO].NUMERO, [2000_LISTA_PROGETTO].ELABORATA FROM 2000_LISTA_PROGETTO; "
                 Dim oleCon As New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
                 oleCon.Open()
-                Dim META1 As New OleDbCommand(Exp1, oleCon)
-                META1.ExecuteNonQuery()
-                oleCon.Close()
+                Try
+                    Dim META1 As New OleDbCommand(Exp1, oleCon)
+                    META1.ExecuteNonQuery()
+                Finally
+                    oleCon.Close()
+                End Try
                 '
                 Dim MySQLCmd As String = "SELECT * FROM ZALDENIX_LISTA_PROGETTO ORDER BY PROGRESSIVO_PROGETTO"
                 Load_DataBASE(MySQLCmd)

@@ -662,9 +662,12 @@ Public Class ProDATI_Particelle
                 ' so today's date, the first value, goes into DATA_ESTRAZIONEDATI_UTE.
                 Dim BGA_connection_update_DB As New OleDbConnection(My.Settings.BGA_PRJ_strConn_XREF)
                 BGA_connection_update_DB.Open()
-                Dim scriviDBCommand As New OleDbCommand(stringaSQL, BGA_connection_update_DB)
-                scriviDBCommand.ExecuteNonQuery()
-                BGA_connection_update_DB.Close()
+                Try
+                    Dim scriviDBCommand As New OleDbCommand(stringaSQL, BGA_connection_update_DB)
+                    scriviDBCommand.ExecuteNonQuery()
+                Finally
+                    BGA_connection_update_DB.Close()
+                End Try
 
                 ' Nulls copied from the source are filled with '0' before the grid reloads.
                 ' ClearNullCellValueToolStripMenuItem_Click opens its own connections to the

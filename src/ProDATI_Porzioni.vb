@@ -674,10 +674,13 @@ Public Class ProDATI_Porzioni
 
                 Dim TORMEDOR_connectionStringDB = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
                 TORMEDOR_connectionStringDB.Open()
-                Dim TORMEDOR_command_update_command As System.Data.OleDb.OleDbCommand
-                TORMEDOR_command_update_command = New System.Data.OleDb.OleDbCommand(TORMEDOR_Comand, TORMEDOR_connectionStringDB)
-                TORMEDOR_command_update_command.ExecuteNonQuery()
-                TORMEDOR_connectionStringDB.Close()
+                Try
+                    Dim TORMEDOR_command_update_command As System.Data.OleDb.OleDbCommand
+                    TORMEDOR_command_update_command = New System.Data.OleDb.OleDbCommand(TORMEDOR_Comand, TORMEDOR_connectionStringDB)
+                    TORMEDOR_command_update_command.ExecuteNonQuery()
+                Finally
+                    TORMEDOR_connectionStringDB.Close()
+                End Try
 
                 Dim TORMEDOR_Comando As String = "SELECT * FROM ZALDENIX_DATI_PARTICELLE_PORZIONI "
 

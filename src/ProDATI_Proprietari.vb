@@ -613,10 +613,13 @@ Public Class ProDATI_Proprietari
         Dim TORMEDOR_connection As OleDbConnection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
         TORMEDOR_connection.Open()
         Dim TORMEDOR_cmd As OleDbCommand = New OleDbCommand(TORMEDOR_Qry, TORMEDOR_connection)
-        ' eseguo il comando sul database
-        If TORMEDOR_cmd.ExecuteNonQuery = 0 Then
-        End If
-        TORMEDOR_connection.Close()
+        Try
+          ' eseguo il comando sul database
+          If TORMEDOR_cmd.ExecuteNonQuery = 0 Then
+          End If
+        Finally
+          TORMEDOR_connection.Close()
+        End Try
 
         '-----------------
         dataora = DateTime.Now
@@ -641,10 +644,13 @@ Public Class ProDATI_Proprietari
         TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn_XREF)
         TORMEDOR_connection.Open()
         TORMEDOR_cmd = New OleDbCommand(TORMEDOR_Qry, TORMEDOR_connection)
-        ' eseguo il comando sul database
-        If TORMEDOR_cmd.ExecuteNonQuery = 0 Then
-        End If
-        TORMEDOR_connection.Close()
+        Try
+          ' eseguo il comando sul database
+          If TORMEDOR_cmd.ExecuteNonQuery = 0 Then
+          End If
+        Finally
+          TORMEDOR_connection.Close()
+        End Try
         '----------------
         ClearNullCellValueToolStripMenuItem_Click(sender, e)
         Dim QRY_STRING_LOC = "SELECT * FROM ZALDENIX_DATI_PROPRIETARI "
