@@ -733,6 +733,7 @@ Public Class Print_AvvioProcedimento
     End Sub
 
     Private Sub Aggiorna_Tabelle_Stampa()
+        Dim DB_strConn As OleDbConnection = Nothing
         Try
 
             ' These six updates turn Null and single-space values of CODICE_FISCALE, NOME and
@@ -741,7 +742,7 @@ Public Class Print_AvvioProcedimento
             ' print row and no parcels. Only an exact single space is replaced; an empty string or
             ' several spaces are left as they are.
             Dim SQL_QRY As String = "UPDATE ZALDENIX_DATI_PROPRIETARI SET ZALDENIX_DATI_PROPRIETARI.CODICE_FISCALE = '-' WHERE (((ZALDENIX_DATI_PROPRIETARI.CODICE_FISCALE) Is Null));"
-            Dim DB_strConn As New OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            DB_strConn = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             DB_strConn.Open()
             Dim MDB_cmd As OleDbCommand = Nothing
             MDB_cmd = New OleDbCommand(SQL_QRY, DB_strConn)
@@ -882,6 +883,7 @@ Public Class Print_AvvioProcedimento
             cCONN.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Catch ex As Exception
+            If DB_strConn IsNot Nothing Then DB_strConn.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Dim st As New StackTrace(New StackFrame(True))
             Dim sf As StackFrame = st.GetFrame(0)

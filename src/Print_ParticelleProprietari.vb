@@ -822,6 +822,7 @@ Public Class Print_ParticelleProprietari
     ''' wrote, so the order cannot be shuffled.
     ''' </summary>
     Private Sub Aggiorna_Tabelle_Stampa()
+        Dim BGA_Connection As OleDb.OleDbConnection = Nothing
         Try
 
             ' CERCA "-" dati codice fiscale NON DEFINITI 
@@ -832,7 +833,7 @@ Public Class Print_ParticelleProprietari
             ' Each statement opens its own connection and runs with no transaction. If one fails,
             ' the statements before it stay applied, the rest are skipped, and the catch only
             ' reports the message.
-            Dim BGA_Connection As New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
             Dim AGG_Command As New OleDb.OleDbCommand(QRY_STRING, BGA_Connection)
             BGA_Connection.Open()
             AGG_Command.ExecuteNonQuery()
@@ -1213,6 +1214,7 @@ Public Class Print_ParticelleProprietari
 
 
         Catch ex As Exception
+            If BGA_Connection IsNot Nothing Then BGA_Connection.Close()
             Me.Cursor = Cursors.Default
             Dim StackFrame As New System.Diagnostics.StackFrame
             Dim Error_MSG As String = ex.Message & vbCrLf & _

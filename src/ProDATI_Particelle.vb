@@ -924,6 +924,7 @@ Public Class ProDATI_Particelle
     End Sub
 
     Private Sub ClearNullCellValueToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearNullCellValueToolStripMenuItem.Click
+        Dim BGA_connection_update_DB As OleDbConnection = Nothing
         Try
             Me.Cursor = Cursors.WaitCursor
 
@@ -933,7 +934,7 @@ Public Class ProDATI_Particelle
             ' after it, while those before stay applied. A field name that is not in the table
             ' makes its statement fail in the same way.
             Dim stringaSQL As String = "UPDATE ZALDENIX_DATI_PARTICELLE SET ZALDENIX_DATI_PARTICELLE.REDDITO_DOMINICALE_EURO = '0' WHERE (((ZALDENIX_DATI_PARTICELLE.REDDITO_DOMINICALE_EURO) Is Null));"
-            Dim BGA_connection_update_DB As New OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            BGA_connection_update_DB = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection_update_DB.Open()
             Dim scriviDBCommand As New OleDbCommand(stringaSQL, BGA_connection_update_DB)
             scriviDBCommand.ExecuteNonQuery()
@@ -1271,6 +1272,7 @@ Public Class ProDATI_Particelle
 
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            If BGA_connection_update_DB IsNot Nothing Then BGA_connection_update_DB.Close()
             Me.Cursor = Cursors.Default 'cursore mouse default
             Dim st As New StackFrame
             Dim sf As System.Reflection.MethodBase = st.GetMethod()

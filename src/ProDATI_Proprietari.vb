@@ -903,12 +903,13 @@ Public Class ProDATI_Proprietari
   ''' Load_DataBASE.
   ''' </summary>
   Private Sub ClearNullCellValueToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearNullCellValueToolStripMenuItem.Click
+    Dim TORMEDOR_connection As OleDbConnection = Nothing
     Try
       Me.Cursor = Cursors.WaitCursor
 
       Dim TORMEDOR_Qry As String = "UPDATE ZALDENIX_DATI_PROPRIETARI SET ZALDENIX_DATI_PROPRIETARI.OCCUPARE_MAGGIORAZIONIPERC = '0' WHERE (((ZALDENIX_DATI_PROPRIETARI.OCCUPARE_MAGGIORAZIONIPERC) Is Null));"
       'apro il databse 
-      Dim TORMEDOR_connection As OleDbConnection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+      TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
       TORMEDOR_connection.Open()
       Dim TORMEDOR_cmd As OleDbCommand = New OleDbCommand(TORMEDOR_Qry, TORMEDOR_connection)
       ' eseguo il comando sul database
@@ -987,6 +988,7 @@ Public Class ProDATI_Proprietari
       TORMEDOR_connection.Close()
       Me.Cursor = Cursors.Default
     Catch ex As Exception
+      If TORMEDOR_connection IsNot Nothing Then TORMEDOR_connection.Close()
       Me.Cursor = Cursors.Default
       Dim SF As New StackFrame()
       Dim MM_SubName As String = ex.Message + Chr(13) + Chr(10) + "(" + Me.Name + " - " + SF.GetMethod.Name() + ")"
