@@ -67,7 +67,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo  error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo  error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -87,7 +87,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -118,7 +118,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -144,7 +144,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -177,7 +177,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -202,7 +202,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -223,7 +223,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -244,7 +244,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -265,7 +265,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -286,7 +286,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -307,7 +307,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -328,7 +328,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -349,7 +349,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -370,7 +370,7 @@ Public Class ProDATI_ProprietariRA
             Me.Cursor = Cursors.Default
             Clipboard.Clear()
             Clipboard.SetText(ex.Message)
-            MsgBox(ex.Message, 0 + 48)
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -414,7 +414,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -430,7 +430,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -446,7 +446,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -462,7 +462,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -523,7 +523,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -541,7 +541,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -554,7 +554,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -590,7 +590,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -617,7 +617,7 @@ Public Class ProDATI_ProprietariRA
                 Next
                 Aggiorna_Dati_Griglia()
                 Me.Cursor = Cursors.Default
-                MsgBox("All data filtered deleted ... ", 64, "Zaldenix Info")
+                MsgBox("All data filtered deleted ... ", MsgBoxStyle.Information, "Zaldenix Info")
             End If
             Me.Cursor = Cursors.Default
         Catch ex As Exception
@@ -625,7 +625,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -686,7 +686,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -745,7 +745,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -761,7 +761,7 @@ Public Class ProDATI_ProprietariRA
             Dim DLG_Resp As New DialogResult
             DLG_Resp = MessageBox.Show("Si vuole avviare la procedura di inseririmento cod. RA ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If String.IsNullOrEmpty(RibbonTextBox1.Text) Then
-                MsgBox("Inserire codice RA ...", 48, "Zaldenix Info")
+                MsgBox("Inserire codice RA ...", MsgBoxStyle.Exclamation, "Zaldenix Info")
                 Me.Cursor = Cursors.Default
                 Exit Sub
             End If
@@ -808,7 +808,7 @@ Public Class ProDATI_ProprietariRA
                 ' database.
                 Update_DataBASE()
                 Me.Cursor = Cursors.Default
-                MsgBox("Aggiornamento dati eseguito ...", 64, "Zaldenix Info")
+                MsgBox("Aggiornamento dati eseguito ...", MsgBoxStyle.Information, "Zaldenix Info")
 
             End If
         Catch ex As Exception
@@ -816,7 +816,7 @@ Public Class ProDATI_ProprietariRA
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
@@ -858,14 +858,14 @@ Public Class ProDATI_ProprietariRA
                 Aggiorna_Dati_Griglia()
 
                 Me.Cursor = Cursors.Default
-                MsgBox("All data deleted ... ", 64, "Zaldenix Info")
+                MsgBox("All data deleted ... ", MsgBoxStyle.Information, "Zaldenix Info")
             End If
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim MySFrame As New StackFrame
             Dim MyMethod As System.Reflection.MethodBase = MySFrame.GetMethod
             Dim MessaggioErrore As String = ex.Message + vbCrLf + "(" + Me.Name + " - " + MyMethod.Name + ")"
-            MsgBox(MessaggioErrore, 0 + 16, "RalreNo error information ...")
+            MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
