@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports C1.Win.C1TrueDBGrid
 
 ''' <summary>
-''' The code-table windows BasiCOD_* (issue 4) on a project database, driven as a user would: the
+''' The code-table windows BasiCOD_* on a project database, driven as a user would: the
 ''' jobs the nine windows share through BasiCOD_Diritti, and Qualita's own jobs.
 ''' </summary>
 Public Class BasiCODTests

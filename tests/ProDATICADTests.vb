@@ -162,7 +162,7 @@ Public Class ProDATICADTests
         Chiudi(f)
     End Sub
 
-    ' Elimina on the last row takes it away and adds no blank row (issue 17).
+    ' Elimina on the last row takes it away and adds no blank row.
     <Fact>
     Public Sub CADSuperfici_Elimina_on_the_last_row_saves_no_blank_row()
         Dim f As RalreNo.ProDATI_CADSuperfici = Apri("ProDATI_CADSuperfici")

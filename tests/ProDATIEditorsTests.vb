@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports C1.Win.C1TrueDBGrid
 
 ''' <summary>
-''' The project data editors (issue 5): ProDATI_Deduzioni, _Indirizzi, _Porzioni, _Proprietari,
+''' The project data editors: ProDATI_Deduzioni, _Indirizzi, _Porzioni, _Proprietari,
 ''' _ProprietariRA, _Tecnici and _Riserve, each opened from its MDIParent1 menu entry on a new
 ''' project and used as a user would. The jobs the seven forms share are tried on ProDATI_Tecnici.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports C1.Win.C1TrueDBGrid
 
 ''' <summary>
-''' ProDATI_Indennita (issue 7) on a project with list entries, parcels, owners and addresses: each
+''' ProDATI_Indennita on a project with list entries, parcels, owners and addresses: each
 ''' job as a user does it on the form opened from MDIParent1's menu, then the rules the jobs rest on.
 ''' </summary>
 Public Class ProDATIIndennitaTests

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports C1.Win.C1TrueDBGrid
 
 ''' <summary>
-''' ProDATI_Sister (issue 8) beside ProDATI_Indennita on a project, the browser on the shipped
+''' ProDATI_Sister beside ProDATI_Indennita on a project, the browser on the shipped
 ''' page Sister.html (parcel H501 fg 12 pc 345; owners Rossi, Bianchi, Agricola Verde): each job as
 ''' a user does it, then the rules the jobs rest on.
 ''' </summary>

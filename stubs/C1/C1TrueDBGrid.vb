@@ -806,7 +806,7 @@ Namespace Global.C1.Win.C1TrueDBGrid
         End Function
 #End Region
 
-#Region "Added for ProDATI_ListaPPCC and ProDATI_Particelle (parc, issue 6)"
+#Region "The add-new row (ProDATI_ListaPPCC and ProDATI_Particelle)"
         ''' <summary>Row = the number of rows (one past the last, where "Duplica record" moves):
         ''' the add-new row, whose values set next make a new row of the list.</summary>
         Private Sub AddNewRow()
