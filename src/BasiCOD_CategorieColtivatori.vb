@@ -40,15 +40,18 @@ Public Class BasiCOD_CategorieColtivatori
             '---------------------------------------
             '-- Creazione del oggetti database ... --
             '---------------------------------------
-            TORMEDOR_dataset = New System.Data.DataSet
-            TORMEDOR_dataadapter = New System.Data.OleDb.OleDbDataAdapter(SQL_interrogazione_database, TORMEDOR_connection)
+            Dim new_dataset As System.Data.DataSet = New System.Data.DataSet
+            Dim new_dataadapter As System.Data.OleDb.OleDbDataAdapter = New System.Data.OleDb.OleDbDataAdapter(SQL_interrogazione_database, TORMEDOR_connection)
             ' The builder generates the INSERT, UPDATE and DELETE commands used by Update. It
             ' works only because every query here selects from the single table
             ' ZALDENIX_CATEGORIE_COLTIVATORI.
-            TORMEDOR_builder = New OleDbCommandBuilder(TORMEDOR_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
             ' The table name must match the DataMember, the grid binding and every Update call, or
             ' saves will target a missing table.
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "ZALDENIX_CATEGORIE_COLTIVATORI")
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_CATEGORIE_COLTIVATORI")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             BindingSource1.DataSource = TORMEDOR_dataset
             BindingSource1.DataMember = "ZALDENIX_CATEGORIE_COLTIVATORI"
             C1TrueDBGrid1.DataSource = BindingSource1

@@ -62,14 +62,17 @@ Public Class BasiCOD_Comuni
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
             'carica il dataset
-            BGA_dataset = New DataSet
-            BGA_dataadapter = New OleDb.OleDbDataAdapter(Str_QRY, BGA_connection)
-            BGA_builder = New OleDb.OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(Str_QRY, BGA_connection)
+            Dim new_builder As OleDb.OleDbCommandBuilder = New OleDb.OleDbCommandBuilder(new_dataadapter)
 
             ' The table name must be identical in Fill, DataMember, SetDataBinding and every
             ' Update call. A mismatch leaves the grid bound to a table that is empty or does not
             ' exist.
-            BGA_dataadapter.Fill(BGA_dataset, "2000_CODICI_COMUNI")
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_COMUNI")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "2000_CODICI_COMUNI"

@@ -23,15 +23,18 @@ Public Class BasiCOD_Diritti
             ' Each call builds a new dataset, adapter and builder, so any unsaved change in the
             ' previous dataset is lost. Callers that keep edits call Verifica_Modifiche_DataBASE
             ' first.
-            TORMEDOR_dataset = New DataSet
-            TORMEDOR_dataadapter = New OleDb.OleDbDataAdapter(TORMEDOR_QRY_required, TORMEDOR_connection)
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(TORMEDOR_QRY_required, TORMEDOR_connection)
             ' The command builder derives the INSERT, UPDATE and DELETE that Update uses from this
             ' SELECT. The query must therefore read from the single table and return its key
             ' column for edits and deletes to be written.
-            TORMEDOR_builder = New OleDb.OleDbCommandBuilder(TORMEDOR_dataadapter)
+            Dim new_builder As OleDb.OleDbCommandBuilder = New OleDb.OleDbCommandBuilder(new_dataadapter)
             ' The DataTable is named 2000_CODICI_DIRITTI; DataMember, the grid binding and every
             ' Update call look it up by this name.
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "2000_CODICI_DIRITTI")
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_DIRITTI")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             Me.BindingSource1.DataSource = TORMEDOR_dataset
             Me.BindingSource1.DataMember = "2000_CODICI_DIRITTI"
             Me.C1TrueDBGrid1.DataSource = Me.BindingSource1

@@ -38,15 +38,18 @@ Public Class BasiCOD_NoteTerreni
             TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
             ' Load PRJ db data into dataset
-            TORMEDOR_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
             ' OleDbCommandBuilder derives the INSERT, UPDATE and DELETE commands from this SELECT.
             ' For that, the SELECT must read a single table and return its primary key or a unique
             ' column.
-            TORMEDOR_dataadapter = New OleDbDataAdapter(strSQL, TORMEDOR_connection)
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(strSQL, TORMEDOR_connection)
             ' Creo i comandi di default sulla base della select caricata
-            TORMEDOR_builder = New OleDbCommandBuilder(TORMEDOR_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
             ' Fill the dataset
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "2000_CODICI_NOTE_TERRENI")
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_NOTE_TERRENI")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             ' Connect grid to data source
             Me.BindingSource1.DataSource = TORMEDOR_dataset
             ' The same table name is used in Fill, in the DataMember, and in every Update call. A

@@ -31,14 +31,17 @@ Public Class BasiCOD_NoteUrbano
             Dim strData As String = QRY_STRING
             TORMEDOR_connection = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
-            TORMEDOR_dataset = New DataSet()
-            TORMEDOR_dataadapter = New System.Data.OleDb.OleDbDataAdapter(strData, TORMEDOR_connection)
+            Dim new_dataset As DataSet = New DataSet()
+            Dim new_dataadapter As System.Data.OleDb.OleDbDataAdapter = New System.Data.OleDb.OleDbDataAdapter(strData, TORMEDOR_connection)
             ' The builder derives the INSERT, UPDATE and DELETE commands from this SELECT. Those
             ' commands need the SELECT to return the table's key column.
-            TORMEDOR_builder = New OleDbCommandBuilder(TORMEDOR_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
             ' The table name given to Fill must match DataMember and SetDataBinding below, or the
             ' grid binds to nothing.
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "2000_CODICI_NOTE_URBANO")
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_NOTE_URBANO")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             BindingSource1.DataSource = TORMEDOR_dataset
             BindingSource1.DataMember = "2000_CODICI_NOTE_URBANO"
             C1TrueDBGrid1.DataSource = BindingSource1

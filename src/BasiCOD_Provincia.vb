@@ -40,11 +40,14 @@ Public Class BasiCOD_Provincia
             ' Open connection to JetEngine
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
-            BGA_dataset = New DataSet
-            BGA_dataadapter = New OleDbDataAdapter(cmd, BGA_connection)
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(cmd, BGA_connection)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
 
-            BGA_dataadapter.Fill(BGA_dataset, "2000_CODICI_PROVINCIA")
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_PROVINCIA")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             ' Set grid datasource
             Me.BindingSource1.DataSource = BGA_dataset

@@ -32,15 +32,18 @@ Public Class BasiCOD_Qualita
             BGA_connection.Open()
 
             'Associo dataset al dataadapter per colmare tale dataset ----------------
-            BGA_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
             ' OleDbCommandBuilder builds INSERT, UPDATE and DELETE from this SELECT. It can do so
             ' only when the query returns columns of one table that include a key or unique
             ' column.
-            BGA_dataadapter = New OleDbDataAdapter(QRY_STRING_myQUERY, BGA_connection)
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY_STRING_myQUERY, BGA_connection)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
             ' The table name "2000_CODICI_QUALITA" must match the DataMember, the grid binding and
             ' every Update call.
-            BGA_dataadapter.Fill(BGA_dataset, "2000_CODICI_QUALITA")
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_QUALITA")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
             'Agisco sul datasource -------------------------------------------------
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "2000_CODICI_QUALITA"

@@ -25,12 +25,15 @@ Public Class BasiCOD_Riserve
             My.Settings.TORMEDOR_LastQRY = QRY_STRING
             TORMEDOR_connection = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
-            TORMEDOR_dataset = New DataSet
-            TORMEDOR_dataadapter = New OleDb.OleDbDataAdapter(QRY_STRING, TORMEDOR_connection)
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(QRY_STRING, TORMEDOR_connection)
             ' The builder derives INSERT, UPDATE and DELETE from the SELECT above. It can only
             ' build UPDATE and DELETE when the result includes a primary key or unique column.
-            TORMEDOR_builder = New OleDb.OleDbCommandBuilder(TORMEDOR_dataadapter)
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "2000_CODICI_RISERVE")
+            Dim new_builder As OleDb.OleDbCommandBuilder = New OleDb.OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_RISERVE")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             BindingSource1.DataSource = TORMEDOR_dataset
             BindingSource1.DataMember = "2000_CODICI_RISERVE"
             C1TrueDBGrid1.DataSource = BindingSource1

@@ -34,12 +34,15 @@ Public Class BasiCOD_Toponimi
             ' previous ones. Any edit not yet saved in the old dataset is lost.
             TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
-            TORMEDOR_dataset = New DataSet()
-            TORMEDOR_dataadapter = New OleDbDataAdapter(Sql, TORMEDOR_connection)
+            Dim new_dataset As DataSet = New DataSet()
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(Sql, TORMEDOR_connection)
             ' The builder derives the insert, update and delete commands from the SELECT. That
             ' requires the result to include a primary key or unique column.
-            TORMEDOR_builder = New OleDbCommandBuilder(TORMEDOR_dataadapter)
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "2000_CODICI_TOPONIMI")
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "2000_CODICI_TOPONIMI")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             BindingSource1.DataSource = TORMEDOR_dataset
             BindingSource1.DataMember = "2000_CODICI_TOPONIMI"
             C1TrueDBGrid1.DataSource = BindingSource1

@@ -35,16 +35,19 @@ Public Class Print_AvvioProcedimento
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
 
-            BGA_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
 
-            BGA_dataadapter = New OleDbDataAdapter(QRY_STRING_Order, BGA_connection)
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY_STRING_Order, BGA_connection)
             ' The builder derives INSERT, UPDATE and DELETE from this SELECT. Updates and deletes
             ' need the table to return a primary key or a unique column.
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
 
             ' "PRINT_DATI_AVVIO_PROCEDIMENTO" is the table name in the dataset. It must match the
             ' DataMember below and the Update calls in the save methods.
-            BGA_dataadapter.Fill(BGA_dataset, "PRINT_DATI_AVVIO_PROCEDIMENTO")
+            new_dataadapter.Fill(new_dataset, "PRINT_DATI_AVVIO_PROCEDIMENTO")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             Me.BindingSource1.DataSource = BGA_dataset
             Me.BindingSource1.DataMember = "PRINT_DATI_AVVIO_PROCEDIMENTO"

@@ -35,17 +35,20 @@ Partial Public Class Print_Ordinanza
             BGA_connection.Open()
 
             'popolo il dataset
-            BGA_dataset = New DataSet()
-            BGA_dataadapter = New OleDb.OleDbDataAdapter(My_QRY_STRING, BGA_connection)
+            Dim new_dataset As DataSet = New DataSet()
+            Dim new_dataadapter As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(My_QRY_STRING, BGA_connection)
             ' The command builder derives the insert, update and delete statements from this
             ' SELECT, so saving edits depends on the query reading one table including its key
             ' columns. A builder belongs to one adapter, so it is recreated together with each new
             ' adapter.
-            BGA_builder = New OleDb.OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_builder As OleDb.OleDbCommandBuilder = New OleDb.OleDbCommandBuilder(new_dataadapter)
             ' The table name passed to Fill must match the DataMember, the grid binding and the
             ' table name used by both Update calls. Changing only one of them breaks the binding
             ' or the saving.
-            BGA_dataadapter.Fill(BGA_dataset, "PRINT_DATI_ORDINANZA")
+            new_dataadapter.Fill(new_dataset, "PRINT_DATI_ORDINANZA")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             'valorizzo datagrid
             BindingSource1.DataSource = BGA_dataset

@@ -44,16 +44,19 @@ Public Class Print_ParticelleProprietari
             BGA_connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
 
-            BGA_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
 
-            BGA_dataadapter = New OleDb.OleDbDataAdapter(QRY_STRING_db, BGA_connection)
+            Dim new_dataadapter As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(QRY_STRING_db, BGA_connection)
             ' The command builder derives INSERT/UPDATE/DELETE from this SELECT. It can only do so
             ' when the query returns a key column of the table, as the note above says.
-            BGA_builder = New OleDb.OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_builder As OleDb.OleDbCommandBuilder = New OleDb.OleDbCommandBuilder(new_dataadapter)
             ' The table name passed to Fill must stay identical to the DataMember, the
             ' SetDataBinding member and the name given to every Update call. Otherwise the grid
             ' binds to nothing and saves find no table.
-            BGA_dataadapter.Fill(BGA_dataset, "PRINT_DATI_PARTICELLE_PROPRIETARI")
+            new_dataadapter.Fill(new_dataset, "PRINT_DATI_PARTICELLE_PROPRIETARI")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "PRINT_DATI_PARTICELLE_PROPRIETARI"

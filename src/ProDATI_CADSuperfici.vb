@@ -33,15 +33,18 @@ Public Class ProDATI_CADSuperfici
 
             BGA_connection = New System.Data.OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
-            BGA_dataset = New System.Data.DataSet
+            Dim new_dataset As System.Data.DataSet = New System.Data.DataSet
 
             ' The command builder derives the save commands from this SELECT. Every query passed
             ' in must therefore read from ZALDENIX_DATI_CAD_PARTICELLE alone.
-            BGA_dataadapter = New System.Data.OleDb.OleDbDataAdapter(QRY_PRINCIPALE, BGA_connection)
-            BGA_builder = New System.Data.OleDb.OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_dataadapter As System.Data.OleDb.OleDbDataAdapter = New System.Data.OleDb.OleDbDataAdapter(QRY_PRINCIPALE, BGA_connection)
+            Dim new_builder As System.Data.OleDb.OleDbCommandBuilder = New System.Data.OleDb.OleDbCommandBuilder(new_dataadapter)
             ' The table name used here must match the DataMember below and the Update calls, or
             ' the grid binds to nothing and saves find no table.
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_DATI_CAD_PARTICELLE")
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_CAD_PARTICELLE")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "ZALDENIX_DATI_CAD_PARTICELLE"
             C1TrueDBGrid1.DataSource = BindingSource1

@@ -34,15 +34,18 @@ Public Class ProDATI_Deduzioni
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
             ' Istanzio il DataSet
-            BGA_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
             '  Istanzio il DataAdapter 
-            BGA_dataadapter = New OleDbDataAdapter(Qry_String_temp, BGA_connection)
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(Qry_String_temp, BGA_connection)
             ' The command builder derives the INSERT, UPDATE and DELETE commands from this SELECT.
             ' Saving therefore needs the query to return the table's key column.
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
 
             ' Popolo il dataset
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_DATI_PARTICELLE_DEDUZIONI")
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PARTICELLE_DEDUZIONI")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             ' Definisco la sorgente dati e popolo la tabella
             BindingSource1.DataSource = BGA_dataset

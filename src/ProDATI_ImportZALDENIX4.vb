@@ -47,14 +47,17 @@ Public Class ProDATI_ImportZALDENIX4
             TORMEDOR_connection.Open()
 
             'inizializzo il data_set in cui verranno caricati i dati
-            TORMEDOR_dataset = New DataSet()
+            Dim new_dataset As DataSet = New DataSet()
             '   --- dichiaro una query da usare per caricare il dataset
-            TORMEDOR_dataadapter = New OleDbDataAdapter(querystring, TORMEDOR_connection)
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(querystring, TORMEDOR_connection)
             '   --- per inserire nei moduli i comandi algla relative tabelle
-            TORMEDOR_builder = New OleDbCommandBuilder(TORMEDOR_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
 
             '   --- carico il dataset e renderizzo il nome della tabella 
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, ZALDENIX_Tabella)
+            new_dataadapter.Fill(new_dataset, ZALDENIX_Tabella)
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             ' --- inizializzo il binding source dei dati 
             BindingSource1.DataSource = TORMEDOR_dataset
             ' DataMember must be the same name given to Fill, or the binding finds no table.

@@ -22,12 +22,15 @@ Partial Public Class ProDATI_Indennita
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
             '-------------------------------------------------------
-            BGA_dataset = New DataSet
-            BGA_dataadapter = New OleDbDataAdapter(QRY, BGA_connection)
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY, BGA_connection)
             ' The command builder builds the insert, update and delete commands from this SELECT.
             ' For that, the query must return the table's key columns.
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_LISTA_PROGETTO")
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_LISTA_PROGETTO")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
             '-------------------------------------------------------
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "ZALDENIX_LISTA_PROGETTO"
@@ -73,10 +76,13 @@ Partial Public Class ProDATI_Indennita
             BGA_connection_PARTICELLE = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection_PARTICELLE.Open()
             '-------------------------------------------------------
-            BGA_dataset_PARTICELLE = New DataSet
-            BGA_dataadapter_PARTICELLE = New OleDbDataAdapter(QRY, BGA_connection_PARTICELLE)
-            BGA_builder_PARTICELLE = New OleDbCommandBuilder(BGA_dataadapter_PARTICELLE)
-            BGA_dataadapter_PARTICELLE.Fill(BGA_dataset_PARTICELLE, "ZALDENIX_DATI_PARTICELLE")
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY, BGA_connection_PARTICELLE)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PARTICELLE")
+            BGA_dataset_PARTICELLE = new_dataset
+            BGA_dataadapter_PARTICELLE = new_dataadapter
+            BGA_builder_PARTICELLE = new_builder
             '-------------------------------------------------------
             BindingSource2.DataSource = BGA_dataset_PARTICELLE
             BindingSource2.DataMember = "ZALDENIX_DATI_PARTICELLE"
@@ -109,10 +115,13 @@ Partial Public Class ProDATI_Indennita
             BGA_connection_PROPRIETARI = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection_PROPRIETARI.Open()
             '-------------------------------------------------------
-            BGA_dataset_PROPRIETARI = New DataSet
-            BGA_dataadapter_PROPRIETARI = New OleDbDataAdapter(QRY, BGA_connection_PROPRIETARI)
-            BGA_builder_PROPRIETARI = New OleDbCommandBuilder(BGA_dataadapter_PROPRIETARI)
-            BGA_dataadapter_PROPRIETARI.Fill(BGA_dataset_PROPRIETARI, "ZALDENIX_DATI_PROPRIETARI")
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY, BGA_connection_PROPRIETARI)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PROPRIETARI")
+            BGA_dataset_PROPRIETARI = new_dataset
+            BGA_dataadapter_PROPRIETARI = new_dataadapter
+            BGA_builder_PROPRIETARI = new_builder
             '-------------------------------------------------------
             BindingSource3.DataSource = BGA_dataset_PROPRIETARI
             BindingSource3.DataMember = "ZALDENIX_DATI_PROPRIETARI"
@@ -145,10 +154,13 @@ Partial Public Class ProDATI_Indennita
             BGA_connection_INDIRIZZI = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection_INDIRIZZI.Open()
             '-------------------------------------------------------
-            BGA_dataset_INDIRIZZI = New DataSet
-            BGA_dataadapter_INDIRIZZI = New OleDbDataAdapter(QRY, BGA_connection_INDIRIZZI)
-            BGA_builder_INDIRIZZI = New OleDbCommandBuilder(BGA_dataadapter_INDIRIZZI)
-            BGA_dataadapter_INDIRIZZI.Fill(BGA_dataset_INDIRIZZI, "ZALDENIX_DATI_INDIRIZZI")
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY, BGA_connection_INDIRIZZI)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_INDIRIZZI")
+            BGA_dataset_INDIRIZZI = new_dataset
+            BGA_dataadapter_INDIRIZZI = new_dataadapter
+            BGA_builder_INDIRIZZI = new_builder
             '-------------------------------------------------------
             BindingSource4.DataSource = BGA_dataset_INDIRIZZI
             BindingSource4.DataMember = "ZALDENIX_DATI_INDIRIZZI"

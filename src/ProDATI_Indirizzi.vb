@@ -56,15 +56,18 @@ Public Class ProDATI_Indirizzi
             ' INSERT, UPDATE and DELETE from this SELECT. That works only while the query reads
             ' the single table ZALDENIX_DATI_INDIRIZZI and the table has a primary key or unique
             ' column.
-            BGA_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
 
             ' Creazione della OleDbDataAdapter per il sottoprogramma corrente
-            BGA_dataadapter = New OleDbDataAdapter(selectSQL, BGA_connection)
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(selectSQL, BGA_connection)
             ' Creazione o OleDbCommandBuilder che serve a creare comandi di aggiornamento dei dati per il sottoprogramma corrente
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
 
             ' Esegue la procedura di riempimento dello oggetto DataSet per il sottoprogramma corrente
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_DATI_INDIRIZZI")
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_INDIRIZZI")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             '*********************************************************************************************************
             ' Collegamento della sorgente di dati al form personalizzato ed alla griglia BGA di gestione per il sottoprogramma corrente

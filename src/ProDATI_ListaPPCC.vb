@@ -41,10 +41,13 @@ Public Class ProDATI_ListaPPCC
             '
             TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
-            TORMEDOR_dataset = New DataSet()
-            TORMEDOR_dataadapter = New OleDbDataAdapter(MySQLCmd, TORMEDOR_connection)
-            TORMEDOR_builder = New OleDbCommandBuilder(TORMEDOR_dataadapter)
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "ZALDENIX_LISTA_PROGETTO")
+            Dim new_dataset As DataSet = New DataSet()
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(MySQLCmd, TORMEDOR_connection)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_LISTA_PROGETTO")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             '
             BindingSource1.DataSource = TORMEDOR_dataset
             BindingSource1.DataMember = "ZALDENIX_LISTA_PROGETTO"

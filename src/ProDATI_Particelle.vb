@@ -48,15 +48,18 @@ Public Class ProDATI_Particelle
             Dim stringaSQL As String = QRY_STRING
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
-            BGA_dataset = New DataSet
-            BGA_dataadapter = New OleDbDataAdapter(stringaSQL, BGA_connection)
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(stringaSQL, BGA_connection)
             ' When the adapter updates, the builder derives INSERT, UPDATE and DELETE from this
             ' SELECT. That works only for a single-table query whose columns include the primary
             ' key or a unique column, so any query passed in has to keep that shape.
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
             ' The table name given here has to match DataMember, SetDataBinding and every Update
             ' call in this form.
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_DATI_PARTICELLE")
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PARTICELLE")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "ZALDENIX_DATI_PARTICELLE"

@@ -40,14 +40,17 @@ Public Class ProDATI_Porzioni
             TORMEDOR_connection = New OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             TORMEDOR_connection.Open()
 
-            TORMEDOR_dataset = New DataSet
+            Dim new_dataset As DataSet = New DataSet
             ' The command builder generates the insert, update and delete commands from this
             ' SELECT, so saves only work while the query reads this single table. A table without
             ' a primary key gives no update or delete commands. Each load replaces the adapter and
             ' builder, so a later save uses the latest query.
-            TORMEDOR_dataadapter = New OleDb.OleDbDataAdapter(TORMEDOR_Sql_String, TORMEDOR_connection)
-            TORMEDOR_builder = New OleDb.OleDbCommandBuilder(TORMEDOR_dataadapter)
-            TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "ZALDENIX_DATI_PARTICELLE_PORZIONI")
+            Dim new_dataadapter As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(TORMEDOR_Sql_String, TORMEDOR_connection)
+            Dim new_builder As OleDb.OleDbCommandBuilder = New OleDb.OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PARTICELLE_PORZIONI")
+            TORMEDOR_dataset = new_dataset
+            TORMEDOR_dataadapter = new_dataadapter
+            TORMEDOR_builder = new_builder
             BindingSource1.DataSource = TORMEDOR_dataset
             BindingSource1.DataMember = "ZALDENIX_DATI_PARTICELLE_PORZIONI"
 

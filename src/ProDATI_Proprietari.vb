@@ -36,14 +36,17 @@ Public Class ProDATI_Proprietari
       TORMEDOR_connection = New OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
       TORMEDOR_connection.Open()
       ' costruisco il dataset 
-      TORMEDOR_dataset = New DataSet()
-      TORMEDOR_dataadapter = New OleDbDataAdapter(QRY_STRING_LOC, TORMEDOR_connection)
+      Dim new_dataset As DataSet = New DataSet()
+      Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY_STRING_LOC, TORMEDOR_connection)
       ' The builder derives the INSERT, UPDATE and DELETE commands from this SELECT. Update and
       ' delete need the table's primary key among the returned columns.
-      TORMEDOR_builder = New OleDbCommandBuilder(TORMEDOR_dataadapter)
+      Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
 
       ' carico nel dataset
-      TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "ZALDENIX_DATI_PROPRIETARI")
+      new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PROPRIETARI")
+      TORMEDOR_dataset = new_dataset
+      TORMEDOR_dataadapter = new_dataadapter
+      TORMEDOR_builder = new_builder
 
       ' collego la BindingSource al dataset
       BindingSource1.DataSource = TORMEDOR_dataset

@@ -45,12 +45,15 @@ Public Class ProDATI_ProprietariRA
             Dim BGA_sSQL As String = QRY_STRING
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
-            BGA_dataset = New DataSet()
-            BGA_dataadapter = New OleDbDataAdapter(BGA_sSQL, BGA_connection)
+            Dim new_dataset As DataSet = New DataSet()
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(BGA_sSQL, BGA_connection)
             ' The builder makes the insert, update and delete commands from this SELECT when
             ' Update runs.
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_DATI_PROPRIETARI")
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PROPRIETARI")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "ZALDENIX_DATI_PROPRIETARI"
             C1TrueDBGrid1.DataSource = BindingSource1

@@ -19,13 +19,16 @@ Partial Public Class ProDATI_Sister
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
             '-------------------------------------------------------
-            BGA_dataset = New DataSet
-            BGA_dataadapter = New OleDbDataAdapter(QRY, BGA_connection)
+            Dim new_dataset As DataSet = New DataSet
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(QRY, BGA_connection)
             For Each Valore As Object In Valori
-                BGA_dataadapter.SelectCommand.Parameters.AddWithValue("?", Valore)
+                new_dataadapter.SelectCommand.Parameters.AddWithValue("?", Valore)
             Next
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_LISTA_PROGETTO")
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_LISTA_PROGETTO")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
             '-------------------------------------------------------
             BindingSource1.DataSource = BGA_dataset
             BindingSource1.DataMember = "ZALDENIX_LISTA_PROGETTO"

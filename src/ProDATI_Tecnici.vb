@@ -60,14 +60,17 @@ Public Class ProDATI_Tecnici
             Dim BGA_sql As String = QRY_STRING
             BGA_connection = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             BGA_connection.Open()
-            BGA_dataset = New DataSet()
-            BGA_dataadapter = New OleDbDataAdapter(BGA_sql, BGA_connection)
+            Dim new_dataset As DataSet = New DataSet()
+            Dim new_dataadapter As OleDbDataAdapter = New OleDbDataAdapter(BGA_sql, BGA_connection)
             ' The builder derives the INSERT, UPDATE and DELETE commands from the SELECT. It needs
             ' a single-table query that returns a primary or unique key column.
-            BGA_builder = New OleDbCommandBuilder(BGA_dataadapter)
+            Dim new_builder As OleDbCommandBuilder = New OleDbCommandBuilder(new_dataadapter)
             ' The table name "ZALDENIX_TECNICI" must stay the same here, in DataMember and in every
             ' Update call, or the binding and the save will not find the table.
-            BGA_dataadapter.Fill(BGA_dataset, "ZALDENIX_TECNICI")
+            new_dataadapter.Fill(new_dataset, "ZALDENIX_TECNICI")
+            BGA_dataset = new_dataset
+            BGA_dataadapter = new_dataadapter
+            BGA_builder = new_builder
 
             ' Carica da memoria il contenuto del Database nella C1TrueDBGrid
             With Me

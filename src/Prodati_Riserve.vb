@@ -32,14 +32,17 @@ Public Sub Load_DataBASE(ByVal QRY_STRING As String)
   ' previous dataset are discarded. The search handlers offer to save first for that reason.
   TORMEDOR_connection = New System.Data.OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
   TORMEDOR_connection.Open()
-  TORMEDOR_dataset = New System.Data.DataSet
-  TORMEDOR_dataadapter = New System.Data.OleDb.OleDbDataAdapter(QRY_SEL, TORMEDOR_connection)
+  Dim new_dataset As System.Data.DataSet = New System.Data.DataSet
+  Dim new_dataadapter As System.Data.OleDb.OleDbDataAdapter = New System.Data.OleDb.OleDbDataAdapter(QRY_SEL, TORMEDOR_connection)
   ' The command builder derives INSERT, UPDATE and DELETE from this SELECT. For UPDATE and DELETE,
   ' the query must return the table's primary key or a unique column.
-  TORMEDOR_builder = New System.Data.OleDb.OleDbCommandBuilder(TORMEDOR_dataadapter)
+  Dim new_builder As System.Data.OleDb.OleDbCommandBuilder = New System.Data.OleDb.OleDbCommandBuilder(new_dataadapter)
 
   ' populate the dataset by running the query
-  TORMEDOR_dataadapter.Fill(TORMEDOR_dataset, "ZALDENIX_DATI_PARTICELLE_RISERVE")
+  new_dataadapter.Fill(new_dataset, "ZALDENIX_DATI_PARTICELLE_RISERVE")
+  TORMEDOR_dataset = new_dataset
+  TORMEDOR_dataadapter = new_dataadapter
+  TORMEDOR_builder = new_builder
   ' specify which datasource the grid should bind to
   ' with the DataMember property set
   BindingSource1.DataSource = TORMEDOR_dataset
