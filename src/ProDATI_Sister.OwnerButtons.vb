@@ -143,7 +143,6 @@ Partial Public Class ProDATI_Sister
                     Dato_SISTER_Codi_Dirit = Ds_dwsql.Tables("2000_CODICI_DIRITTI").Rows(Dw_Ctt).Item("CODICE").ToString
                 Next Dw_Ctt
             End If
-            Cn_Sql_DwSQL.Close()
             ' For a person Sede is Nothing, and the query runs with an empty pattern; Sede changes
             ' only if some COMUNE matches it. When a town is found its CODICE replaces the name.
             ' Otherwise the name itself is written to SEDE.
