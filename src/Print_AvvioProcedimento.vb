@@ -792,9 +792,16 @@ Public Class Print_AvvioProcedimento
             MDB_cmd.ExecuteNonQuery()
             DB_strConn.Close()
 
-            ' One pass runs for each distinct (surname, name, fiscal code) triple. The INSERT only
-            ' appends. Rows already in PRINT_DATI_AVVIO_PROCEDIMENTO are not removed here, so
-            ' building again without "Delete All data" adds the same owners again.
+            ' The print table is emptied first, so a rebuild replaces the rows of the one before it.
+            SQL_QRY = "DELETE * FROM PRINT_DATI_AVVIO_PROCEDIMENTO "
+            DB_strConn = New OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            DB_strConn.Open()
+            MDB_cmd = Nothing
+            MDB_cmd = New OleDbCommand(SQL_QRY, DB_strConn)
+            MDB_cmd.ExecuteNonQuery()
+            DB_strConn.Close()
+
+            ' One pass runs for each distinct (surname, name, fiscal code) triple.
             Dim CQRY_STRING As String = "SELECT DISTINCT ZALDENIX_DATI_PROPRIETARI.COGNOME_RAGIONESOCIALE, ZALDENIX_DATI_PROPRIETARI.NOME, ZALDENIX_DATI_PROPRIETARI.CODICE_FISCALE FROM ZALDENIX_DATI_PROPRIETARI;"
             Dim cCONN As New OleDbConnection(My.Settings.BGA_PRJ_strConn)
             cCONN.Open()
@@ -1254,45 +1261,45 @@ Public Class Print_AvvioProcedimento
 
                             XGrOrizz.DrawString(ParticelleArray(ArrPlus), XFont, CeleBlack, 30, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
                             RigaTesto = RigaTesto + 10
+                        End If
 
-                            ' Gestione creazione nuova pagina
-                            If RigaTesto > pdfPage.Height.Point - 50 Then
-                                ' A new page starts once the next line would fall below 545 points
-                                ' (595 - 50). It repeats the title, the page number and the column
-                                ' headers, and data resumes at y 90. This check runs only after a
-                                ' parcel line.
-                                i = i + 1
-                                pdfPage = pdfDocument.AddPage()
-                                pdfPage.Size = PdfSharp.PageSize.A4
-                                pdfPage.Orientation = PdfSharp.PageOrientation.Landscape
+                        ' Gestione creazione nuova pagina
+                        If RigaTesto > pdfPage.Height.Point - 50 Then
+                            ' A new page starts once the next line would fall below 545 points
+                            ' (595 - 50). It repeats the title, the page number and the column
+                            ' headers, and data resumes at y 90. This check runs after each
+                            ' parcel line, and once for an owner without parcels.
+                            i = i + 1
+                            pdfPage = pdfDocument.AddPage()
+                            pdfPage.Size = PdfSharp.PageSize.A4
+                            pdfPage.Orientation = PdfSharp.PageOrientation.Landscape
 
-                                XGrOrizz = PdfSharp.Drawing.XGraphics.FromPdfPage(pdfPage)
+                            XGrOrizz = PdfSharp.Drawing.XGraphics.FromPdfPage(pdfPage)
 
-                                XGrOrizz.DrawString("" & UCase(Trim(My.Settings.ProjectNAME)) & "  -  Avvio del Procedimento - Lista Proprietari", XFont9b, PdfSharp.Drawing.XBrushes.Black, 30, 50, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("© " & Oggi.Year.ToString & " RalreNo - Page: " & i.ToString, XFontB, PdfSharp.Drawing.XBrushes.Black, 700, 50, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawLine(nero, 30, 60, pdfPage.Width.Point - 30, 60)
+                            XGrOrizz.DrawString("" & UCase(Trim(My.Settings.ProjectNAME)) & "  -  Avvio del Procedimento - Lista Proprietari", XFont9b, PdfSharp.Drawing.XBrushes.Black, 30, 50, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("© " & Oggi.Year.ToString & " RalreNo - Page: " & i.ToString, XFontB, PdfSharp.Drawing.XBrushes.Black, 700, 50, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawLine(nero, 30, 60, pdfPage.Width.Point - 30, 60)
 
-                                RigaTesto = 80
-                                XGrOrizz.DrawString("Sogg.", XFontB, PdfSharp.Drawing.XBrushes.Black, 30, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Cognome / Ragione Sociale", XFontB, PdfSharp.Drawing.XBrushes.Black, 50, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Nome", XFontB, PdfSharp.Drawing.XBrushes.Black, 150, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Data di nascita", XFontB, PdfSharp.Drawing.XBrushes.Black, 250, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Luogo", XFontB, PdfSharp.Drawing.XBrushes.Black, 300, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Comune", XFontB, PdfSharp.Drawing.XBrushes.Black, 330, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Sede", XFontB, PdfSharp.Drawing.XBrushes.Black, 380, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Cod.Fisc.", XFontB, PdfSharp.Drawing.XBrushes.Black, 410, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Comune di Residenza", XFontB, PdfSharp.Drawing.XBrushes.Black, 480, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Località", XFontB, PdfSharp.Drawing.XBrushes.Black, 550, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Prov.", XFontB, PdfSharp.Drawing.XBrushes.Black, 610, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Indirizzo", XFontB, PdfSharp.Drawing.XBrushes.Black, 630, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("Civico", XFontB, PdfSharp.Drawing.XBrushes.Black, 750, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
-                                XGrOrizz.DrawString("CAP", XFontB, PdfSharp.Drawing.XBrushes.Black, 780, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            RigaTesto = 80
+                            XGrOrizz.DrawString("Sogg.", XFontB, PdfSharp.Drawing.XBrushes.Black, 30, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Cognome / Ragione Sociale", XFontB, PdfSharp.Drawing.XBrushes.Black, 50, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Nome", XFontB, PdfSharp.Drawing.XBrushes.Black, 150, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Data di nascita", XFontB, PdfSharp.Drawing.XBrushes.Black, 250, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Luogo", XFontB, PdfSharp.Drawing.XBrushes.Black, 300, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Comune", XFontB, PdfSharp.Drawing.XBrushes.Black, 330, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Sede", XFontB, PdfSharp.Drawing.XBrushes.Black, 380, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Cod.Fisc.", XFontB, PdfSharp.Drawing.XBrushes.Black, 410, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Comune di Residenza", XFontB, PdfSharp.Drawing.XBrushes.Black, 480, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Località", XFontB, PdfSharp.Drawing.XBrushes.Black, 550, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Prov.", XFontB, PdfSharp.Drawing.XBrushes.Black, 610, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Indirizzo", XFontB, PdfSharp.Drawing.XBrushes.Black, 630, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("Civico", XFontB, PdfSharp.Drawing.XBrushes.Black, 750, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
+                            XGrOrizz.DrawString("CAP", XFontB, PdfSharp.Drawing.XBrushes.Black, 780, RigaTesto, PdfSharp.Drawing.XStringFormats.Default)
 
-                                RigaTesto = RigaTesto + 10
-
-                            End If
+                            RigaTesto = RigaTesto + 10
 
                         End If
+
                     Next
 
                     ' Trims the array to the compacted entries. When ArrPlus stays -1, the result
@@ -1364,6 +1371,7 @@ Public Class Print_AvvioProcedimento
                     cDA2.SelectCommand.Parameters.AddWithValue("?", cDS.Tables("TMP_TABLE").Rows(w)("LUOGO_DI_NASCITA").ToString)
                     Dim cCB2 As New OleDbCommandBuilder(cDA2)
                     cDA2.Fill(cDS2, "TMP_TABLE2")
+                    cCONN2.Close()
 
                     If cDS2.Tables("TMP_TABLE2").Rows.Count - 1 <> -1 Then
                         MsgBox("Attenzione verificare Luogo di Nascita per Comune: " & cDS2.Tables("TMP_TABLE2").Rows(0)("CODICECampo").ToString & " dato duplicato in anagrafica Comuni !", vbCritical, "Zaldenix Info")

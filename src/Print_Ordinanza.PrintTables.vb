@@ -8,7 +8,7 @@ Partial Public Class Print_Ordinanza
     'AGGIORNA TABELLE STAMPA
     Private Sub Aggiorna_Tabelle_Stampa()
         ' Rebuilds the print tables from the project tables in a fixed order. It empties the
-        ' particle and owner print tables, turns null sections into empty strings, copies
+        ' particle, owner and order print tables, turns null sections into empty strings, copies
         ' particles, then copies owners. It then builds the order rows from the two freshly filled
         ' print tables and zeroes the missing indemnity amounts. Every statement runs on its own
         ' connection with no transaction, so each step is committed as soon as it runs. An
@@ -36,6 +36,15 @@ Partial Public Class Print_Ordinanza
                             "FROM PRINT_DATI_PROPRIETARI;"
             ' Same for owners. The order insert reads both print tables, so stale owner rows would
             ' also change which owner id each parcel receives.
+            Conn_Access1 = New OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
+            Conn_Access1.Open()
+            Comando_insert1 = New OleDb.OleDbCommand(Stringa_sql, Conn_Access1)
+            Comando_insert1.ExecuteNonQuery()
+            Conn_Access1.Close()
+            'cancella contenuto tabella PRINT_DATI_ORDINANZA
+            Stringa_sql = "DELETE PRINT_DATI_ORDINANZA.* " & _
+                            "FROM PRINT_DATI_ORDINANZA;"
+            ' And for the order rows, so a rebuild replaces those of the one before it.
             Conn_Access1 = New OleDb.OleDbConnection(My.Settings.TORMEDOR_PRJ_strConn)
             Conn_Access1.Open()
             Comando_insert1 = New OleDb.OleDbCommand(Stringa_sql, Conn_Access1)

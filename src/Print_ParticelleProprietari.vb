@@ -898,9 +898,8 @@ Public Class Print_ParticelleProprietari
             '------------------------------------------------------------------- 
             QRY_STRING = "DELETE PRINT_DATI_PARTICELLE.* " & _
                          "FROM PRINT_DATI_PARTICELLE;"
-            ' Only the two staging tables are emptied here. PRINT_DATI_PARTICELLE_PROPRIETARI is
-            ' not cleared by this method, so the combined insert further down appends to whatever
-            ' rows it already holds. Delete All data is what empties it.
+            ' The two staging tables and the combined table are emptied here, so a rebuild
+            ' replaces the rows of the one before it.
             BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
             AGG_Command = New OleDb.OleDbCommand(QRY_STRING, BGA_Connection)
             BGA_Connection.Open()
@@ -909,6 +908,14 @@ Public Class Print_ParticelleProprietari
 
             QRY_STRING = "DELETE PRINT_DATI_PROPRIETARI.* " & _
                                       "FROM PRINT_DATI_PROPRIETARI;"
+            BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            AGG_Command = New OleDb.OleDbCommand(QRY_STRING, BGA_Connection)
+            BGA_Connection.Open()
+            AGG_Command.ExecuteNonQuery()
+            BGA_Connection.Close()
+
+            QRY_STRING = "DELETE PRINT_DATI_PARTICELLE_PROPRIETARI.* " & _
+                                      "FROM PRINT_DATI_PARTICELLE_PROPRIETARI;"
             BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
             AGG_Command = New OleDb.OleDbCommand(QRY_STRING, BGA_Connection)
             BGA_Connection.Open()
@@ -1352,6 +1359,7 @@ Public Class Print_ParticelleProprietari
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim BGA_Connection As OleDb.OleDbConnection = Nothing
         Try
             ' The list shows dates day first (dd/MM/yyyy), and they are read back day first.
             Dim date_value = Date.Parse(Me.ListBox1.Text, Globalization.CultureInfo.GetCultureInfo("it-IT"))
@@ -1368,7 +1376,7 @@ Public Class Print_ParticelleProprietari
             Qry_String = "DELETE PRINT_DATI_PARTICELLE_PROPRIETARI.DATA_CONVOCAZIONE " & _
                           "FROM PRINT_DATI_PARTICELLE_PROPRIETARI " & _
                           "WHERE (((PRINT_DATI_PARTICELLE_PROPRIETARI.DATA_CONVOCAZIONE)= #" & DataRecord & "#)); "
-            Dim BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
             Dim BGA_Command = New OleDb.OleDbCommand(Qry_String, BGA_Connection)
             BGA_Connection.Open()
             BGA_Command.ExecuteNonQuery()
@@ -1383,6 +1391,7 @@ Public Class Print_ParticelleProprietari
             Aggiorna_Dati_Griglia()
 
         Catch ex As Exception
+            If BGA_Connection IsNot Nothing Then BGA_Connection.Close()
             Me.Cursor = Cursors.Default
             Dim StackFrame As New System.Diagnostics.StackFrame
             Dim Error_MSG As String = ex.Message & vbCrLf & _
@@ -1394,27 +1403,38 @@ Public Class Print_ParticelleProprietari
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim Qry_String As String
-        ' As with the date button, this deletes every combined row whose technician equals the
-        ' selected entry, not only the field.
-        Qry_String = "DELETE PRINT_DATI_PARTICELLE_PROPRIETARI.TECNICO_CONVOCAZIONE " & _
-                      "FROM PRINT_DATI_PARTICELLE_PROPRIETARI " & _
-                      "WHERE (((PRINT_DATI_PARTICELLE_PROPRIETARI.TECNICO_CONVOCAZIONE)= ?)); "
-        Dim BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
-        Dim BGA_Command = New OleDb.OleDbCommand(Qry_String, BGA_Connection)
-        ' The parameter is matched to the '?' by position; OLE DB ignores the name. With nothing
-        ' selected, ListBox2.Text is "" and only rows whose technician is an empty string would
-        ' match.
-        BGA_Command.Parameters.AddWithValue("@TECNICO_CONVOCAZIONE", ListBox2.Text)
-        BGA_Connection.Open()
-        BGA_Command.ExecuteNonQuery()
-        BGA_Connection.Close()
-        ListBox2.Items.Remove(ListBox2.SelectedItem)
+        Dim BGA_Connection As OleDb.OleDbConnection = Nothing
+        Try
+            Dim Qry_String As String
+            ' As with the date button, this deletes every combined row whose technician equals the
+            ' selected entry, not only the field.
+            Qry_String = "DELETE PRINT_DATI_PARTICELLE_PROPRIETARI.TECNICO_CONVOCAZIONE " & _
+                          "FROM PRINT_DATI_PARTICELLE_PROPRIETARI " & _
+                          "WHERE (((PRINT_DATI_PARTICELLE_PROPRIETARI.TECNICO_CONVOCAZIONE)= ?)); "
+            BGA_Connection = New OleDb.OleDbConnection(My.Settings.BGA_PRJ_strConn)
+            Dim BGA_Command = New OleDb.OleDbCommand(Qry_String, BGA_Connection)
+            ' The parameter is matched to the '?' by position; OLE DB ignores the name. With nothing
+            ' selected, ListBox2.Text is "" and only rows whose technician is an empty string would
+            ' match.
+            BGA_Command.Parameters.AddWithValue("@TECNICO_CONVOCAZIONE", ListBox2.Text)
+            BGA_Connection.Open()
+            BGA_Command.ExecuteNonQuery()
+            BGA_Connection.Close()
+            ListBox2.Items.Remove(ListBox2.SelectedItem)
 
-        Dim SELECT_STR As String = "SELECT * FROM PRINT_DATI_PARTICELLE_PROPRIETARI "
-        Load_DataBASE(SELECT_STR)
-        Aggiorna_Dati_Griglia()
-
+            Dim SELECT_STR As String = "SELECT * FROM PRINT_DATI_PARTICELLE_PROPRIETARI "
+            Load_DataBASE(SELECT_STR)
+            Aggiorna_Dati_Griglia()
+        Catch ex As Exception
+            If BGA_Connection IsNot Nothing Then BGA_Connection.Close()
+            Me.Cursor = Cursors.Default
+            Dim StackFrame As New System.Diagnostics.StackFrame
+            Dim Error_MSG As String = ex.Message & vbCrLf & _
+                                             "(" & Me.Name & " - " & StackFrame.GetMethod().Name & ")"
+            MsgBox(Error_MSG, MsgBoxStyle.Critical, "RalreNo error information ...")
+            Clipboard.Clear()
+            Clipboard.SetText(Error_MSG)
+        End Try
     End Sub
 
     ''' <summary>

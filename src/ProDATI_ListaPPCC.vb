@@ -773,7 +773,7 @@ Public Class ProDATI_ListaPPCC
             '
             Dim myResult As DialogResult = MessageBox.Show("Do you want to delete all filtered data ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             '
-            Dim MySQLCmd As String = "SELECT * FROM ZALDENIX_LISTA_PROGETTO ORDER BY PROGRESSIVO_PROGETTO"
+            Dim MySQLCmd As String = TORMEDOR_dataadapter.SelectCommand.CommandText
             Load_DataBASE(MySQLCmd)
             '
             Cursor = Cursors.WaitCursor

@@ -1291,6 +1291,7 @@ Public Class ProDATI_Particelle
             Application.DoEvents()
             Dim RispostaMSG As DialogResult
             RispostaMSG = MessageBox.Show("Si vuole depurare il db dai dati superflui di particelle e proprietari ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+            If RispostaMSG <> Windows.Forms.DialogResult.Yes Then Exit Sub
             Me.Cursor = Cursors.WaitCursor
 
             If RispostaMSG = Windows.Forms.DialogResult.Yes Then
@@ -1377,9 +1378,7 @@ Public Class ProDATI_Particelle
 
             End If
 
-            ' Runs whichever answer was given, so after No the grid is still reloaded and the done
-            ' message still shown. Unsaved grid edits are not offered for saving before this
-            ' reload.
+            ' Unsaved grid edits are not offered for saving before this reload.
             Dim stringaSQL1 As String = "SELECT * FROM ZALDENIX_DATI_PARTICELLE "
             Load_DataBASE(stringaSQL1)
             Aggiorna_Dati_Griglia()
@@ -1509,7 +1508,7 @@ Public Class ProDATI_Particelle
                             "( IDENTIFICATIVO_IMMOBILE, CODICE_AMMINISTRATIVO, SEZIONE, FOGLIO, NUMERO, DENOMINATORE, SUBALTERNO, FLAG_PORZIONE, QUALITA, " & _
                             "CLASSE, SUP_ETTARI, SUP_ARE, SUP_CENTIARE, REDDITO_DOMINICALE_EURO, REDDITO_AGRARIO_EURO, ANNOTAZIONE ) " & _
                             " SELECT " & _
-                            "Int(Mid$([BD_TERRENI]![COMUNE],2,10))*100+([FOGLIO]*100)+Int([BD_TERRENI]![NUMERO]) AS Espr6, BD_TERRENI.COMUNE, BD_TERRENI.SEZIONECENSUARIA, BD_TERRENI.FOGLIO, BD_TERRENI.NUMERO,  " & _
+                            "Int(Mid$([BD_TERRENI]![COMUNE],2,10))*1000000000+([FOGLIO]*100000)+Int([BD_TERRENI]![NUMERO]) AS Espr6, BD_TERRENI.COMUNE, BD_TERRENI.SEZIONECENSUARIA, BD_TERRENI.FOGLIO, BD_TERRENI.NUMERO,  " & _
                             "BD_TERRENI.DENOMINATORE, BD_TERRENI.SUBALTERNO, Right([BD_TERRENI]![PORZIONE],1) AS Espr5, BD_TERRENI.QUALITA, BD_TERRENI.CLASSE, " & _
                             "Int([BD_TERRENI].[SUPERFICIE]/10000) AS Espr1,  " & _
                             "Int([BD_TERRENI].[SUPERFICIE]/100)-((Int([BD_TERRENI].[SUPERFICIE]/10000))*100) AS Espr2, " & _
@@ -1521,8 +1520,9 @@ Public Class ProDATI_Particelle
                 ' Runs on a connection to the chosen file, while the INSERT target is the project
                 ' database named in brackets. The values are paired with the INSERT columns by
                 ' position in the SELECT. IDENTIFICATIVO_IMMOBILE is the number after the first
-                ' character of COMUNE times 100, plus FOGLIO times 100, plus NUMERO: COMUNE X100,
-                ' FOGLIO 5 and NUMERO 42 give 10000 + 500 + 42 = 10542. SUPERFICIE is split into
+                ' character of COMUNE times 1000000000, plus FOGLIO times 100000, plus NUMERO (up to
+                ' 99905), as the owners' import builds it: COMUNE X100, FOGLIO 5 and NUMERO 42 give
+                ' 100000500042. SUPERFICIE is split into
                 ' parts of base 100: 12345 gives SUP_ETTARI 1, SUP_ARE 23 and SUP_CENTIARE 45.
                 ' FLAG_PORZIONE takes the last character of PORZIONE. ANNOTAZIONE is
                 ' DESCRIZIONE_ATTO, " - (", DATA_ATTO and ")" cut to 195 characters. In Access,

@@ -95,6 +95,9 @@ Public Class PrintAvvioTests
         Assert.Equal("MILANO", t.Rows(1)("PROP_COMUNE_DI_NASCITA"))
         Assert.Equal("VIA ROMA", t.Rows(1)("PROP_INDIRIZZO_DI_RESIDENZA"))
         Assert.Equal(2, f.BindingSource1.Count)
+        ' A second build replaces the rows of the first.
+        f.Button1.PerformClick()
+        Assert.Equal(2, Progetto.Leggi("SELECT * FROM PRINT_DATI_AVVIO_PROCEDIMENTO").Rows.Count)
         Chiudi(f)
     End Sub
 
@@ -121,6 +124,14 @@ Public Class PrintAvvioTests
         Assert.True(File.Exists(Pdf))
         Assert.StartsWith("%PDF", File.ReadAllText(Pdf))
         Assert.Equal(Cursors.Default, f.Cursor)
+        ' Owners without parcels fill the page too: 30 of them need a second one.
+        For n = 1 To 30
+            Progetto.Esegui("INSERT INTO PRINT_DATI_AVVIO_PROCEDIMENTO (PROP_COGNOME_RAGIONESOCIALE, PROP_PARTICELLE) VALUES (?, '')", "VERDI " & n)
+        Next
+        f.ViewAllToolStripMenuItem.PerformClick()
+        Dialoghi.Avvia(DialogResult.OK)
+        f.Button2.PerformClick()
+        Assert.True(Text.RegularExpressions.Regex.Matches(File.ReadAllText(Pdf), "/Type\s*/Page\b(?!s)").Count > 1)
         Chiudi(f)
     End Sub
 
@@ -186,6 +197,8 @@ Public Class PrintAvvioTests
         Assert.Equal(4, f.BindingSource1.Count)
         Assert.Equal({"03/04/2025", "04/03/2025"}, f.ListBox1.Items.Cast(Of String))
         Assert.Equal({"Bianchi", "Verdi"}, f.ListBox2.Items.Cast(Of String))
+        f.Button1.PerformClick()
+        Assert.Equal(4, Progetto.Leggi("SELECT * FROM PRINT_DATI_PARTICELLE_PROPRIETARI").Rows.Count)
         Chiudi(f)
     End Sub
 
@@ -211,6 +224,12 @@ Public Class PrintAvvioTests
         f.Button3.PerformClick()
         Assert.Equal({"Verdi"}, Valori("SELECT TECNICO_CONVOCAZIONE FROM PRINT_DATI_PARTICELLE_PROPRIETARI"))
         Assert.Equal({"Verdi"}, f.ListBox2.Items.Cast(Of String))
+        ' A delete the database refuses gives the error box.
+        Progetto.Esegui("ALTER TABLE PRINT_DATI_PARTICELLE_PROPRIETARI RENAME TO PRINT_VIA")
+        Dialoghi.Avvia(DialogResult.OK)
+        f.Button3.PerformClick()
+        Progetto.Esegui("ALTER TABLE PRINT_VIA RENAME TO PRINT_DATI_PARTICELLE_PROPRIETARI")
+        Assert.Contains(Dialoghi.Testi, Function(t) t.Contains("Button3_Click"))
         Chiudi(f)
     End Sub
 

@@ -39,6 +39,9 @@ Public Class PrintOrdinanzaTests
         ' Inser. dati di convoc.: each row gets its parcel's convocation
         Finestra.Button4.PerformClick()
         Assert.Equal("Verdi", Progetto.Leggi("SELECT * FROM PRINT_DATI_ORDINANZA").Rows(1)("TECNICO_CONVOCAZIONE"))
+        ' A second build replaces the rows of the first.
+        Finestra.Button1.PerformClick()
+        Assert.Equal(2, Progetto.Leggi("SELECT * FROM PRINT_DATI_ORDINANZA").Rows.Count)
 
         Dialoghi.Avvia(DialogResult.Yes)
         Finestra.DeleteAllDataToolStripMenuItem.PerformClick()

@@ -359,7 +359,7 @@ Public Class ProDATIEditorsTests
         Dim f = Apri("ProDATI_Proprietari")
         Dialoghi.Avvia(DialogResult.OK, Agri)
         Clic(f, "ImportFromAGRIDbToolStripMenuItem")
-        Assert.Equal({"112701 ROSSI MARIO 21031965 ROMA 1 2 01/02/2000 0", "12812 BIANCHI ANNA 00000000 BARI 1 1 03/04/2001 0"},
+        Assert.Equal({"123000599901 ROSSI MARIO 21031965 ROMA 1 2 01/02/2000 0", "123000500012 BIANCHI ANNA 00000000 BARI 1 1 03/04/2001 0"},
                      Progetto.Leggi("SELECT IDENTIFICATIVO_IMMOBILE, COGNOME_RAGIONESOCIALE, NOME, DATA_DI_NASCITA, LUOGO_DI_NASCITA, QUOTA_NUMERATORE, QUOTA_DENOMINATORE, NOTE_GENERICHE_CON, COD_RA FROM ZALDENIX_DATI_PROPRIETARI ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
         Assert.Equal(2, Griglia(f).Splits(0).Rows.Count)
     End Sub

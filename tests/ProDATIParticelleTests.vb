@@ -184,6 +184,14 @@ Public Class ProDATIParticelleTests
         Dialoghi.Avvia(DialogResult.Yes)
         f.DeleteFilteredDataToolStripMenuItem.PerformClick()
         Assert.Equal({"2", "5"}, Valori("SELECT PROGRESSIVO_PROGETTO FROM ZALDENIX_LISTA_PROGETTO ORDER BY PROGRESSIVO_PROGETTO"))
+        ' Rows found by an F3 search are the filtered ones too.
+        f.C1TrueDBGrid1.Columns("CODICE_AMMINISTRATIVO").FilterText = ""
+        f.C1TrueDBGrid1.Col = f.C1TrueDBGrid1.Columns.IndexOf(f.C1TrueDBGrid1.Columns("CODICE_AMMINISTRATIVO"))
+        Dialoghi.Avvia(DialogResult.No, "C003")
+        Tasto(f.C1TrueDBGrid1, Keys.F3)
+        Dialoghi.Avvia(DialogResult.Yes)
+        f.DeleteFilteredDataToolStripMenuItem.PerformClick()
+        Assert.Equal({"2"}, Valori("SELECT PROGRESSIVO_PROGETTO FROM ZALDENIX_LISTA_PROGETTO"))
         Chiudi(f)
     End Sub
 
@@ -381,6 +389,13 @@ Public Class ProDATIParticelleTests
         Dim Db = Path.Combine(Cartella, RalreNo.My.Settings.ProjectNAME_ACCDB)
         Dim Prima = New FileInfo(Db).Length
         Dim f = Particelle()
+        ' No purges nothing, keeps the grid's edit and reports nothing done.
+        f.C1TrueDBGrid1.Columns("QUALITA").Value = "SEMIN"
+        Dialoghi.Avvia(DialogResult.No)
+        f.DepurazioneDbToolStripMenuItem.PerformClick()
+        Assert.DoesNotContain("Aggiornamento dati eseguito ...", Dialoghi.Testi)
+        Assert.Equal("SEMIN", f.C1TrueDBGrid1.Columns("QUALITA").Value)
+        Assert.Equal(3, Valori("SELECT IDENTIFICATIVO_IMMOBILE FROM ZALDENIX_DATI_PARTICELLE").Count)
         Dialoghi.Avvia(DialogResult.Yes)
         f.DepurazioneDbToolStripMenuItem.PerformClick()
         Assert.Equal({"100"}, Valori("SELECT IDENTIFICATIVO_IMMOBILE FROM ZALDENIX_DATI_PARTICELLE"))
@@ -425,15 +440,18 @@ Public Class ProDATIParticelleTests
         Dim Agri = Database(Path.Combine(Cartella, "agri.mdb"),
             "CREATE TABLE BD_TERRENI (COMUNE TEXT, SEZIONECENSUARIA TEXT, FOGLIO INTEGER, NUMERO TEXT, DENOMINATORE TEXT, SUBALTERNO TEXT, PORZIONE TEXT, QUALITA TEXT, CLASSE TEXT, SUPERFICIE INTEGER, REDDITO_DOMINICALE REAL, REDDITO_AGRARIO REAL, DESCRIZIONE_ATTO TEXT, DATA_ATTO TEXT)",
             "INSERT INTO BD_TERRENI VALUES ('X100', '', 5, '42', '', '', 'AA', 'SEMIN', '2', 12345, 1.5, 0.5, 'ISTRUMENTO', '01/02/2003')",
-            "INSERT INTO BD_TERRENI VALUES ('X100', '', 5, 'B', '', '', 'A', 'PRATO', '1', 300, 0.2, 0.1, 'VOLTURA', NULL)")
+            "INSERT INTO BD_TERRENI VALUES ('X100', '', 5, 'B', '', '', 'A', 'PRATO', '1', 300, 0.2, 0.1, 'VOLTURA', NULL)",
+            "INSERT INTO BD_TERRENI VALUES ('X100', '', 4, '142', '', '', 'A', 'PRATO', '1', 300, 0.2, 0.1, 'VOLTURA', NULL)")
         Dim f = Particelle()
         Dialoghi.Avvia(DialogResult.OK, Agri)
         f.ImportFromAGRIDbToolStripMenuItem.PerformClick()
-        Dim t = Progetto.Leggi("SELECT IDENTIFICATIVO_IMMOBILE, CODICE_AMMINISTRATIVO, FOGLIO, NUMERO, FLAG_PORZIONE, SUP_ETTARI, SUP_ARE, SUP_CENTIARE, ANNOTAZIONE FROM ZALDENIX_DATI_PARTICELLE ORDER BY NUMERO")
-        Assert.Equal({"10542", "X100", "5", "42", "A", "1", "23", "45", "ISTRUMENTO - (01/02/2003)"}, t.Rows(0).ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
-        Assert.Equal({"110402", "B"}, {t.Rows(1)(0), t.Rows(1)(3)}.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
+        Dim t = Progetto.Leggi("SELECT IDENTIFICATIVO_IMMOBILE, CODICE_AMMINISTRATIVO, FOGLIO, NUMERO, FLAG_PORZIONE, SUP_ETTARI, SUP_ARE, SUP_CENTIARE, ANNOTAZIONE FROM ZALDENIX_DATI_PARTICELLE WHERE FOGLIO = '5' ORDER BY NUMERO")
+        Assert.Equal({"100000500042", "X100", "5", "42", "A", "1", "23", "45", "ISTRUMENTO - (01/02/2003)"}, t.Rows(0).ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
+        Assert.Equal({"100000599902", "B"}, {t.Rows(1)(0), t.Rows(1)(3)}.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
         Assert.True(IsDBNull(t.Rows(1)("ANNOTAZIONE")))
-        Assert.Equal(2, f.C1TrueDBGrid1.Splits(0).Rows.Count)
+        ' Sheet 4 number 142 is another parcel than sheet 5 number 42.
+        Assert.Equal({"100000400142"}, Valori("SELECT IDENTIFICATIVO_IMMOBILE FROM ZALDENIX_DATI_PARTICELLE WHERE FOGLIO = '4'"))
+        Assert.Equal(3, f.C1TrueDBGrid1.Splits(0).Rows.Count)
         Chiudi(f)
     End Sub
 
