@@ -134,7 +134,7 @@ Public Class BasiCOD_CategorieColtivatori
     ''' Asks before writing pending changes. If the user answers No, the changes stay pending in the
     ''' dataset.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         '------------------------------------------------------------------------------------------------
         '--          Aggiornamento del Database
         '------------------------------------------------------------------------------------------------
@@ -149,6 +149,7 @@ Public Class BasiCOD_CategorieColtivatori
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default                                               'Cursore Default
             Dim st As New System.Diagnostics.StackFrame
@@ -158,7 +159,7 @@ Public Class BasiCOD_CategorieColtivatori
             Clipboard.Clear()
             Clipboard.SetText(msg)
         End Try
-    End Sub
+    End Function
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver
     End Sub
 
@@ -470,7 +471,7 @@ Public Class BasiCOD_CategorieColtivatori
         Try
             Dim SQL_interrogazione_database, ricerca_in_campo_corrente, ricercaa_in_tutta_tabella, Campo_in_Cerca As String
             If e.Alt = False And e.KeyCode = Keys.F3 Then                           'Ricerca in campo corrente
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 ' The current cell value is offered as the default search text.
                 ricerca_in_campo_corrente = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString()
                 Campo_in_Cerca = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
@@ -502,7 +503,7 @@ Public Class BasiCOD_CategorieColtivatori
             End If
 
             If e.Alt = False And e.KeyCode = Keys.F4 Then                           'Ricerca in tutti i capi della tabella
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 ricerca_in_campo_corrente = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString()
                 Campo_in_Cerca = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 Dim curr_col = C1TrueDBGrid1.Col

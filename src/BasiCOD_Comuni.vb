@@ -167,7 +167,7 @@ Public Class BasiCOD_Comuni
         '---------------------------------------------------------------------------------------
     End Sub
     '---------------------------------------------------------------------------------------
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         '---------------------------------------------------------------------------------------
         Try
             '---------------------------------------------------------------------------------------
@@ -184,6 +184,7 @@ Public Class BasiCOD_Comuni
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
             '---------------------------------------------------------------------------------------
         Catch ex As System.Exception
             '---------------------------------------------------------------------------------------
@@ -198,7 +199,7 @@ Public Class BasiCOD_Comuni
             '---------------------------------------------------------------------------------------
         End Try
         '---------------------------------------------------------------------------------------
-    End Sub
+    End Function
 
     '---------------------------------------------------------------------------------------
     Private Sub BasiCOD_Comuni_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
@@ -741,7 +742,7 @@ Public Class BasiCOD_Comuni
             '---------------------------------------------------------------------------------------
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 '---------------------------------------------------------------------------------------
-                Call Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Curr_cell = C1TrueDBGrid1.Columns(C1TrueDBGrid1.col).Value.ToString
                 Data_Field = C1TrueDBGrid1.Columns(C1TrueDBGrid1.col).DataField.ToString
@@ -781,7 +782,7 @@ Public Class BasiCOD_Comuni
             '---------------------------------------------------------------------------------------
             If e.Alt = False And e.KeyCode = Keys.F4 Then
                 '---------------------------------------------------------------------------------------
-                Call Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Curr_cell = C1TrueDBGrid1.Columns(C1TrueDBGrid1.col).Value.ToString
                 Data_Field = C1TrueDBGrid1.Columns(C1TrueDBGrid1.col).DataField.ToString

@@ -110,7 +110,7 @@ Public Class BasiCOD_Diritti
         End Try
     End Sub
     'Verifica se la database è stata modificata e se è il caso salva
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             System.Windows.Forms.Application.DoEvents()
             Me.BindingSource1.EndEdit()
@@ -126,6 +126,7 @@ Public Class BasiCOD_Diritti
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim st As New StackFrame
@@ -134,10 +135,10 @@ Public Class BasiCOD_Diritti
             MsgBox(Msg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(Msg)
-            Exit Sub
+            Exit Function
         Finally
         End Try
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver
     End Sub
@@ -455,7 +456,7 @@ Public Class BasiCOD_Diritti
             If Not e.Alt And e.KeyCode = Keys.F3 Then
                 ' Pending edits are offered for saving here because Load_DataBASE replaces the
                 ' dataset; answering No drops them.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim TORMEDOR_record As String = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).Value.ToString
                 Dim TORMEDOR_fields As String = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).DataField.ToString
                 Dim TORMEDOR_fields_N As Integer = Me.C1TrueDBGrid1.Col
@@ -490,7 +491,7 @@ Public Class BasiCOD_Diritti
             End If
             'Campo di ricerca per qualsiasi colonna
             If Not e.Alt And e.KeyCode = Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim TORMEDOR_record As String = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).Value.ToString
                 Dim TORMEDOR_fields As String = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).DataField.ToString
                 Dim TORMEDOR_fields_N As Integer = Me.C1TrueDBGrid1.Col

@@ -134,7 +134,7 @@ Public Class BasiCOD_NoteTerreni
     '------------------------------------------------------------
     ' Verifica salvataggio modifiche permanenti al Database
     '------------------------------------------------------------
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Dim NewRowDlgResult As DialogResult
         Try
             Application.DoEvents()
@@ -151,6 +151,7 @@ Public Class BasiCOD_NoteTerreni
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand
                 End If
             End If
+            Return True
 
         Catch ex As System.Exception
             Me.Cursor = Cursors.Default
@@ -161,7 +162,7 @@ Public Class BasiCOD_NoteTerreni
             Clipboard.Clear()
             Clipboard.SetText(ErrDescription)
         End Try
-    End Sub
+    End Function
 
     ' Dichiaro l'evento DragOver: al suo interno non farò niente, ossia non avvengono i disegni della Grid quando viene fatto il Drag
     Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
@@ -519,7 +520,7 @@ Public Class BasiCOD_NoteTerreni
             ' Abbreviazione tasto Function 3 : search for single column
             If e.Alt = False And e.KeyCode = 114 Then
                 ' Verifico se il database è stato aggiornato
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 ' Cell value to search for (cast to string)
                 strFIELD_VALUE = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).Value.ToString
                 strFIELD_NAME = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).DataField.ToString
@@ -561,7 +562,7 @@ Public Class BasiCOD_NoteTerreni
             ' Abbreviazione tasto Function 4 : search for all columns
             If e.Alt = False And e.KeyCode = 115 Then
                 ' Verifico se il database è stato aggiornato
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 ' Cell value to search for (cast to string)
                 strFIELD_VALUE = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).Value.ToString
                 strFIELD_NAME = Me.C1TrueDBGrid1.Columns(Me.C1TrueDBGrid1.Col).DataField.ToString

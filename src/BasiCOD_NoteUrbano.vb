@@ -116,7 +116,7 @@ Public Class BasiCOD_NoteUrbano
     ''' Called before every reload and on close, because Load_DataBASE replaces the dataset.
     ''' Answering No keeps the changes only until the next reload.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Dim Risposta As DialogResult
         Try
             Application.DoEvents()
@@ -130,6 +130,7 @@ Public Class BasiCOD_NoteUrbano
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim sf As StackFrame = New StackFrame()
@@ -140,7 +141,7 @@ Public Class BasiCOD_NoteUrbano
             Clipboard.Clear()
             Clipboard.SetText(riferimento) ' It will copy to clipboard when event Fired
         End Try
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) _
                                          Handles MyBase.DragOver
@@ -473,7 +474,7 @@ Public Class BasiCOD_NoteUrbano
         Try
             Dim QRY_STRING As String
             If e.Alt = False And e.KeyCode = Keys.F3 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 OriginalValue = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value
                 Ricerca = OriginalValue.ToString
                 NomeColonna = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
@@ -506,7 +507,7 @@ Public Class BasiCOD_NoteUrbano
                 Me.Cursor = Cursors.Default
             End If
             If e.Alt = False And e.KeyCode = Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 OriginalValue = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value
                 Ricerca = OriginalValue.ToString
                 NomeColonna = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

@@ -155,7 +155,7 @@ Public Class BasiCOD_Provincia
     ''' Asks before writing pending changes. On No, the changes stay only in the current DataSet and
     ''' are lost once Load_DataBASE replaces it or the form closes.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
 
         Dim R1 As DialogResult
 
@@ -173,6 +173,7 @@ Public Class BasiCOD_Provincia
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand
                 End If
             End If
+            Return True
 
         Catch ex As Exception
             Dim st As New StackFrame
@@ -187,7 +188,7 @@ Public Class BasiCOD_Provincia
 
         End Try
 
-    End Sub
+    End Function
 
 #End Region
 
@@ -570,7 +571,7 @@ Public Class BasiCOD_Provincia
 
                 ' Pending edits are offered for saving first, because Load_DataBASE replaces the
                 ' DataSet and any change not yet written is then lost.
-                Call Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 ' The current cell value is offered as the default search text.
                 SearchString = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
@@ -615,7 +616,7 @@ Public Class BasiCOD_Provincia
             ' *****************
             If e.Alt = False And e.KeyCode = Keys.F4 Then
 
-                Call Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 SearchString = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 ColName = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

@@ -123,7 +123,7 @@ Public Class BasiCOD_Qualita
 
     End Sub
     'Verifica_Modifiche_DataBASE -------------------------------------------------------------------------------
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
 
 
         Try
@@ -141,6 +141,7 @@ Public Class BasiCOD_Qualita
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim st As New StackFrame
@@ -150,7 +151,7 @@ Public Class BasiCOD_Qualita
             Clipboard.SetText(BGA_STR_message)
         End Try
 
-    End Sub
+    End Function
 
     'Evento di puntamento Drag and Drop -----------------------------------------------------------------------------------------------
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver
@@ -437,7 +438,7 @@ Public Class BasiCOD_Qualita
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 ' A new load replaces the DataSet. Pending edits are offered for saving first;
                 ' answering No drops them.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 BGA_DataBaseText = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 BGA_contatorefunzioni = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 BGA_SearchText = InputBox("Enter text to search for in the current field." & vbCr & vbLf & _
@@ -468,7 +469,7 @@ Public Class BasiCOD_Qualita
 
             End If
             If e.Alt = False And e.KeyCode = Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 BGA_DataBaseText = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 BGA_contatorefunzioni = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 BGA_SearchText = InputBox("Enter text to search for all in the fields of table current ." & vbCr & vbLf & _

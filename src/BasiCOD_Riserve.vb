@@ -101,7 +101,7 @@ Public Class BasiCOD_Riserve
         End Try
     End Sub
 
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
             ' Commits the open edit so GetChanges below also sees the row being edited.
@@ -118,6 +118,7 @@ Public Class BasiCOD_Riserve
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim st As New StackFrame
@@ -126,7 +127,7 @@ Public Class BasiCOD_Riserve
             MsgBox(msg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear() : Clipboard.SetText(msg)
         End Try
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, _
                                        ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
@@ -455,7 +456,7 @@ Public Class BasiCOD_Riserve
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 ' Load_DataBASE below replaces the DataSet, so pending edits are offered for
                 ' saving first.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim DataField_Value As String, DataField_Name As String, DataField_Num As Int32
                 Dim DataField_newValue As String
                 Dim qry_string As String
@@ -499,7 +500,7 @@ Public Class BasiCOD_Riserve
             ' with OR, and orders by the current field.
             If e.Alt = False And e.KeyCode = Keys.F4 Then
                 ' Same as F3: pending edits are offered for saving before the DataSet is replaced.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim DataField_Value As String, DataField_Name As String, DataField_Num As Int32
                 Dim DataField_newValue As String
                 Dim qry_string As String

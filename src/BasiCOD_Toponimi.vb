@@ -114,7 +114,7 @@ Public Class BasiCOD_Toponimi
         End Try
     End Sub
 
-    Sub Verifica_Modifiche_DataBASE()
+    Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
             BindingSource1.EndEdit()
@@ -127,6 +127,7 @@ Public Class BasiCOD_Toponimi
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Dim ErrorText As String
             Me.Cursor = Cursors.Default
@@ -137,7 +138,7 @@ Public Class BasiCOD_Toponimi
             Clipboard.Clear()
             Clipboard.SetText(ErrorText)
         End Try
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
 
@@ -465,7 +466,7 @@ Public Class BasiCOD_Toponimi
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 ' Pending edits are offered for saving first, because Load_DataBASE replaces the
                 ' dataset and drops unsaved changes.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 ' The current cell's value is the default text in the search box.
                 Dim FiltroSelezionato As String = CType(C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value, Object).ToString()
                 Dim NomeCampo As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
@@ -495,7 +496,7 @@ Public Class BasiCOD_Toponimi
             End If
 
             If e.Alt = False And e.KeyCode = Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim FiltroSelezionato As String = CType(C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value, Object).ToString()
                 Dim NomeCampo As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 Dim ColonnaCorrente As Integer = C1TrueDBGrid1.Col

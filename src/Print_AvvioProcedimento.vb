@@ -134,7 +134,7 @@ Public Class Print_AvvioProcedimento
     ''' Same save as Update_DataBASE, but asks first. Answering No keeps the changes in the dataset
     ''' until the next reload discards them.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
             BindingSource1.EndEdit()
@@ -145,6 +145,7 @@ Public Class Print_AvvioProcedimento
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Dim st As New StackTrace(New StackFrame(True))
@@ -154,9 +155,9 @@ Public Class Print_AvvioProcedimento
             MsgBox(DMsg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(DMsg)
-            Exit Sub
+            Exit Function
         End Try
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
 
@@ -1022,7 +1023,7 @@ Public Class Print_AvvioProcedimento
         Try
 
             If e.Alt = False And e.KeyCode = Keys.F3 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Dim Valore_Ricerca As String
                 Dim RicercaCampo As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
@@ -1051,7 +1052,7 @@ Public Class Print_AvvioProcedimento
             End If
 
             If e.Alt = False And e.KeyCode = Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Dim Valore_Ricerca As String
                 Dim RicercaCampo As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString

@@ -122,7 +122,7 @@ Partial Public Class Print_Ordinanza
     ''' Asks to save only when the dataset has pending changes. Answering No leaves them in the
     ''' dataset, where the next reload discards them.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             'Esegue verifica sul database e lo aggiorna
             Application.DoEvents()
@@ -137,6 +137,7 @@ Partial Public Class Print_Ordinanza
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim EX_str As String = ex.Message & vbNewLine & "(" & Me.Name & " - " & (New StackFrame).GetMethod.Name & ")"
@@ -144,7 +145,7 @@ Partial Public Class Print_Ordinanza
             Clipboard.Clear()
             Clipboard.SetText(EX_str)
         End Try
-    End Sub 'Verifica_Modifiche_DataBASE
+    End Function 'Verifica_Modifiche_DataBASE
 
 #Region "--- Drag & Drop ---"
 
@@ -457,7 +458,7 @@ Partial Public Class Print_Ordinanza
                 ' This runs before the prompt because Load_DataBASE replaces BGA_dataset with a
                 ' new one. Edits declined here are lost once the reload runs, while a cancelled
                 ' prompt leaves them in place.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim CELL_Value As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim FIELD_Name As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 Dim BGA_tmp_sort As Integer = C1TrueDBGrid1.Col
@@ -495,7 +496,7 @@ Partial Public Class Print_Ordinanza
 
             'esegue ricerca parziale e la applica all'intero database
             If e.Alt = False And e.KeyCode = Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim CELL_Value As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim FIELD_Name As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 Dim BGA_tmp_sort As Integer = C1TrueDBGrid1.Col

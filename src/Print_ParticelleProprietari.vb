@@ -142,7 +142,7 @@ Public Class Print_ParticelleProprietari
     ''' leaves the edits in the dataset, so they are still pending for the next save or prompt. The
     ''' search keys rely on this before they replace the dataset.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
 
@@ -155,6 +155,7 @@ Public Class Print_ParticelleProprietari
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim StackFrame As New System.Diagnostics.StackFrame
@@ -164,7 +165,7 @@ Public Class Print_ParticelleProprietari
             Clipboard.Clear()
             Clipboard.SetText(Error_MSG)
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Fills the date list with distinct non-null convocation dates, oldest first, shown day first.
@@ -1447,7 +1448,7 @@ Public Class Print_ParticelleProprietari
             If e.Alt = False And e.KeyCode = Windows.Forms.Keys.F3 Then
 
                 ' SALVA DATI SE MODIFICATO 
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Dim ricerca, dovecerca, ordine As String
                 Dim dovecerca_campo As String
@@ -1506,7 +1507,7 @@ Public Class Print_ParticelleProprietari
             If e.Alt = False And e.KeyCode = Windows.Forms.Keys.F4 Then
 
                 ' SALVA DATI SE MODIFICATO 
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Dim ricerca, dovecerca, ordine As String
                 Dim dovecerca_campo As String

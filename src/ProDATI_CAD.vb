@@ -95,7 +95,7 @@ Public Class ProDATI_CAD
         End Try
     End Sub
     '************************************
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         ' Saves pending edits only after the user confirms.
         Try
             Application.DoEvents()
@@ -117,6 +117,7 @@ Public Class ProDATI_CAD
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
             '************************************
         Catch ex As Exception
             Me.Cursor = Cursors.Default
@@ -127,7 +128,7 @@ Public Class ProDATI_CAD
             MsgBox(errore, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear() : Clipboard.SetText(errore)
         End Try
-    End Sub
+    End Function
     '************************************
     Private Sub ProDATI_CAD_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Try
@@ -392,7 +393,7 @@ Public Class ProDATI_CAD
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 '************************************
                 'VERIFICA SE ESISTONO MODIFICHE AD UN EVENTUALE DATA BASE
-                Call Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 ' The current cell's value is the default answer in the prompt, and the current
                 ' column's DataField is the searched field.
                 par = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
@@ -430,7 +431,7 @@ Public Class ProDATI_CAD
             If e.Alt = False And e.KeyCode = Keys.F4 Then
                 '************************************
                 'VERIFICA SE ESISTONO MODIFICHE AD UN EVENTUALE DATA BASE
-                Call Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 par = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 chiave = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 Dim col As Integer = C1TrueDBGrid1.Col

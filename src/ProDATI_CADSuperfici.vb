@@ -94,7 +94,7 @@ Public Class ProDATI_CADSuperfici
             Clipboard.SetText(oMsg)
         End Try
     End Sub
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
 
@@ -113,6 +113,7 @@ Public Class ProDATI_CADSuperfici
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Dim f As New StackFrame
@@ -121,7 +122,7 @@ Public Class ProDATI_CADSuperfici
             Clipboard.Clear()
             Clipboard.SetText(oMsg)
         End Try
-    End Sub
+    End Function
     Private Sub ProDATI_CAD_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             ' The save prompt runs before the layout is written, while the grid is still bound.
@@ -269,7 +270,7 @@ Public Class ProDATI_CADSuperfici
             ' F3 searches the current column only. Unsaved edits are offered for saving first,
             ' because Load_DataBASE replaces the dataset.
             If e.Alt = False And e.KeyCode = Windows.Forms.Keys.F3 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 CurrentValue = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString()
                 CurrentField = CType(C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString(), String)
                 CurrentIndex = C1TrueDBGrid1.Col
@@ -303,7 +304,7 @@ Public Class ProDATI_CADSuperfici
 
             End If
             If e.Alt = False And e.KeyCode = Windows.Forms.Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 CurrentValue = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString()
                 CurrentField = CType(C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString(), String)
                 CurrentIndex = C1TrueDBGrid1.Col

@@ -132,7 +132,7 @@ Public Class ProDATI_Deduzioni
     ''' changes in the DataSet, where the next reload or closing discards them. Yes is the default
     ''' button.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Dim MSGB_Result As DialogResult
             Application.DoEvents()
@@ -145,6 +145,7 @@ Public Class ProDATI_Deduzioni
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand
                 End If
             End If
+            Return True
 
         Catch ex As Exception
 
@@ -157,7 +158,7 @@ Public Class ProDATI_Deduzioni
             Clipboard.Clear()
             Clipboard.SetText(strMessage)
         End Try
-    End Sub
+    End Function
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
 
     End Sub
@@ -522,7 +523,7 @@ Public Class ProDATI_Deduzioni
                 If e.KeyCode = 114 Then
                     ' Any pending edits are offered for saving first, because Load_DataBASE
                     ' replaces the DataSet and anything unsaved in it would be lost.
-                    Verifica_Modifiche_DataBASE()
+                    If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                     Campo_a_Cercare = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                     Campo_a_Ordinare = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                     NumColonne = C1TrueDBGrid1.Col
@@ -555,7 +556,7 @@ Public Class ProDATI_Deduzioni
 
                 End If
                 If e.KeyCode = 115 Then
-                    Verifica_Modifiche_DataBASE()
+                    If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                     Campo_a_Cercare = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                     Campo_a_Ordinare = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                     NumColonne = C1TrueDBGrid1.Col

@@ -133,7 +133,7 @@ Partial Public Class ProDATI_Indennita
     ''' <summary>
     ''' Asks whether to save the pending edits to the project list and saves them only on Yes.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
             ' Commits the edit in progress on the current row first, otherwise that row would not
@@ -154,6 +154,7 @@ Partial Public Class ProDATI_Indennita
 
                 End If
             End If
+            Return True
 
 
             '------------------------------------- 
@@ -166,7 +167,7 @@ Partial Public Class ProDATI_Indennita
             Clipboard.Clear()
             Clipboard.SetText(MsgTextError)
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Asks whether to save the pending edits to the parcel data and saves them only on Yes.
@@ -572,7 +573,7 @@ Partial Public Class ProDATI_Indennita
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 ' Offers to save pending edits to the project list before the new query runs, so
                 ' the choice is made while the edited rows are still in place.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim x As String
                 Dim p As String
                 Dim selector As String
@@ -626,7 +627,7 @@ Partial Public Class ProDATI_Indennita
                 Cursor = Cursors.Default
             End If
             If e.Alt = False And e.KeyCode = Keys.F4 Then
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim x As String
                 Dim p As String
                 Dim selector As String

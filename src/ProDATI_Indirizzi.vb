@@ -168,7 +168,7 @@ Public Class ProDATI_Indirizzi
 
     End Sub
 
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
 
         Try
 
@@ -183,6 +183,7 @@ Public Class ProDATI_Indirizzi
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand
                 End If
             End If
+            Return True
 
         Catch ex As Exception
 
@@ -196,7 +197,7 @@ Public Class ProDATI_Indirizzi
 
         End Try
 
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
 
@@ -615,7 +616,7 @@ Public Class ProDATI_Indirizzi
 
                 ' Load_DataBASE replaces the whole DataSet, so pending edits must be offered for
                 ' saving before the search reloads the table.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 ' SERVE PER VERIFICARE IL CONTENUTO DI UNA SPECIFICA CELLA nella datatable
                 Dim ColonnaConTESTO As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
@@ -645,7 +646,7 @@ Public Class ProDATI_Indirizzi
 
             ElseIf e.Alt = False And e.KeyCode = Keys.F4 Then
 
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Dim ColonnaConTESTO As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim ColonnaConDATAFIELD As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

@@ -134,9 +134,9 @@ Public Class ProDATI_ListaPPCC
     End Sub
     '
     '########################################################################################################
-    ' ROUTINE: SUB Verifica di modifiche prima dell'aggiornamento dati db
+    ' ROUTINE: FUNCTION Verifica di modifiche prima dell'aggiornamento dati db
     '########################################################################################################
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             '
             Application.DoEvents()
@@ -149,6 +149,7 @@ Public Class ProDATI_ListaPPCC
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand
                 End If
             End If
+            Return True
             '
         Catch ex As Exception
             '
@@ -163,7 +164,7 @@ Public Class ProDATI_ListaPPCC
             Clipboard.SetText(msg)
             '
         End Try
-    End Sub
+    End Function
     '
     '########################################################################################################
     ' ROUTINE: SUB dichiarata senza utilità 
@@ -533,7 +534,7 @@ Public Class ProDATI_ListaPPCC
             '
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 '
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 '
                 LeftVAR = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 TagB = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
@@ -561,7 +562,7 @@ Public Class ProDATI_ListaPPCC
             '
             If e.Alt = False And e.KeyCode = Keys.F4 Then
                 '
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 '
                 LeftVAR = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 TagB = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

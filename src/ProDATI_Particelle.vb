@@ -137,7 +137,7 @@ Public Class ProDATI_Particelle
         End Try
     End Sub
 
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
             BindingSource1.EndEdit()
@@ -151,6 +151,7 @@ Public Class ProDATI_Particelle
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default 'cursore mouse default
             Dim st As New StackFrame
@@ -160,7 +161,7 @@ Public Class ProDATI_Particelle
             Clipboard.Clear()
             Clipboard.SetText(msgerrore)
         End Try
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
 
@@ -481,7 +482,7 @@ Public Class ProDATI_Particelle
             ' Only plain F3 starts the single-field search; Alt+F3 is ignored here.
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 ' Offered before the search because Load_DataBASE below discards unsaved edits.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim DATO_DA_CERCARE_VALUE As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim DATO_DA_CERCARE_DATAFIELD As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
                 Dim COLONNAACTIVE As Integer = C1TrueDBGrid1.Col
@@ -522,7 +523,7 @@ Public Class ProDATI_Particelle
 
             If e.Alt = False And e.KeyCode = Keys.F4 Then
 
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Dim DATO_DA_CERCARE_VALUE As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim DATO_DA_CERCARE_DATAFIELD As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

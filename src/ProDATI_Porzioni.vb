@@ -125,7 +125,7 @@ Public Class ProDATI_Porzioni
         End Try
     End Sub
 
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
             BindingSource1.EndEdit()
@@ -139,6 +139,7 @@ Public Class ProDATI_Porzioni
                     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand()
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim TORMEDOR_st As New StackFrame
@@ -148,7 +149,7 @@ Public Class ProDATI_Porzioni
             Clipboard.Clear()
             Clipboard.SetText(TORMEDOR_Error_Message)
         End Try
-    End Sub
+    End Function
 
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver
 
@@ -483,7 +484,7 @@ Public Class ProDATI_Porzioni
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 ' Load_DataBASE below builds a new dataset and throws away any unsaved edits, so
                 ' the user is asked to save them first.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 'Ricerca
                 TORMEDOR_Col_Value = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 TORMEDOR_Col_name = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
@@ -524,7 +525,7 @@ Public Class ProDATI_Porzioni
             If e.Alt = False And e.KeyCode = Keys.F4 Then
                 ' As with F3, pending edits must be saved or dropped before the dataset is
                 ' replaced.
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 'Ricerca
                 TORMEDOR_Col_Value = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 TORMEDOR_Col_name = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

@@ -115,7 +115,7 @@ Public Class ProDATI_Proprietari
     End Try
   End Sub
 
-  Public Sub Verifica_Modifiche_DataBASE()
+  Public Function Verifica_Modifiche_DataBASE() As Boolean
 
     Try
       Dim risultato As DialogResult
@@ -132,6 +132,7 @@ Public Class ProDATI_Proprietari
           TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand()
         End If
       End If
+      Return True
     Catch ex As Exception
       Me.Cursor = Cursors.Default
       Dim SF As New StackFrame()
@@ -140,7 +141,7 @@ Public Class ProDATI_Proprietari
       Clipboard.Clear()
       Clipboard.SetText(MM_SubName)
     End Try
-  End Sub
+  End Function
 
   Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver
 
@@ -460,7 +461,7 @@ Public Class ProDATI_Proprietari
       If e.Alt = False And e.KeyCode = Keys.F3 Then
         ' Pending edits must be offered for saving here, because Load_DataBASE below replaces the
         ' DataSet.
-        Verifica_Modifiche_DataBASE()
+        If Not Verifica_Modifiche_DataBASE() Then Exit Sub
         '          modifico su singolo elemento
         Data = C1TrueDBGrid1.Columns.Item(C1TrueDBGrid1.Col).Value.ToString
         Data_fld = C1TrueDBGrid1.Columns.Item(C1TrueDBGrid1.Col).DataField.ToString
@@ -488,7 +489,7 @@ Public Class ProDATI_Proprietari
 
       If e.Alt = False And e.KeyCode = Keys.F4 Then
         ' Same steps as F3, but the LIKE test is applied to every grid column.
-        Verifica_Modifiche_DataBASE()
+        If Not Verifica_Modifiche_DataBASE() Then Exit Sub
         '   modifico su singolo elemento
         Data = C1TrueDBGrid1.Columns.Item(C1TrueDBGrid1.Col).Value.ToString
         Data_fld = C1TrueDBGrid1.Columns.Item(C1TrueDBGrid1.Col).DataField.ToString

@@ -129,7 +129,7 @@ Public Class ProDATI_ProprietariRA
     ''''''''''''''''''''''''''''''''''''''''''''
     '   Veririfica modifiche al Database
     ''''''''''''''''''''''''''''''''''''''''''''
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         Try
             Application.DoEvents()
             BindingSource1.EndEdit()
@@ -142,6 +142,7 @@ Public Class ProDATI_ProprietariRA
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim MySFrame As New StackFrame
@@ -151,7 +152,7 @@ Public Class ProDATI_ProprietariRA
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
         End Try
-    End Sub
+    End Function
 
 
     Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
@@ -484,7 +485,7 @@ Public Class ProDATI_ProprietariRA
             If Not e.Alt And e.KeyCode = Keys.F3 Then
                 Dim BGA_sSQL As String = Nothing
                 Dim BGA_InputSearch As String = Nothing
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
 
                 Dim My_Select_TEXT As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim My_Sel_Column_name As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

@@ -148,7 +148,7 @@ Public Class ProDATI_Tecnici
     ''' Asks only when there are pending changes. The default button is Yes. On No the changes stay
     ''' in the DataSet until the next Load_DataBASE replaces it.
     ''' </summary>
-    Public Sub Verifica_Modifiche_DataBASE()
+    Public Function Verifica_Modifiche_DataBASE() As Boolean
         'Aggiorna il DATABASE
         Try
             Application.DoEvents()
@@ -161,6 +161,7 @@ Public Class ProDATI_Tecnici
                     BGA_dataadapter.UpdateCommand = BGA_builder.GetUpdateCommand
                 End If
             End If
+            Return True
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim mb As System.Reflection.MethodBase = New StackFrame().GetMethod()
@@ -169,7 +170,7 @@ Public Class ProDATI_Tecnici
             Clipboard.Clear()
             Clipboard.SetText(ls_msg)
         End Try
-    End Sub
+    End Function
 
 #End Region
 
@@ -510,7 +511,7 @@ Public Class ProDATI_Tecnici
             ' first because the reload replaces the DataSet.
             If e.Alt = False And e.KeyCode = Keys.F3 Then
                 ' - filtra i record che contengono un testo nel campo corrente
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim ls_testo As String
                 ls_testo = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim ls_campo As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
@@ -544,7 +545,7 @@ Public Class ProDATI_Tecnici
             End If
             If e.Alt = False And e.KeyCode = Keys.F4 Then
                 ' - filtra i record che contengono un testo in tutti i campi
-                Verifica_Modifiche_DataBASE()
+                If Not Verifica_Modifiche_DataBASE() Then Exit Sub
                 Dim ls_testo As String
                 ls_testo = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
                 Dim ls_campo As String = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString

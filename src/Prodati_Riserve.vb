@@ -109,7 +109,7 @@ Public Sub Update_DataBASE()
   System.Windows.Forms.Clipboard.SetText(strMsg)
  End Try
 End Sub
-Public Sub Verifica_Modifiche_DataBASE()
+Public Function Verifica_Modifiche_DataBASE() As Boolean
  Try
   Application.DoEvents()
   BindingSource1.EndEdit()
@@ -121,6 +121,7 @@ Public Sub Verifica_Modifiche_DataBASE()
     TORMEDOR_dataadapter.UpdateCommand = TORMEDOR_builder.GetUpdateCommand()
    End If
   End If
+  Return True
  Catch ex As Exception
   Me.Cursor = Cursors.Default
   Dim objStackTrace As New System.Diagnostics.StackFrame
@@ -130,7 +131,7 @@ Public Sub Verifica_Modifiche_DataBASE()
   System.Windows.Forms.Clipboard.Clear()
   System.Windows.Forms.Clipboard.SetText(strMsg)
  End Try
-End Sub
+End Function
 #End Region
 #Region "Subroutine STANDARD"
 Private Sub BasiCOD_Diritti_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
@@ -430,7 +431,7 @@ Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Wind
   If Not e.Alt And e.KeyCode = Keys.F3 Then ' solo F3
    ' Load_DataBASE below replaces the dataset, so unsaved edits must be offered for saving now or
    ' they are dropped.
-   Verifica_Modifiche_DataBASE()
+   If Not Verifica_Modifiche_DataBASE() Then Exit Sub
    Ricerca_Testo = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
    Ricerca_Campo = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
    ColInd = C1TrueDBGrid1.Col
@@ -456,7 +457,7 @@ Private Sub C1TrueDBGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Wind
    Me.Cursor = Cursors.Default
   End If
   If Not e.Alt And e.KeyCode = Keys.F4 Then ' solo F4
-   Verifica_Modifiche_DataBASE()
+   If Not Verifica_Modifiche_DataBASE() Then Exit Sub
    Ricerca_Testo = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Value.ToString
    Ricerca_Campo = C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString
    ColInd = C1TrueDBGrid1.Col

@@ -398,4 +398,23 @@ Public Class ProDATIEditorsTests
         Assert.All(Valori("SELECT COD_RA FROM ZALDENIX_DATI_PROPRIETARI"), Sub(c) Assert.Equal("", c))
     End Sub
 
+    ' ---- ProDATI_Porzioni ----
+
+    <Fact>
+    Public Sub Porzioni_F3_con_salvataggio_fallito_tiene_le_modifiche()
+        Progetto.Esegui("INSERT INTO ZALDENIX_DATI_PARTICELLE_PORZIONI (QUALITA) VALUES ('1')")
+        Dim f = Apri("ProDATI_Porzioni")
+        Dim g = Griglia(f)
+        g.Col = Colonna(g, "QUALITA")
+        g.Columns("QUALITA").Value = "2"
+        ' From here the database refuses to update the table's rows.
+        Progetto.Esegui("CREATE TRIGGER Blocca BEFORE UPDATE ON ZALDENIX_DATI_PARTICELLE_PORZIONI BEGIN SELECT RAISE(ABORT, 'tabella bloccata'); END")
+        Dialoghi.Avvia(DialogResult.Yes, "*")
+        Premi(g, Keys.F3)
+        Assert.Contains(Dialoghi.Testi, Function(t) t.Contains("tabella bloccata"))
+        Assert.Single(Dialoghi.Input)
+        Assert.Equal({"2"}, Valori(g, "QUALITA"))
+        Assert.True(CType(f.GetType().GetField("TORMEDOR_dataset", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), DataSet).HasChanges())
+    End Sub
+
 End Class
