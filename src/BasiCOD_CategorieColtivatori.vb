@@ -375,6 +375,7 @@ Public Class BasiCOD_CategorieColtivatori
 
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Dim SQL_interrogazione_database As String
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor                                          'Cursore attesa

@@ -14,8 +14,8 @@ Imports System.Windows
 ''' <summary>
 ''' Form for the table 2000_CODICI_COMUNI of the project database. Rows are read into a DataSet
 ''' through an OleDbDataAdapter and shown in C1TrueDBGrid1 through BindingSource1. They are written
-''' back only when Save is pressed, when a search or close prompt is answered Yes, or after each row
-''' removed by Delete filtered data.
+''' back only when Save is pressed, when a search, View All or close prompt is answered Yes, or
+''' after each row removed by Delete filtered data.
 ''' </summary>
 Public Class BasiCOD_Comuni
 
@@ -604,6 +604,7 @@ Public Class BasiCOD_Comuni
         '---------------------------------------------------------------------------------------
         Try
             '---------------------------------------------------------------------------------------
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
             '------------------------------------------------------------------------
@@ -1077,8 +1078,8 @@ Public Class BasiCOD_Comuni
     '-----------------------------------------------------------------------------------------------
     Private Sub BindingNavigatorDeleteItem_Click(sender As Object, e As EventArgs) Handles BindingNavigatorDeleteItem.Click
         ' The navigator's Delete removes the row only from the binding source and dataset. Nothing
-        ' reaches the database until Save, or until the prompt on close or before a search is
-        ' answered Yes.
+        ' reaches the database until Save, or until the prompt on close or before a search or
+        ' View All is answered Yes.
         SaveDBbutton.Enabled = True
     End Sub
 

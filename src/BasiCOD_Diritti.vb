@@ -349,6 +349,7 @@ Public Class BasiCOD_Diritti
     'Routine di visualizzazione totale dei dati di tabella
     Private Sub ViewAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
             Dim I As Integer
@@ -360,8 +361,8 @@ Public Class BasiCOD_Diritti
                 Me.C1TrueDBGrid1.Columns(I).FilterApplyText = False
             Next
             Dim TORMEDOR_QRY_required As String = "SELECT * FROM 2000_CODICI_DIRITTI "
-            ' This reload does not offer to save, so edits not yet saved are dropped along with
-            ' the old dataset.
+            ' Pending edits were offered for saving above; edits declined there are dropped along
+            ' with the old dataset.
             Load_DataBASE(TORMEDOR_QRY_required)
             Me.Cursor = Cursors.Default
         Catch ex As Exception

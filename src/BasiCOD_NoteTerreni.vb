@@ -392,6 +392,7 @@ Public Class BasiCOD_NoteTerreni
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
 
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Dim QRY As String
 
             Application.DoEvents()

@@ -363,6 +363,7 @@ Public Class BasiCOD_NoteUrbano
     Private Sub ViewAllToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ViewAllToolStripMenuItem.Click
 
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Dim i As Integer
             Me.Cursor = Cursors.WaitCursor

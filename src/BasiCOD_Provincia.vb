@@ -429,6 +429,7 @@ Public Class BasiCOD_Provincia
 
         Try
 
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
 

@@ -331,6 +331,7 @@ Public Class BasiCOD_Qualita
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
 
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Dim QRY_STRING As String
             Dim x As New Integer
             System.Windows.Forms.Application.DoEvents()

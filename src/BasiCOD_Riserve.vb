@@ -356,6 +356,7 @@ Public Class BasiCOD_Riserve
                                           ByVal e As System.EventArgs) _
                                           Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
             Dim i As Integer

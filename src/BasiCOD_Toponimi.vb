@@ -359,6 +359,7 @@ Public Class BasiCOD_Toponimi
 
     Private Sub ViewAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
             Dim i As Integer

@@ -409,6 +409,7 @@ Public Class Print_AvvioProcedimento
 
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
 
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor

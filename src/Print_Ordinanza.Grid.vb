@@ -367,6 +367,7 @@ Partial Public Class Print_Ordinanza
 
     Private Sub ViewAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
             ' Column filters are cleared before reloading, so filter text left from earlier does

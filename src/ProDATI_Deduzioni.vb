@@ -406,6 +406,7 @@ Public Class ProDATI_Deduzioni
 
     Private Sub ViewAllToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Dim BGA_FILTER_DATA As String
             Application.DoEvents()
             Cursor = Cursors.WaitCursor

@@ -475,6 +475,7 @@ Partial Public Class ProDATI_Indennita
     '-----------------------------------------------------------------------------
     Private Sub ViewAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Cursor = Cursors.WaitCursor
             ' Clears each column's filter text and stops it from being applied, so the full reload

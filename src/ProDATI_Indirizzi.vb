@@ -477,6 +477,7 @@ Public Class ProDATI_Indirizzi
 
         Try
 
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Cursor = Cursors.WaitCursor
 
@@ -492,7 +493,7 @@ Public Class ProDATI_Indirizzi
 
             ' Ricostruisco la query
             Dim selectSQL_ALL As String = "SELECT * FROM ZALDENIX_DATI_INDIRIZZI "
-            ' No save prompt is shown here; unsaved edits in the current DataSet are dropped by
+            ' Pending edits were offered for saving above; edits declined there are dropped by
             ' the reload.
             Call Load_DataBASE(selectSQL_ALL)
 

@@ -405,6 +405,7 @@ Public Class ProDATI_ListaPPCC
         '
         Try
             '
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Cursor = Cursors.WaitCursor
             '

@@ -35,9 +35,9 @@ Public Class ProDATI_Particelle
 
     ''' <summary>
     ''' Every call replaces the connection, adapter, builder and DataSet and rebinds the grid, so
-    ''' edits not yet saved are dropped. F3, F4 and form closing first offer to save through
-    ''' Verifica_Modifiche_DataBASE; the menu tools that reload do not. Saving always writes back
-    ''' through the adapter built for the query last passed here.
+    ''' edits not yet saved are dropped. F3, F4, View All and form closing first offer to save
+    ''' through Verifica_Modifiche_DataBASE; the other menu tools that reload do not. Saving always
+    ''' writes back through the adapter built for the query last passed here.
     ''' </summary>
     Public Sub Load_DataBASE(QRY_STRING As String)
         Try
@@ -386,6 +386,7 @@ Public Class ProDATI_Particelle
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
             ' Any failure in this handler is swallowed by the empty Catch below, with no message.
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
             For cnt As Integer = 0 To Me.C1TrueDBGrid1.Columns.Count - 1

@@ -2,8 +2,8 @@ Imports C1.Win.C1TrueDBGrid
 
 ''' <summary>
 ''' Shows ZALDENIX_DATI_PARTICELLE_PORZIONI in the grid through BindingSource1. Edits are held in an
-''' in-memory dataset and are written only by Save, or after the prompts on F3, F4 and close. Every
-''' reload replaces that dataset.
+''' in-memory dataset and are written only by Save, or after the prompts on F3, F4, View All and
+''' close. Every reload replaces that dataset.
 ''' </summary>
 Public Class ProDATI_Porzioni
 
@@ -383,6 +383,7 @@ Public Class ProDATI_Porzioni
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
 
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
 

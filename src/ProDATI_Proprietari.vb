@@ -365,6 +365,7 @@ Public Class ProDATI_Proprietari
 
   Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
     Try
+      If Not Verifica_Modifiche_DataBASE() Then Exit Sub
       Dim QRY_STRING_LOC As String
       Application.DoEvents()
       Me.Cursor = Cursors.WaitCursor

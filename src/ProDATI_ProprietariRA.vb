@@ -384,6 +384,7 @@ Public Class ProDATI_ProprietariRA
     ''' </summary>
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
             For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1

@@ -402,6 +402,7 @@ Public Class ProDATI_Tecnici
 
     Private Sub ViewAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             'con questa istruzione imposto il cursore come un orologio per
             'fare capire che il programma sta lavorando per eseguire qualcosa
             Application.DoEvents()

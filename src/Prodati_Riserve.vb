@@ -340,6 +340,7 @@ End Sub
 #End Region
 Private Sub ViewAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewAllToolStripMenuItem.Click
  Try
+  If Not Verifica_Modifiche_DataBASE() Then Exit Sub
   Application.DoEvents()
   Me.Cursor = Cursors.WaitCursor
   ' Filter-bar text is cleared and its application switched off for every column before the full

@@ -398,6 +398,20 @@ Public Class ProDATIEditorsTests
         Assert.All(Valori("SELECT COD_RA FROM ZALDENIX_DATI_PROPRIETARI"), Sub(c) Assert.Equal("", c))
     End Sub
 
+    <Fact>
+    Public Sub ProprietariRA_Visualizza_tutto_chiede_se_salvare()
+        Proprietari_del_progetto()
+        Dim f = Apri("ProDATI_ProprietariRA")
+        Dim g = Griglia(f)
+        g.Row = 2
+        g.Columns("NOME").Value = "Marco"
+        Dialoghi.Avvia(DialogResult.Yes)
+        Clic(f, "ViewAllToolStripMenuItem")
+        Assert.Contains("The database has been modified, do you want to save it ? ", Dialoghi.Testi)
+        Assert.Equal({"Marco"}, Valori("SELECT NOME FROM ZALDENIX_DATI_PROPRIETARI WHERE COGNOME_RAGIONESOCIALE = 'Rossi'"))
+        Assert.Equal(5, g.Splits(0).Rows.Count)
+    End Sub
+
     ' ---- ProDATI_Porzioni ----
 
     <Fact>
