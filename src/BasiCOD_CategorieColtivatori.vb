@@ -158,6 +158,7 @@ Public Class BasiCOD_CategorieColtivatori
             MsgBox(msg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(msg)
+            Return False
         End Try
     End Function
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As DragEventArgs) Handles Me.DragOver

@@ -197,6 +197,7 @@ Public Class BasiCOD_Comuni
             My.Computer.Clipboard.Clear()
             My.Computer.Clipboard.SetText(msg)
             '---------------------------------------------------------------------------------------
+            Return False
         End Try
         '---------------------------------------------------------------------------------------
     End Function

@@ -135,7 +135,7 @@ Public Class BasiCOD_Diritti
             MsgBox(Msg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(Msg)
-            Exit Function
+            Return False
         Finally
         End Try
     End Function

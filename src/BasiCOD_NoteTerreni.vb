@@ -161,6 +161,7 @@ Public Class BasiCOD_NoteTerreni
             MsgBox(ErrDescription, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(ErrDescription)
+            Return False
         End Try
     End Function
 

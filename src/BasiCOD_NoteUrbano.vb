@@ -140,6 +140,7 @@ Public Class BasiCOD_NoteUrbano
             MsgBox(riferimento, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(riferimento) ' It will copy to clipboard when event Fired
+            Return False
         End Try
     End Function
 

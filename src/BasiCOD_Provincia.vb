@@ -185,6 +185,7 @@ Public Class BasiCOD_Provincia
 
             Clipboard.Clear()
             Clipboard.SetText(msg)
+            Return False
 
         End Try
 

@@ -149,6 +149,7 @@ Public Class BasiCOD_Qualita
             MsgBox(BGA_STR_message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(BGA_STR_message)
+            Return False
         End Try
 
     End Function

@@ -126,6 +126,7 @@ Public Class BasiCOD_Riserve
             Dim msg As String = ex.Message + ControlChars.CrLf + "(" + Me.Name + " - " + mb.Name + ")"
             MsgBox(msg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear() : Clipboard.SetText(msg)
+            Return False
         End Try
     End Function
 

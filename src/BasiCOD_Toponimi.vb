@@ -137,6 +137,7 @@ Public Class BasiCOD_Toponimi
             MsgBox(ErrorText, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(ErrorText)
+            Return False
         End Try
     End Function
 

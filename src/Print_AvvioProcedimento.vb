@@ -155,7 +155,7 @@ Public Class Print_AvvioProcedimento
             MsgBox(DMsg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(DMsg)
-            Exit Function
+            Return False
         End Try
     End Function
 

@@ -144,6 +144,7 @@ Partial Public Class Print_Ordinanza
             MsgBox(EX_str, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(EX_str)
+            Return False
         End Try
     End Function 'Verifica_Modifiche_DataBASE
 

@@ -164,6 +164,7 @@ Public Class Print_ParticelleProprietari
             MsgBox(Error_MSG, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(Error_MSG)
+            Return False
         End Try
     End Function
 

@@ -127,6 +127,7 @@ Public Class ProDATI_CAD
             Dim errore As String = ex.Message & vbCrLf & "(" & Me.Name & " - " & sf.Name & ")"
             MsgBox(errore, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear() : Clipboard.SetText(errore)
+            Return False
         End Try
     End Function
     '************************************

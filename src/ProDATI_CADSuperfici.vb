@@ -121,6 +121,7 @@ Public Class ProDATI_CADSuperfici
             MsgBox(oMsg, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(oMsg)
+            Return False
         End Try
     End Function
     Private Sub ProDATI_CAD_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

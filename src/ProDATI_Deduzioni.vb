@@ -157,6 +157,7 @@ Public Class ProDATI_Deduzioni
             MsgBox(strMessage, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(strMessage)
+Return False
         End Try
     End Function
     Private Sub BasiCOD_Diritti_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver

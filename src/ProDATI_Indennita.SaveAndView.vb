@@ -166,6 +166,7 @@ Partial Public Class ProDATI_Indennita
             MsgBox(MsgTextError, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MsgTextError)
+            Return False
         End Try
     End Function
 

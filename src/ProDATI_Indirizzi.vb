@@ -194,6 +194,7 @@ Public Class ProDATI_Indirizzi
             MsgBox(errorMSG, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(errorMSG)
+Return False
 
         End Try
 

@@ -163,6 +163,7 @@ Public Class ProDATI_ListaPPCC
             Clipboard.Clear()
             Clipboard.SetText(msg)
             '
+            Return False
         End Try
     End Function
     '
@@ -1122,7 +1123,7 @@ Public Class ProDATI_ListaPPCC
             Application.DoEvents()
             Cursor = Cursors.WaitCursor
             '
-            Verifica_Modifiche_DataBASE()
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             Dim MySQLCmd As String = "Select ZALDENIX_LISTA_PROGETTO.* From ZALDENIX_LISTA_PROGETTO Order By ZALDENIX_LISTA_PROGETTO.CODICE_AMMINISTRATIVO, Val(ZALDENIX_LISTA_PROGETTO.FOGLIO), Val(ZALDENIX_LISTA_PROGETTO.NUMERO); "
             Load_DataBASE(MySQLCmd)
             Aggiorna_Dati_Griglia()
@@ -1152,7 +1153,7 @@ Public Class ProDATI_ListaPPCC
         '
         Try
             '
-            Verifica_Modifiche_DataBASE()
+            If Not Verifica_Modifiche_DataBASE() Then Exit Sub
             '
             Dim TagA As String
             Dim TagB As String

@@ -160,6 +160,7 @@ Public Class ProDATI_Particelle
             MsgBox(msgerrore, MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(msgerrore)
+            Return False
         End Try
     End Function
 

@@ -148,6 +148,7 @@ Public Class ProDATI_Porzioni
             MsgBox(TORMEDOR_Error_Message, vbCritical + vbOKOnly, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(TORMEDOR_Error_Message)
+            Return False
         End Try
     End Function
 

@@ -140,6 +140,7 @@ Public Class ProDATI_Proprietari
       MsgBox(MM_SubName, MsgBoxStyle.Critical, "RalreNo error information ...")
       Clipboard.Clear()
       Clipboard.SetText(MM_SubName)
+      Return False
     End Try
   End Function
 

@@ -151,6 +151,7 @@ Public Class ProDATI_ProprietariRA
             MsgBox(MessaggioErrore, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(MessaggioErrore)
+            Return False
         End Try
     End Function
 

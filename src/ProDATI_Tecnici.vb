@@ -169,6 +169,7 @@ Public Class ProDATI_Tecnici
             MsgBox(ls_msg, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "RalreNo error information ...")
             Clipboard.Clear()
             Clipboard.SetText(ls_msg)
+            Return False
         End Try
     End Function
 

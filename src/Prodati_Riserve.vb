@@ -130,6 +130,7 @@ Public Function Verifica_Modifiche_DataBASE() As Boolean
   MsgBox(strMsg, MsgBoxStyle.Critical, "RalreNo error information ...")
   System.Windows.Forms.Clipboard.Clear()
   System.Windows.Forms.Clipboard.SetText(strMsg)
+  Return False
  End Try
 End Function
 #End Region
