@@ -1294,10 +1294,9 @@ Public Class ProDATI_Particelle
             Application.DoEvents()
             Dim RispostaMSG As DialogResult
             RispostaMSG = MessageBox.Show("Si vuole depurare il db dai dati superflui di particelle e proprietari ?", "Zaldenix Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-            If RispostaMSG <> Windows.Forms.DialogResult.Yes Then Exit Sub
-            Me.Cursor = Cursors.WaitCursor
 
             If RispostaMSG = Windows.Forms.DialogResult.Yes Then
+                Me.Cursor = Cursors.WaitCursor
 
                 Dim stringaSQL As String = "UPDATE ZALDENIX_LISTA_PROGETTO LEFT JOIN ZALDENIX_DATI_PARTICELLE ON (ZALDENIX_LISTA_PROGETTO.NUMERO = ZALDENIX_DATI_PARTICELLE.NUMERO) AND (ZALDENIX_LISTA_PROGETTO.FOGLIO = ZALDENIX_DATI_PARTICELLE.FOGLIO) AND " & _
                                         "(ZALDENIX_LISTA_PROGETTO.SEZIONE = ZALDENIX_DATI_PARTICELLE.SEZIONE)  AND (ZALDENIX_LISTA_PROGETTO.CODICE_AMMINISTRATIVO = ZALDENIX_DATI_PARTICELLE.CODICE_AMMINISTRATIVO) " & _
@@ -1379,14 +1378,13 @@ Public Class ProDATI_Particelle
                     MsgBox("Compattamento db riuscito ...", MsgBoxStyle.Information, "Zaldenix Info")
                 End If
 
+                ' Unsaved grid edits are not offered for saving before this reload.
+                Dim stringaSQL1 As String = "SELECT * FROM ZALDENIX_DATI_PARTICELLE "
+                Load_DataBASE(stringaSQL1)
+                Aggiorna_Dati_Griglia()
+                Me.Cursor = Cursors.Default
+                MsgBox("Aggiornamento dati eseguito ...", MsgBoxStyle.Information, "Zaldenix Info")
             End If
-
-            ' Unsaved grid edits are not offered for saving before this reload.
-            Dim stringaSQL1 As String = "SELECT * FROM ZALDENIX_DATI_PARTICELLE "
-            Load_DataBASE(stringaSQL1)
-            Aggiorna_Dati_Griglia()
-            Me.Cursor = Cursors.Default
-            MsgBox("Aggiornamento dati eseguito ...", MsgBoxStyle.Information, "Zaldenix Info")
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Dim st As New StackFrame
